@@ -1,0 +1,63 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+
+    Friend WithEvents VMLaunchRDP As ToolStripMenuItem
+    Friend WithEvents AzureMenuStrip As ContextMenuStrip
+    Friend WithEvents WVDRefresh As ToolStripMenuItem
+    Friend WithEvents RBACPanel As Panel
+    Friend WithEvents Label64 As Label
+    Friend WithEvents Label60 As Label
+    Friend WithEvents CheckRBAC As ToolStripMenuItem
+    Friend WithEvents RBACDetails As TextBox
+    Friend WithEvents AutoJobID As DataGridViewTextBoxColumn
+    Friend WithEvents AutoRBName As DataGridViewTextBoxColumn
+    Friend WithEvents AutoSchedName As DataGridViewTextBoxColumn
+    Friend WithEvents AutoHP As DataGridViewTextBoxColumn
+    Friend WithEvents AutoSS As DataGridViewTextBoxColumn
+    Friend WithEvents AutoNextRun As DataGridViewTextBoxColumn
+    Friend WithEvents ImageID As Label
+    Friend WithEvents ImageAssigned As Label
+    Friend WithEvents Label67 As Label
+    Friend WithEvents AutoNewRunBook As ToolStripMenuItem
+    Friend WithEvents SSNewTask As ToolStripMenuItem
+    Friend WithEvents AutoAccRunBooks As DataGridView
+    Friend WithEvents Label74 As Label
+    Friend WithEvents AutoRunBookName As DataGridViewTextBoxColumn
+    Friend WithEvents AutoRunBookState As DataGridViewTextBoxColumn
+    Friend WithEvents AutoRunBookDesc As DataGridViewTextBoxColumn
+    Friend WithEvents AutoRBContextMenu As ContextMenuStrip
+    Friend WithEvents AutoRBModify As ToolStripMenuItem
+    Friend WithEvents AutoRBDelete As ToolStripMenuItem
+    Friend WithEvents LICStatus As Label
+    Friend WithEvents vmlabelSectypeVal As Label
+    Friend WithEvents Label77 As Label
+    Friend WithEvents MasterNodeContextMenu As ContextMenuStrip
+    Friend WithEvents NewAZCGallery As ToolStripMenuItem
+    Friend WithEvents AZGalleryContextMenu As ContextMenuStrip
+    Friend WithEvents NewAZIMageDefintion As ToolStripMenuItem
+    Friend WithEvents AZGallImageDefContextMenu As ContextMenuStrip
+    Friend WithEvents DeleteImageDefinition As ToolStripMenuItem
+    Friend WithEvents DeleteGallery As ToolStripMenuItem
+    Friend WithEvents CreateAZCGImage As ToolStripMenuItem
+    Friend WithEvents AZGallImageVerContextMenu As ContextMenuStrip
+    Friend WithEvents ImageVerDelete As ToolStripMenuItem
+    Friend WithEvents AZCGPanel As Panel
+    Friend WithEvents Label85 As Label
+    Friend WithEvents LabelAzCGName As Label
+    Friend WithEvents LabelAzCGLoc As Label
+    Friend WithEvents LabelAzCGRG As Label
+    Friend WithEvents Label99 As Label
+    Friend WithEvents Label100 As Label
+    Friend WithEvents Label101 As Label
+    Friend WithEvents AZCGIDPanel As Panel
+    Friend WithEvents Label81 As Label
+    Friend WithEvents LabelAZCGIDName As Label
+    Friend WithEvents LabelAZCGIDLoc As Label
+    Friend WithEvents LabelAZCGIDRG As Label
+    Friend WithEvents Label87 As Label
+    Friend WithEvents Label88 As Label
+    Friend WithEvents Label89 As Label
+    Friend WithEvents LabelAZCGIDOSType As Label
+    Friend WithEvents Label84 As Label
+End Class
