@@ -428,11 +428,4 @@ Partial Public Class Form1
         End If
     End Sub
 
-    ''' <summary>
-    ''' Makes any value a single-quoted PowerShell literal, so $ and backticks are not expanded and
-    ''' embedded quotes are doubled: O'Brien becomes 'O''Brien'. Nothing becomes ''.
-    ''' </summary>
-    Private Shared Function PSQuote(value As Object) As String
-        Return "'" & Convert.ToString(value).Replace("'", "''") & "'"
-    End Function
 End Class

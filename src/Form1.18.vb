@@ -76,13 +76,6 @@ Partial Public Class Form1
 
     End Sub
 
-    ' Wraps a value in a single-quoted PowerShell string literal
-    Private Function PSQuote(value As String) As String
-        ' Nothing becomes an empty literal. Single quotes are doubled, so a'b becomes 'a''b'.
-        If value Is Nothing Then value = ""
-        Return "'" + value.Replace("'", "''") + "'"
-    End Function
-
 
     Private Sub Backgroundworker1_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles Backgroundworker1.RunWorkerCompleted
 

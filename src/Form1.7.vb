@@ -12,14 +12,6 @@ Imports System.Windows.Forms.VisualStyles.VisualStyleElement.ToolBar
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' Wraps a value as a PowerShell single-quoted literal, doubling any embedded quote so the
-    ''' value cannot end the literal early. For example, O'Brien becomes 'O''Brien'. Every name and
-    ''' ID spliced into a script goes through this.
-    ''' </summary>
-    Private Function QuotePS(value As String) As String
-        Return "'" & System.Management.Automation.Language.CodeGeneration.EscapeSingleQuotedStringContent(value) & "'"
-    End Function
 
 #Region "Treeview"
     Private Sub DeleteSnap_Click(sender As Object, e As EventArgs) Handles DeleteSnap.Click

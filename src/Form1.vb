@@ -81,6 +81,8 @@ Partial Public Class Form1
     ''' </summary>
     Public vmsizes As Collection(Of PSObject)
 
+    Public rowcollection As DataGridViewRow
+
     Public currdir As String
 
     Public AZDomain As String

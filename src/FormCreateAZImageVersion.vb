@@ -10,7 +10,7 @@ Public Class FormCreateAZImageVersion
     Private Sub NewAZIVGallName_SelectedIndexChanged(sender As Object, e As EventArgs) Handles NewAZIVGallName.SelectedIndexChanged
         Dim Results As Collection(Of PSObject)
         Dim Result As PSObject
-        Dim Members As PSMemberInfoCollection
+        Dim Members As PSMemberInfoCollection(Of PSMemberInfo)
 
         ' delete all data in combos
         NewAZIVImageDef.Items.Clear()
@@ -49,7 +49,7 @@ Public Class FormCreateAZImageVersion
 
         ' load all image definitions in combo box
         Dim Result2 As PSObject
-        Dim Members2 As PSMemberInfoCollection
+        Dim Members2 As PSMemberInfoCollection(Of PSMemberInfo)
         For Each Result2 In Results
             ' Adding items does not select one, so the state box stays empty until the admin picks
             ' a definition.
@@ -93,7 +93,7 @@ Public Class FormCreateAZImageVersion
     Private Sub NewAZIVImageDef_SelectedIndexChanged(sender As Object, e As EventArgs) Handles NewAZIVImageDef.SelectedIndexChanged
         Dim Results As Collection(Of PSObject)
         Dim Result As PSObject
-        Dim Members As PSMemberInfoCollection
+        Dim Members As PSMemberInfoCollection(Of PSMemberInfo)
 
         ' Clear previous definition (if any)
         NewAZIVImageDefState.Text = ""
