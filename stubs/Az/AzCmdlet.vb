@@ -1,0 +1,105 @@
+' Stand-in for Azure, for AVDManage: the base of every stand-in cmdlet. Azure's state is one JSON
+' file (its path in AVDMANAGE_AZURE_STATE) holding each kind of resource as a list of objects in
+' the shape Azure PowerShell returns them; cmdlets select from it and change it.
+Imports System.IO
+Imports System.Threading
+Imports Newtonsoft.Json
+
+Public MustInherit Class AzCmdlet
+    Inherits PSCmdlet
+
+    Private Shared ReadOnly StatePath As String = Environment.GetEnvironmentVariable("AVDMANAGE_AZURE_STATE")
+
+    ' Reads the state, lets the cmdlet change it and writes it back under one lock on the file,
+    ' so background jobs in other processes see each change whole.
+    Protected Function State(Optional change As Action(Of JObject) = Nothing) As JObject
+        For attempt = 1 To 200
+            Try
+                Using file As New FileStream(StatePath, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                    Dim root = JObject.Parse(New StreamReader(file).ReadToEnd())
+                    If change IsNot Nothing Then
+                        change(root)
+                        file.SetLength(0)
+                        Dim writer As New StreamWriter(file)
+                        writer.Write(root.ToString(Formatting.Indented))
+                        writer.Flush()
+                    End If
+                    Return root
+                End Using
+            Catch ex As IOException When attempt < 200
+                Thread.Sleep(50)
+            End Try
+        Next
+        Return Nothing
+    End Function
+
+    Protected Function List(kind As String) As IEnumerable(Of JObject)
+        Return If(CType(State()(kind), JArray), New JArray).Cast(Of JObject)()
+    End Function
+
+    ' The objects of a kind whose named properties equal the given values; a value of Nothing
+    ' (a parameter that was not given) matches everything.
+    Protected Function Find(kind As String, ParamArray filters() As Object) As IEnumerable(Of JObject)
+        Dim found = List(kind)
+        For i = 0 To filters.Length - 1 Step 2
+            Dim name = CStr(filters(i)), value = filters(i + 1)
+            If value IsNot Nothing Then found = found.Where(Function(o) String.Equals(CStr(o(name)), CStr(value), StringComparison.OrdinalIgnoreCase))
+        Next
+        Return found.ToList()
+    End Function
+
+    Protected Sub Emit(items As IEnumerable(Of JObject))
+        For Each item In items
+            WriteObject(ToPS(item))
+        Next
+    End Sub
+
+    Protected Sub Fail(message As String)
+        ThrowTerminatingError(New ErrorRecord(New InvalidOperationException(message), "AzStandIn", ErrorCategory.InvalidOperation, Nothing))
+    End Sub
+
+    ' JSON objects become PSObjects with one property each, lists arrays and values themselves;
+    ' a Settings object stays a list of its JSON properties, each printing as "Key": "value", and
+    ' a Parameters object becomes a Hashtable.
+    Public Shared Function ToPS(token As JToken, Optional name As String = Nothing) As Object
+        Select Case token.Type
+            Case JTokenType.Object
+                If name = "Settings" Then Return CType(token, JObject).Properties().Select(Function(p) New JsonSetting(p)).ToArray()
+                If name = "Parameters" Then
+                    Dim table As New Hashtable
+                    For Each p In CType(token, JObject).Properties()
+                        table(p.Name) = ToPS(p.Value)
+                    Next
+                    Return table
+                End If
+                Dim obj As New PSObject
+                For Each p In CType(token, JObject).Properties()
+                    obj.Properties.Add(New PSNoteProperty(p.Name, ToPS(p.Value, p.Name)))
+                Next
+                Return obj
+            Case JTokenType.Array
+                Return CType(token, JArray).Select(Function(t) ToPS(t)).ToArray()
+            Case Else
+                Return CType(token, JValue).Value
+        End Select
+    End Function
+End Class
+
+' One setting of a VM extension, printing as its JSON text.
+Public Class JsonSetting
+    Private ReadOnly prop As JProperty
+
+    Public Sub New(p As JProperty)
+        prop = p
+    End Sub
+
+    Public ReadOnly Property Name As String
+        Get
+            Return prop.Name
+        End Get
+    End Property
+
+    Public Overrides Function ToString() As String
+        Return prop.ToString()
+    End Function
+End Class
