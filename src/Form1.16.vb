@@ -148,9 +148,9 @@ Partial Public Class Form1
                 My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultDomain", "")
             End If
             If PrefOrgUnit.Text.Length > 0 Then
-                My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultOu", PrefOrgUnit.Text.ToString)
+                My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultOU", PrefOrgUnit.Text.ToString)
             Else
-                My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultOu", "")
+                My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultOU", "")
             End If
             If PrefADAdmin.Text.Length > 0 Then
                 My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultADAdmin", PrefADAdmin.Text.ToString)

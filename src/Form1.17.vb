@@ -260,14 +260,12 @@ Partial Public Class Form1
                 DeleteADProxy = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADProxy", Nothing).ToString
                 ' A stored proxy list shorter than 3 characters counts as no proxy. The stored
                 ' list and the DNS option are reset, so the next start begins from the same state.
-                ' Registry value names are case-insensitive, so "DeleteADproxy" below is the same
-                ' value.
                 If DeleteADProxy.length < 3 Then
                     DeleteADProxy = Nothing
                     LabelADProxy.Visible = False
                     PrefDelADDeviceProxy.Enabled = False
                     PrefDelADDeviceProxy.Checked = False
-                    My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADproxy", "")
+                    My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADProxy", "")
                     My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADDNS", "False")
                 Else
 
@@ -454,9 +452,7 @@ Partial Public Class Form1
                 Select Case DeleteEntraCheck
                     Case True
                         Try
-                            ' "DeleteADDns" and "DeleteADDNS" name the same registry value, since
-                            ' value names ignore case.
-                            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADDns", "True")
+                            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADDNS", "True")
                             DeleteADDNS = "True"
                         Catch ex As Exception
                             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
@@ -464,7 +460,7 @@ Partial Public Class Form1
                 End Select
             Case False
                 Try
-                    My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADDns", "False")
+                    My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADDNS", "False")
                     DeleteADDNS = "False"
                 Catch ex As Exception
                     MsgBox(ex.Message, MsgBoxStyle.Exclamation)

@@ -39,3 +39,41 @@ Public Class GetAzTenant
         Emit(Find("tenants", "Id", TenantId))
     End Sub
 End Class
+
+<Cmdlet(VerbsCommon.Select, "AzSubscription")>
+Public Class SelectAzSubscription
+    Inherits AzCmdlet
+
+    <Parameter> Public Property SubscriptionId As String
+
+    Protected Overrides Sub ProcessRecord()
+        If Not Find("subscriptions", "Id", SubscriptionId).Any() Then Fail("Subscription " & SubscriptionId & " was not found.")
+        WriteObject(ToPS(State(Sub(s) s("context")("subscriptionId") = SubscriptionId)("context")))
+    End Sub
+End Class
+
+<Cmdlet(VerbsCommon.Set, "AzContext")>
+Public Class SetAzContext
+    Inherits AzCmdlet
+
+    <Parameter> Public Property Scope As String
+    <Parameter> Public Property Tenant As String
+    <Parameter> Public Property Subscription As String
+
+    Protected Overrides Sub ProcessRecord()
+        If Not Find("subscriptions", "Id", Subscription, "TenantId", Tenant).Any() Then Fail("Subscription " & Subscription & " was not found in tenant " & Tenant & ".")
+        WriteObject(ToPS(State(Sub(s)
+                                   s("context")("tenantId") = Tenant
+                                   s("context")("subscriptionId") = Subscription
+                               End Sub)("context")))
+    End Sub
+End Class
+
+<Cmdlet(VerbsCommon.Get, "AzConfig")>
+Public Class GetAzConfig
+    Inherits AzCmdlet
+
+    Protected Overrides Sub ProcessRecord()
+        Emit(List("config"))
+    End Sub
+End Class

@@ -59,13 +59,13 @@ Public MustInherit Class AzCmdlet
     End Sub
 
     ' JSON objects become PSObjects with one property each, lists arrays and values themselves;
-    ' a Settings object stays a list of its JSON properties, each printing as "Key": "value", and
+    ' a Settings object becomes ExtensionSettings, and
     ' a Parameters object becomes a Hashtable.
     Public Shared Function ToPS(token As JToken, Optional name As String = Nothing) As Object
         Select Case token.Type
             Case JTokenType.Object
-                If name = "Settings" Then Return CType(token, JObject).Properties().Select(Function(p) New JsonSetting(p)).ToArray()
-                If name = "Parameters" Then
+                If name = "Settings" Then Return New ExtensionSettings(CType(token, JObject))
+                If name = "Parameters" OrElse name = "UserAssignedIdentities" Then
                     Dim table As New Hashtable
                     For Each p In CType(token, JObject).Properties()
                         table(p.Name) = ToPS(p.Value)
@@ -82,6 +82,28 @@ Public MustInherit Class AzCmdlet
             Case Else
                 Return CType(token, JValue).Value
         End Select
+    End Function
+End Class
+
+' A VM extension's settings: indexed by key as Azure's JSON object is, and listed as settings
+' that print as their JSON text.
+Public Class ExtensionSettings
+    Implements IEnumerable
+
+    Private ReadOnly json As JObject
+
+    Public Sub New(settings As JObject)
+        json = settings
+    End Sub
+
+    Default Public ReadOnly Property Item(key As String) As JToken
+        Get
+            Return json(key)
+        End Get
+    End Property
+
+    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+        Return json.Properties().Select(Function(p) New JsonSetting(p)).GetEnumerator()
     End Function
 End Class
 

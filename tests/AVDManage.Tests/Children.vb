@@ -14,11 +14,15 @@ Public Module Children
     ' Answers every message box until the program ends, printing each box's text.
     Public Function Run(name As String) As Integer
         Harness.WaitFor(Function() Harness.App IsNot Nothing)
+        Dim answered As Form = Nothing
         Try
             Do Until Harness.App Is Nothing OrElse Harness.App.IsDisposed
-                Dim text = Harness.AnswerBox(DialogResult.OK)
-                If text IsNot Nothing Then Console.WriteLine("MESSAGE: " & text)
-                Threading.Thread.Sleep(200)
+                Dim modal = Harness.TopModal()
+                If modal IsNot Nothing AndAlso modal IsNot answered Then
+                    Console.WriteLine("MESSAGE: " & Harness.Answer(modal, Nothing))
+                    answered = modal
+                End If
+                Threading.Thread.Sleep(100)
             Loop
         Catch ex As Exception When Harness.App Is Nothing OrElse Harness.App.IsDisposed OrElse TypeOf ex Is InvalidOperationException OrElse TypeOf ex Is ObjectDisposedException
         End Try

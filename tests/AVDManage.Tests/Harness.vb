@@ -14,8 +14,8 @@ Public Module Harness
     Public Sub WaitForStart()
         WaitFor(Function() App IsNot Nothing AndAlso App.Visible AndAlso UI(Function() Ctl(Of ComboBox)("CBTenantID").Items.Count > 0))
         UI(Sub() Return)
-        Dim box = AnswerBox(DialogResult.OK)
-        If box IsNot Nothing Then Throw New Exception("The start showed: " & box)
+        Dim box = TopModal()
+        If box IsNot Nothing Then Throw New Exception("The start showed: " & Answer(box, Nothing))
     End Sub
 
     Public Sub WaitFor(condition As Func(Of Boolean), Optional seconds As Integer = 120)
@@ -34,11 +34,18 @@ Public Module Harness
         Return CType(App.Invoke(func), T)
     End Function
 
-    ' A control or field the form declares (Friend WithEvents members included).
+    ' A control or field that an object or one of its base classes declares (Friend WithEvents
+    ' members and private fields included).
     Public Function Member(Of T)(owner As Object, name As String) As T
-        Dim flags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance
-        Dim prop = owner.GetType().GetProperty(name, flags)
-        Return CType(If(prop IsNot Nothing, prop.GetValue(owner), owner.GetType().GetField(name, flags).GetValue(owner)), T)
+        Dim flags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly
+        Dim type = owner.GetType()
+        Do
+            Dim prop = type.GetProperty(name, flags)
+            If prop IsNot Nothing Then Return CType(prop.GetValue(owner), T)
+            Dim field = type.GetField(name, flags)
+            If field IsNot Nothing Then Return CType(field.GetValue(owner), T)
+            type = type.BaseType
+        Loop
     End Function
 
     Public Function Ctl(Of T)(name As String) As T
@@ -49,24 +56,40 @@ Public Module Harness
         Return UI(Function() Ctl(Of Control)(name).Text)
     End Function
 
-    Private Function OpenBox() As Form
-        Return UI(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm"))
+    ' The modal window on top: a message box, a file dialog or one of the program's dialogs.
+    Public Function TopModal() As Form
+        Return UI(Function() Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f IsNot App AndAlso f.Modal AndAlso f.Visible))
     End Function
 
-    ' Answers the open message box, if any; returns its text, or Nothing when none is open.
-    Public Function AnswerBox(answer As DialogResult) As String
-        Dim box = OpenBox()
-        If box Is Nothing Then Return Nothing
-        Dim text = Member(Of String)(box, "msgbox_text")
-        UI(Sub() box.DialogResult = answer)
-        WaitFor(Function() OpenBox() IsNot box)
-        Return text
+    ' Answers a modal window: a message box with a DialogResult (OK by default), a file dialog
+    ' with a path (Nothing cancels it), a program dialog with an action that fills it in and
+    ' closes it. Returns a message box's text, else Nothing.
+    Public Function Answer(modal As Form, reply As Object) As String
+        Select Case modal.GetType().Name
+            Case "MessageBoxForm"
+                UI(Sub() modal.DialogResult = If(reply, DialogResult.OK))
+                Return Member(Of String)(modal, "msgbox_text")
+            Case "DialogForm"
+                Dim dialog = Member(Of Object)(modal, "owner")
+                UI(Sub()
+                       If reply Is Nothing Then
+                           modal.DialogResult = DialogResult.Cancel
+                       Else
+                           Member(Of ComboBox)(dialog, "fileNameComboBox").Text = CStr(reply)
+                           Member(Of Button)(dialog, "openSaveButton").PerformClick()
+                       End If
+                   End Sub)
+            Case Else
+                UI(Sub() CType(reply, Action(Of Form))(modal))
+        End Select
+        Return Nothing
     End Function
 
-    ' Starts an action on the UI thread and answers each message box it opens with the next
-    ' answer (OK when none is left) until the action ends; returns the boxes' texts.
-    Public Function Trigger(action As Action, ParamArray answers() As DialogResult) As List(Of String)
+    ' Starts an action on the UI thread, answers each modal window it opens with the next reply
+    ' until the action ends, and returns the texts of the message boxes it showed.
+    Public Function Trigger(action As Action, ParamArray replies() As Object) As List(Of String)
         Dim texts As New List(Of String), done = False, failure As Exception = Nothing
+        Dim answered As Form = Nothing, used = 0
         App.BeginInvoke(Sub()
                             Try
                                 action()
@@ -76,8 +99,13 @@ Public Module Harness
                             done = True
                         End Sub)
         WaitFor(Function()
-                    Dim text = AnswerBox(If(texts.Count < answers.Length, answers(texts.Count), DialogResult.OK))
-                    If text IsNot Nothing Then texts.Add(text)
+                    Dim modal = TopModal()
+                    If modal IsNot Nothing AndAlso modal IsNot answered Then
+                        Dim text = Answer(modal, If(used < replies.Length, replies(used), Nothing))
+                        If text IsNot Nothing Then texts.Add(text)
+                        answered = modal
+                        used += 1
+                    End If
                     Return done
                 End Function, 300)
         If failure IsNot Nothing Then Throw New Exception("The action threw", failure)
@@ -91,4 +119,36 @@ Public Module Harness
                Next
            End Sub)
     End Sub
+End Module
+
+Public Module Views
+    ' Every node of the resource tree as its path of texts.
+    Public Function TreePaths() As String()
+        Return UI(Function()
+                      Dim paths As New List(Of String)
+                      Dim walk As Action(Of TreeNodeCollection, String) = Nothing
+                      walk = Sub(nodes, prefix)
+                                 For Each node As TreeNode In nodes
+                                     paths.Add(prefix & node.Text)
+                                     walk(node.Nodes, prefix & node.Text & "/")
+                                 Next
+                             End Sub
+                      walk(Ctl(Of TreeView)("AZTreeView").Nodes, "")
+                      Return paths.ToArray()
+                  End Function)
+    End Function
+
+    ' The jobs grid's rows as their cell texts.
+    Public Function JobRows() As List(Of String())
+        Return UI(Function() Ctl(Of DataGridView)("DGJob").Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) Convert.ToString(c.Value)).ToArray()).ToList())
+    End Function
+
+    ' Selects a tree node by its name, as a click on it does; returns the message boxes' texts.
+    Public Function SelectNode(name As String, ParamArray replies() As Object) As List(Of String)
+        Return Trigger(Sub() Ctl(Of TreeView)("AZTreeView").SelectedNode = Ctl(Of TreeView)("AZTreeView").Nodes.Find(name, True).First(), replies)
+    End Function
+
+    Public Function StateText() As String
+        Return IO.File.ReadAllText(Runner.StatePath)
+    End Function
 End Module

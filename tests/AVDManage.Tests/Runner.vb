@@ -39,13 +39,15 @@ Public Module Runner
     Private Function RunAll() As Integer
         Dim passed = 0, failed = 0
         Harness.WaitForStart()
-        For Each type In GetType(Runner).Assembly.GetTypes().Where(Function(t) t.Name.EndsWith("Tests")).OrderBy(Function(t) t.Name)
+        ' Config comes before the jobs that need a loaded configuration.
+        For Each type In {GetType(StartTests), GetType(ConfigTests)}
             For Each test In type.GetMethods(BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
                 ResetState()
+                Dim started = Date.Now
                 Try
                     test.Invoke(Activator.CreateInstance(type), Nothing)
                     passed += 1
-                    Console.WriteLine("PASS " & type.Name & "." & test.Name)
+                    Console.WriteLine("PASS " & type.Name & "." & test.Name & " (" & CInt((Date.Now - started).TotalSeconds) & " s)")
                 Catch ex As TargetInvocationException
                     failed += 1
                     Console.WriteLine("FAIL " & type.Name & "." & test.Name & ": " & ex.InnerException.ToString())

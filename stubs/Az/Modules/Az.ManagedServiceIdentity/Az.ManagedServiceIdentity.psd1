@@ -1,6 +1,5 @@
-# Stand-in module manifest for Azure (AVDManage's Azure stand-in): its cmdlets are in AzStandIn.dll.
+# Stand-in manifest for the Az.ManagedServiceIdentity module (AVDManage's Azure stand-in): its cmdlets are in AzStandIn.
 @{
     ModuleVersion   = '1.0.0'
-    RootModule      = '../../bin/AzStandIn.dll'
-    CmdletsToExport = @()
+    RequiredModules = @('AzStandIn')
 }

@@ -1,0 +1,89 @@
+' Stand-in for Azure, for AVDManage: the Az.Compute cmdlets (VMs, scale sets, snapshots, images,
+' VM sizes). Scripts meant to run on a VM are recorded on it, not run.
+
+<Cmdlet(VerbsCommon.Get, "AzVM")>
+Public Class GetAzVM
+    Inherits AzCmdlet
+
+    <Parameter> Public Property ResourceGroupName As String
+    <Parameter> Public Property Name As String
+    <Parameter> Public Property Status As SwitchParameter
+
+    Protected Overrides Sub ProcessRecord()
+        Emit(Find("virtualMachines", "ResourceGroupName", ResourceGroupName, "Name", Name))
+    End Sub
+End Class
+
+<Cmdlet(VerbsCommon.Get, "AzVmss")>
+Public Class GetAzVmss
+    Inherits AzCmdlet
+
+    <Parameter> Public Property ResourceGroupName As String
+    <Parameter> Public Property VMScaleSetName As String
+
+    Protected Overrides Sub ProcessRecord()
+        Emit(Find("scaleSets", "ResourceGroupName", ResourceGroupName, "Name", VMScaleSetName))
+    End Sub
+End Class
+
+<Cmdlet(VerbsCommon.Get, "AzSnapshot")>
+Public Class GetAzSnapshot
+    Inherits AzCmdlet
+
+    <Parameter> Public Property ResourceGroupName As String
+    <Parameter> Public Property SnapshotName As String
+
+    Protected Overrides Sub ProcessRecord()
+        Emit(Find("snapshots", "ResourceGroupName", ResourceGroupName, "Name", SnapshotName))
+    End Sub
+End Class
+
+<Cmdlet(VerbsCommon.Get, "AzImage")>
+Public Class GetAzImage
+    Inherits AzCmdlet
+
+    <Parameter> Public Property ResourceGroupName As String
+    <Parameter> <[Alias]("ImageName")> Public Property Name As String
+
+    Protected Overrides Sub ProcessRecord()
+        Emit(Find("images", "ResourceGroupName", ResourceGroupName, "Name", Name))
+    End Sub
+End Class
+
+<Cmdlet(VerbsCommon.Get, "AzComputeResourceSku")>
+Public Class GetAzComputeResourceSku
+    Inherits AzCmdlet
+
+    <Parameter> Public Property Location As String
+
+    Protected Overrides Sub ProcessRecord()
+        Emit(List("resourceSkus").Where(Function(s) Location Is Nothing OrElse s("Locations").Any(Function(l) String.Equals(CStr(l), Location, StringComparison.OrdinalIgnoreCase))))
+    End Sub
+End Class
+
+<Cmdlet(VerbsCommon.Set, "AzVMRunCommand")>
+Public Class SetAzVMRunCommand
+    Inherits AzCmdlet
+
+    <Parameter> Public Property AsyncExecution As SwitchParameter
+    <Parameter> Public Property RunCommandName As String
+    <Parameter> Public Property VMName As String
+    <Parameter> Public Property ResourceGroupName As String
+    <Parameter> Public Property Location As String
+    <Parameter> Public Property SourceScript As String
+
+    Protected Overrides Sub ProcessRecord()
+        Dim vm = Find("virtualMachines", "ResourceGroupName", ResourceGroupName, "Name", VMName).FirstOrDefault()
+        If vm Is Nothing Then Fail("The Resource 'Microsoft.Compute/virtualMachines/" & VMName & "' under resource group '" & ResourceGroupName & "' was not found.")
+        Dim command As New JObject From {{"Name", RunCommandName}, {"Source", New JObject From {{"Script", SourceScript}}}, {"ProvisioningState", "Succeeded"}}
+        State(Sub(s) RecordOn(s, "virtualMachines", vm, command))
+        WriteObject(ToPS(command))
+    End Sub
+
+    ' Adds a run command to the resource's RunCommands.
+    Friend Shared Sub RecordOn(s As JObject, kind As String, target As JObject, command As JObject)
+        Dim stored = CType(s(kind), JArray).Cast(Of JObject).First(Function(o) CStr(o("Id")) = CStr(target("Id")))
+        If stored("RunCommands") Is Nothing Then stored("RunCommands") = New JArray
+        CType(stored("RunCommands"), JArray).Add(command)
+    End Sub
+End Class

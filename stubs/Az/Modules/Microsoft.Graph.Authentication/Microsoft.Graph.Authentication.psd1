@@ -1,0 +1,5 @@
+# Stand-in manifest for the Microsoft.Graph.Authentication module (AVDManage's Azure stand-in): its cmdlets are in AzStandIn.
+@{
+    ModuleVersion   = '1.0.0'
+    RequiredModules = @('AzStandIn')
+}

@@ -1,0 +1,5 @@
+# Stand-in manifest for the Microsoft.Graph.Identity.DirectoryManagement module (AVDManage's Azure stand-in): its cmdlets are in AzStandIn.
+@{
+    ModuleVersion   = '1.0.0'
+    RequiredModules = @('AzStandIn')
+}
