@@ -113,7 +113,7 @@ Partial Public Class Form1
                 ' This second query, without -status, reads the model's security, storage and
                 ' network profiles.
                 PS.AddScript("$vm=Get-Azvm -name " & strselectedname & " | select *")
-                PS.AddScript("New-Object PSObject -Property @{SecurityType=$vm.SecurityProfile.securitytype;DiskName=$vm.StorageProfile.OsDisk.name;OSType=$vm.StorageProfile.osdisk.ostype;disksizegb=$vm.StorageProfile.OsDisk.DiskSizeGB;Caching=$vm.StorageProfile.OsDisk.Caching;StorageAccountType=$vm.StorageProfile.OsDisk.ManagedDisk.StorageAccountType;DiskID=$vm.StorageProfile.OsDisk.ManagedDisk.id;NicID=$vm.NetworkProfile.NetworkInterfaces.id}")
+                PS.AddScript("New-Object PSObject -Property @{SecurityType=$vm.SecurityProfile.securitytype;DiskName=$vm.StorageProfile.OsDisk.name;OSType=$vm.StorageProfile.osdisk.ostype;disksizegb=$vm.StorageProfile.OsDisk.DiskSizeGB;Caching=$vm.StorageProfile.OsDisk.Caching;StorageAccountType=$vm.StorageProfile.OsDisk.ManagedDisk.StorageAccountType;DiskID=$vm.StorageProfile.OsDisk.ManagedDisk.id;NicID=$vm.NetworkProfile.NetworkInterfaces.id;DiskControllerType=$vm.StorageProfile.DiskControllerType}")
 
                 results = PS.Invoke()
                 PS.Commands.Clear()

@@ -87,3 +87,38 @@ Public Class SetAzVMRunCommand
         CType(stored("RunCommands"), JArray).Add(command)
     End Sub
 End Class
+
+<Cmdlet(VerbsCommon.Get, "AzVmssVM")>
+Public Class GetAzVmssVM
+    Inherits AzCmdlet
+
+    <Parameter> Public Property ResourceGroupName As String
+    <Parameter> Public Property VMScaleSetName As String
+    <Parameter> Public Property InstanceId As String
+    <Parameter> Public Property InstanceView As SwitchParameter
+
+    ' With -InstanceView, each instance's statuses as Azure reports them, from its state.
+    Protected Overrides Sub ProcessRecord()
+        For Each vm In Find("scaleSetVMs", "ResourceGroupName", ResourceGroupName, "VMScaleSetName", VMScaleSetName, "InstanceId", InstanceId)
+            If InstanceView Then vm("InstanceView") = New JObject From {{"Statuses", New JArray(
+                New JObject From {{"Code", "ProvisioningState/" & CStr(vm("ProvisioningState")).ToLower()}, {"DisplayStatus", "Provisioning " & CStr(vm("ProvisioningState")).ToLower()}},
+                New JObject From {{"Code", "PowerState/" & CStr(vm("PowerState")).Replace("VM ", "")}, {"DisplayStatus", vm("PowerState")}})}}
+            WriteObject(ToPS(vm))
+        Next
+    End Sub
+End Class
+
+<Cmdlet(VerbsCommon.Get, "AzVMImage")>
+Public Class GetAzVMImage
+    Inherits AzCmdlet
+
+    <Parameter> Public Property PublisherName As String
+    <Parameter> Public Property Location As String
+    <Parameter> Public Property Offer As String
+    <Parameter> Public Property Skus As String
+
+    ' The marketplace versions of an image, oldest first, as Azure lists them.
+    Protected Overrides Sub ProcessRecord()
+        Emit(Find("vmImages", "PublisherName", PublisherName, "Offer", Offer, "Skus", Skus).Where(Function(i) i("Locations").Any(Function(l) String.Equals(CStr(l), Location, StringComparison.OrdinalIgnoreCase))).OrderBy(Function(i) Version.Parse(CStr(i("Version")))))
+    End Sub
+End Class

@@ -41,3 +41,42 @@ Public Class ConnectMgGraph
         WriteObject(ToPS(New JObject From {{"Account", parts(0)}, {"TenantId", parts(1)}, {"AuthType", "UserProvidedAccessToken"}}))
     End Sub
 End Class
+
+<Cmdlet(VerbsCommon.Get, "AzAutomationRunbook")>
+Public Class GetAzAutomationRunbook
+    Inherits AzCmdlet
+
+    <Parameter> Public Property ResourceGroupName As String
+    <Parameter> Public Property AutomationAccountName As String
+    <Parameter> Public Property Name As String
+
+    Protected Overrides Sub ProcessRecord()
+        Emit(Find("runbooks", "ResourceGroupName", ResourceGroupName, "AutomationAccountName", AutomationAccountName, "Name", Name))
+    End Sub
+End Class
+
+<Cmdlet(VerbsCommon.Get, "AzAutomationSchedule")>
+Public Class GetAzAutomationSchedule
+    Inherits AzCmdlet
+
+    <Parameter> Public Property ResourceGroupName As String
+    <Parameter> Public Property AutomationAccountName As String
+    <Parameter> Public Property Name As String
+
+    Protected Overrides Sub ProcessRecord()
+        Emit(Find("schedules", "ResourceGroupName", ResourceGroupName, "AutomationAccountName", AutomationAccountName, "Name", Name))
+    End Sub
+End Class
+
+<Cmdlet(VerbsCommon.Get, "AzAutomationScheduledRunbook")>
+Public Class GetAzAutomationScheduledRunbook
+    Inherits AzCmdlet
+
+    <Parameter> Public Property ResourceGroupName As String
+    <Parameter> Public Property AutomationAccountName As String
+    <Parameter> Public Property JobScheduleId As String
+
+    Protected Overrides Sub ProcessRecord()
+        Emit(Find("jobSchedules", "ResourceGroupName", ResourceGroupName, "AutomationAccountName", AutomationAccountName, "JobScheduleId", JobScheduleId))
+    End Sub
+End Class

@@ -108,7 +108,7 @@ Public Class ConfigTests
     Public Shared ReadOnly TreeOfSeed As String() = {
         "Azure", "Azure/Service Principals", "Azure/Service Principals/AVD-Join", "Azure/Service Principals/AVDManage",
         "Azure/rg-avd-scalesets", "Azure/rg-avd-scalesets/Automation", "Azure/rg-avd-scalesets/Automation/AVD-Automate",
-        "Azure/rg-avd-scalesets/Scale Sets", "Azure/rg-avd-scalesets/Scale Sets/vmss-avd-pool",
+        "Azure/rg-avd-scalesets/Scale Sets", "Azure/rg-avd-scalesets/Scale Sets/vmss-avd-flex", "Azure/rg-avd-scalesets/Scale Sets/vmss-avd-pool",
         "Azure/rg-avd-master", "Azure/rg-avd-master/Virtual Machines", "Azure/rg-avd-master/Virtual Machines/vm-master-01",
         "Azure/rg-avd-master/Virtual Machines/vm-master-02", "Azure/rg-avd-master/Snapshots",
         "Azure/rg-avd-master/Snapshots/snap-vm-master-01-2026-12-01", "Azure/rg-avd-master/Images", "Azure/rg-avd-master/Images/img-avd-2026-11"}

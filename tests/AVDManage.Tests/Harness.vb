@@ -138,14 +138,25 @@ Public Module Views
                   End Function)
     End Function
 
-    ' The jobs grid's rows as their cell texts.
-    Public Function JobRows() As List(Of String())
-        Return UI(Function() Ctl(Of DataGridView)("DGJob").Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) Convert.ToString(c.Value)).ToArray()).ToList())
+    ' A grid's rows as their cell texts; JobRows the jobs grid's.
+    Public Function Rows(grid As String) As List(Of String())
+        Return UI(Function() Ctl(Of DataGridView)(grid).Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) Convert.ToString(c.Value)).ToArray()).ToList())
     End Function
 
-    ' Selects a tree node by its name, as a click on it does; returns the message boxes' texts.
+    Public Function JobRows() As List(Of String())
+        Return Rows("DGJob")
+    End Function
+
+    ' Selects a tree node by its name, as a click on it does (a fresh selection even when it was
+    ' selected already), refreshing the tree first when the node is not in it (an earlier test
+    ' changed the state); returns the message boxes' texts.
     Public Function SelectNode(name As String, ParamArray replies() As Object) As List(Of String)
-        Return Trigger(Sub() Ctl(Of TreeView)("AZTreeView").SelectedNode = Ctl(Of TreeView)("AZTreeView").Nodes.Find(name, True).First(), replies)
+        Return Trigger(Sub()
+                           Dim tree = Ctl(Of TreeView)("AZTreeView")
+                           If tree.Nodes.Find(name, True).Length = 0 Then Ctl(Of ToolStripMenuItem)("WVDRefresh").PerformClick()
+                           tree.SelectedNode = Nothing
+                           tree.SelectedNode = tree.Nodes.Find(name, True).First()
+                       End Sub, replies)
     End Function
 
     Public Function StateText() As String

@@ -12,6 +12,11 @@ Public Module Runner
     Private exitCode As Integer
 
     Public Function Main(args As String()) As Integer
+        ' The desktop's browser, as the tests point it here: records the address it was given.
+        If args(0) = "browser" Then
+            File.AppendAllText(Environment.GetEnvironmentVariable("AVDMANAGE_BROWSER_LOG"), args(1) & vbLf)
+            Return 0
+        End If
         Repo = AppDomain.CurrentDomain.BaseDirectory
         Do Until Directory.Exists(Path.Combine(Repo, "stubs"))
             Repo = Path.GetDirectoryName(Repo.TrimEnd("/"c))
@@ -20,6 +25,10 @@ Public Module Runner
         Environment.SetEnvironmentVariable("AVDMANAGE_AZURE_STATE", StatePath)
         Environment.SetEnvironmentVariable("PSModulePath", Path.Combine(Repo, "stubs/Az/Modules") & ":" & Environment.GetEnvironmentVariable("PSModulePath"))
         Environment.SetEnvironmentVariable("PATH", Path.Combine(Repo, ".tools") & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Environment.SetEnvironmentVariable("Windir", Path.Combine(Repo, "stubs/windir"))
+        Environment.SetEnvironmentVariable("AVDMANAGE_MSTSC_LOG", StatePath & ".mstsc")
+        Environment.SetEnvironmentVariable("AVDMANAGE_BROWSER_LOG", StatePath & ".browser")
+        Environment.SetEnvironmentVariable("BROWSER", "mono " & GetType(Runner).Assembly.Location & " browser %s")
         Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Quavavex", False)
         ResetState(If(args.Length > 1, Function(seed) Children.Prepare(args(1), seed), Nothing))
 
@@ -40,7 +49,7 @@ Public Module Runner
         Dim passed = 0, failed = 0
         Harness.WaitForStart()
         ' Config comes before the jobs that need a loaded configuration.
-        For Each type In {GetType(StartTests), GetType(ConfigTests)}
+        For Each type In {GetType(StartTests), GetType(ConfigTests), GetType(PanelTests)}
             For Each test In type.GetMethods(BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
                 ResetState()
                 Dim started = Date.Now
@@ -56,7 +65,11 @@ Public Module Runner
             Next
         Next
         Console.WriteLine(passed & " passed, " & failed & " failed")
-        Harness.UI(Sub() Application.Exit())
-        Return If(failed = 0 AndAlso passed > 0, 0, 1)
+        ' Closing the window would ask about running jobs and end the process with code 0.
+        For Each file In {StatePath, StatePath & ".mstsc", StatePath & ".browser"}
+            IO.File.Delete(file)
+        Next
+        Environment.Exit(If(failed = 0 AndAlso passed > 0, 0, 1))
+        Return 0
     End Function
 End Module
