@@ -11,8 +11,42 @@ Public Module Children
         Return seed
     End Function
 
-    ' Answers every message box until the program ends, printing each box's text.
+    ' Runs a scenario in this process (the child's side).
     Public Function Run(name As String) As Integer
+        If name = "openconfig" Then Return OpenConfig()
+        Return AnswerUntilExit()
+    End Function
+
+    ' Starts a scenario in a process of its own and returns what it printed.
+    Public Function Spawn(name As String) As String
+        Dim child = Process.Start(New ProcessStartInfo("mono", """" & GetType(Runner).Assembly.Location & """ bypassauth " & name) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim output = child.StandardOutput.ReadToEnd()
+        Assert.True(child.WaitForExit(120000))
+        Return output
+    End Function
+
+    ' Opens a saved configuration, as a user does after a start, and prints the tree.
+    Private Function OpenConfig() As Integer
+        Harness.WaitForStart()
+        Dim file = Runner.StatePath & ".config"
+        IO.File.WriteAllLines(file, {"TenantID=72f988bf-0000-4000-8000-00000000c0de", "SubscriptionID=5f1c2d3e-1111-4222-8333-944455556666", "Location=westeurope",
+                                     "ScaleSetRG=rg-avd-scalesets", "MasterVMRG=rg-avd-master", "AVDRG=rg-avd-hostpool"})
+        For Each message In Harness.Trigger(Sub() Harness.Ctl(Of Button)("ButOpenConfig").PerformClick(), file)
+            Console.WriteLine("MESSAGE: " & message)
+        Next
+        For Each node In Views.TreePaths()
+            Console.WriteLine("NODE " & node)
+        Next
+        Console.WriteLine("CONFIG " & Harness.Text("LabConfigName"))
+        Console.Out.Flush()
+        IO.File.Delete(file)
+        IO.File.Delete(Runner.StatePath)
+        Environment.Exit(0)
+        Return 0
+    End Function
+
+    ' Answers every message box until the program ends, printing each box's text.
+    Private Function AnswerUntilExit() As Integer
         Harness.WaitFor(Function() Harness.App IsNot Nothing)
         Dim answered As Form = Nothing
         Try

@@ -42,6 +42,13 @@ Public Class ConfigTests
         Assert.True(UI(Function() Ctl(Of Panel)("ConfigPanel").Visible AndAlso Ctl(Of Button)("ButOpenConfig").Enabled))
     End Sub
 
+    Public Sub OpenConfigReadsASavedFileAndLoadsTheTree()
+        Dim output = Children.Spawn("openconfig").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+        Assert.DoesNotContain(output, Function(line) line.StartsWith("MESSAGE"))
+        Assert.Equal(TreeOfSeed, output.Where(Function(line) line.StartsWith("NODE ")).Select(Function(line) line.Substring(5)))
+        Assert.Contains("CONFIG avdmanage-state-", output.Single(Function(line) line.StartsWith("CONFIG")))
+    End Sub
+
     Public Sub SaveConfigWritesTheFileAndLoadsTheTree()
         File.Delete(ConfigFile)
         Pick("CBScaleSetRG", "rg-avd-scalesets")
@@ -51,6 +58,7 @@ Public Class ConfigTests
         Assert.Equal({"TenantID=72f988bf-0000-4000-8000-00000000c0de", "SubscriptionID=5f1c2d3e-1111-4222-8333-944455556666", "Location=westeurope",
                       "ScaleSetRG=rg-avd-scalesets", "MasterVMRG=rg-avd-master", "AVDRG=rg-avd-hostpool"}, File.ReadAllLines(ConfigFile))
         Assert.Equal(TreeOfSeed, TreePaths())
+        Assert.Equal(Color.Blue, UI(Function() Ctl(Of TreeView)("AZTreeView").Nodes.Find("vmss-avd-flex", True).Single().ForeColor))
         Assert.Equal("/subscriptions/5f1c2d3e-1111-4222-8333-944455556666/resourceGroups/rg-avd-master", App.strMasterRGID)
         Assert.False(UI(Function() Ctl(Of Button)("ButSaveConfig").Visible))
     End Sub

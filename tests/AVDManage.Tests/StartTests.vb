@@ -1,7 +1,5 @@
 ' The start: the main window against the stand-ins, the licence state, and a start with nobody
 ' signed in.
-Imports System.IO
-
 Public Class StartTests
     Public Sub StartShowsSignedInUserTenantAndConfig()
         Assert.Equal("admin@contoso.com", Text("UserID"))
@@ -20,9 +18,7 @@ Public Class StartTests
     End Sub
 
     Public Sub StartWithNobodySignedInSaysSoAndExits()
-        Dim child = Process.Start(New ProcessStartInfo("mono", """" & GetType(Runner).Assembly.Location & """ bypassauth nocontext") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim output = child.StandardOutput.ReadToEnd()
-        Assert.True(child.WaitForExit(120000))
+        Dim output = Children.Spawn("nocontext")
         Assert.StartsWith("MESSAGE: Unable to acquire Access Token. Exit.", output)
     End Sub
 End Class
