@@ -48,6 +48,39 @@ Public MustInherit Class AzCmdlet
         Return found.ToList()
     End Function
 
+    ' A new resource's ID in the signed-in subscription.
+    Protected Function NewId(resourceGroup As String, type As String, name As String) As String
+        Return "/subscriptions/" & CStr(State()("context")("subscriptionId")) & "/resourceGroups/" & resourceGroup & "/providers/" & type & "/" & name
+    End Function
+
+    Protected Sub Add(kind As String, item As JObject)
+        State(Sub(s)
+                  If s(kind) Is Nothing Then s(kind) = New JArray
+                  CType(s(kind), JArray).Add(item)
+              End Sub)
+    End Sub
+
+    ' Removes the resources of a kind that match; fails when none does.
+    Protected Sub Remove(kind As String, what As String, match As Func(Of JObject, Boolean))
+        Dim removed = 0
+        State(Sub(s)
+                  For Each item In CType(s(kind), JArray).Cast(Of JObject).Where(match).ToList()
+                      item.Remove()
+                      removed += 1
+                  Next
+              End Sub)
+        If removed = 0 Then Fail("The Resource '" & what & "' was not found.")
+    End Sub
+
+    ' Changes the stored resource of a kind with this ID.
+    Protected Sub Change(kind As String, id As String, action As Action(Of JObject))
+        State(Sub(s) action(CType(s(kind), JArray).Cast(Of JObject).First(Function(o) String.Equals(CStr(o("Id")), id, StringComparison.OrdinalIgnoreCase))))
+    End Sub
+
+    Protected Shared Function Named(o As JObject, resourceGroup As String, name As String) As Boolean
+        Return String.Equals(CStr(o("ResourceGroupName")), resourceGroup, StringComparison.OrdinalIgnoreCase) AndAlso String.Equals(CStr(o("Name")), name, StringComparison.OrdinalIgnoreCase)
+    End Function
+
     Protected Sub Emit(items As IEnumerable(Of JObject))
         For Each item In items
             WriteObject(ToPS(item))
@@ -61,6 +94,32 @@ Public MustInherit Class AzCmdlet
     ' JSON objects become PSObjects with one property each, lists arrays and values themselves;
     ' a Settings object becomes ExtensionSettings, and
     ' a Parameters object becomes a Hashtable.
+    ' What a cmdlet was handed back as JSON: PowerShell objects, hashtables and lists as objects
+    ' and arrays, anything else as a value.
+    Public Shared Function FromPS(value As Object) As JToken
+        If TypeOf value Is PSObject Then
+            Dim ps = CType(value, PSObject)
+            If TypeOf ps.BaseObject IsNot PSCustomObject Then Return FromPS(ps.BaseObject)
+            Dim obj As New JObject
+            For Each p In ps.Properties
+                obj(p.Name) = FromPS(p.Value)
+            Next
+            Return obj
+        End If
+        If value Is Nothing Then Return JValue.CreateNull()
+        If TypeOf value Is ExtensionSettings Then Return CType(value, ExtensionSettings).Json.DeepClone()
+        If TypeOf value Is JToken Then Return CType(value, JToken).DeepClone()
+        If TypeOf value Is IDictionary Then
+            Dim obj As New JObject
+            For Each entry As DictionaryEntry In CType(value, IDictionary)
+                obj(CStr(entry.Key)) = FromPS(entry.Value)
+            Next
+            Return obj
+        End If
+        If TypeOf value Is IEnumerable AndAlso TypeOf value IsNot String Then Return New JArray(CType(value, IEnumerable).Cast(Of Object).Select(Function(v) FromPS(v)))
+        Return JToken.FromObject(value)
+    End Function
+
     Public Shared Function ToPS(token As JToken, Optional name As String = Nothing) As Object
         Select Case token.Type
             Case JTokenType.Object
@@ -90,20 +149,20 @@ End Class
 Public Class ExtensionSettings
     Implements IEnumerable
 
-    Private ReadOnly json As JObject
+    Friend ReadOnly Json As JObject
 
     Public Sub New(settings As JObject)
-        json = settings
+        Json = settings
     End Sub
 
     Default Public ReadOnly Property Item(key As String) As JToken
         Get
-            Return json(key)
+            Return Json(key)
         End Get
     End Property
 
     Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return json.Properties().Select(Function(p) New JsonSetting(p)).GetEnumerator()
+        Return Json.Properties().Select(Function(p) New JsonSetting(p)).GetEnumerator()
     End Function
 End Class
 

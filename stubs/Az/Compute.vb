@@ -7,10 +7,11 @@ Public Class GetAzVM
 
     <Parameter> Public Property ResourceGroupName As String
     <Parameter> Public Property Name As String
+    <Parameter> Public Property Location As String
     <Parameter> Public Property Status As SwitchParameter
 
     Protected Overrides Sub ProcessRecord()
-        Emit(Find("virtualMachines", "ResourceGroupName", ResourceGroupName, "Name", Name))
+        Emit(Find("virtualMachines", "ResourceGroupName", ResourceGroupName, "Name", Name, "Location", Location))
     End Sub
 End Class
 
@@ -31,7 +32,7 @@ Public Class GetAzSnapshot
     Inherits AzCmdlet
 
     <Parameter> Public Property ResourceGroupName As String
-    <Parameter> Public Property SnapshotName As String
+    <Parameter> <[Alias]("Name")> Public Property SnapshotName As String
 
     Protected Overrides Sub ProcessRecord()
         Emit(Find("snapshots", "ResourceGroupName", ResourceGroupName, "Name", SnapshotName))

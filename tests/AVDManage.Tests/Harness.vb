@@ -80,7 +80,8 @@ Public Module Harness
                        End If
                    End Sub)
             Case Else
-                UI(Sub() CType(reply, Action(Of Form))(modal))
+                ' Not waited for: its OK button may open a message box of its own.
+                App.BeginInvoke(CType(reply, Action(Of Form)), modal)
         End Select
         Return Nothing
     End Function
@@ -157,6 +158,11 @@ Public Module Views
                            tree.SelectedNode = Nothing
                            tree.SelectedNode = tree.Nodes.Find(name, True).First()
                        End Sub, replies)
+    End Function
+
+    ' A resource of the Azure stand-in's state by its name, as its JSON text ("" when absent).
+    Public Function Resource(name As String) As String
+        Return If(System.Text.RegularExpressions.Regex.Matches(StateText(), "\n    \{[\s\S]*?\n    \}").Cast(Of System.Text.RegularExpressions.Match)().Select(Function(m) m.Value).FirstOrDefault(Function(r) r.Contains("""Name"": """ & name & """")), "")
     End Function
 
     Public Function StateText() As String

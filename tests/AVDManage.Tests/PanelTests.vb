@@ -57,7 +57,7 @@ Public Class PanelTests
         SelectNode("vmss-avd-pool")
         Assert.Equal("Uniform", Text("VSSOrchMode"))
         Assert.Equal("2", Text("VSSCapacityVal"))
-        Assert.Equal("snet-hosts", Text("VSSSubnetNameVal"))
+        Assert.Equal("hosts", Text("VSSSubnetNameVal"))
         Assert.Equal("10.10.2.0/24", Text("VSSSUbnetVal"))
         Assert.Equal("hp-avd-pooled", Text("VSSWVDHostPool"))
         Assert.Equal("Managed Image", Text("VSImageVal"))
