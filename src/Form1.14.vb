@@ -180,7 +180,7 @@ Partial Public Class Form1
         End Select
     End Sub
 
-    Private Sub ResetWVDJoin_Click(sender As Object, e As EventArgs)
+    Private Sub ResetWVDJoin_Click(sender As Object, e As EventArgs) Handles ResetWVDJoin.Click
         Select Case MsgBox("Are you sure that you want to reset the client secret for Service Principal: AVD-Join?", MsgBoxStyle.OkCancel, "Reset Client Secret")
             Case vbCancel
                 Exit Sub

@@ -239,7 +239,7 @@ Partial Public Class Form1
         '
         'ServPrinceContextMenu
         '
-        Me.ServPrinceContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.DeleteWVDJoin})
+        Me.ServPrinceContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.DeleteWVDJoin, Me.ResetWVDJoin})
         Me.ServPrinceContextMenu.Name = "ServPrinceContextMenu"
         Me.ServPrinceContextMenu.Size = New System.Drawing.Size(159, 26)
         '
@@ -249,6 +249,12 @@ Partial Public Class Form1
         Me.DeleteWVDJoin.Size = New System.Drawing.Size(158, 22)
         Me.DeleteWVDJoin.Text = "Delete AVD-Join"
         Me.DeleteWVDJoin.Visible = False
+        '
+        'ResetWVDJoin
+        '
+        Me.ResetWVDJoin.Name = "ResetWVDJoin"
+        Me.ResetWVDJoin.Size = New System.Drawing.Size(158, 22)
+        Me.ResetWVDJoin.Text = "Reset Client Secret"
         '
         'UMIAppID
         '

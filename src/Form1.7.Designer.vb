@@ -43,6 +43,7 @@ Partial Class Form1
     Friend WithEvents ServPCreate As ToolStripMenuItem
     Friend WithEvents ServPrinceContextMenu As ContextMenuStrip
     Friend WithEvents DeleteWVDJoin As ToolStripMenuItem
+    Friend WithEvents ResetWVDJoin As ToolStripMenuItem
     Friend WithEvents ServPrincePanel As Panel
     Friend WithEvents Label61 As Label
     Friend WithEvents ServPAppID As Label

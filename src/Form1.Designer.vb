@@ -371,6 +371,7 @@ Partial Class Form1
         Me.UMICreate = New System.Windows.Forms.ToolStripMenuItem()
         Me.ServPrinceContextMenu = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.DeleteWVDJoin = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ResetWVDJoin = New System.Windows.Forms.ToolStripMenuItem()
         Me.ServPToolTip = New System.Windows.Forms.ToolTip(Me.components)
         Me.UMIAppID = New System.Windows.Forms.Label()
         Me.AzureMenuStrip = New System.Windows.Forms.ContextMenuStrip(Me.components)

@@ -48,7 +48,7 @@ Partial Public Class Form1
     Public strWVDRGID As String
     Public strConfig As String
     Public strUMIsubject As String
-    Public strUMIResourceID As String
+    Public strUMIResourceID As String = ""
 
 
     ''' <summary>

@@ -33,7 +33,7 @@ Public Class FormNewRBook
             If Text = "New Runbook" AndAlso dr = DialogResult.OK Then
                 ' Strips folder and every ".ps1", e.g. "C:\s\Task-Start-SS.ps1" gives
                 ' "Task-Start-SS".
-                Dim strRBook As String = strScriptFile.ToString.Split("\").Last.Replace(".ps1", "")
+                Dim strRBook As String = strScriptFile.ToString.Split("\"c, "/"c).Last.Replace(".ps1", "")
                 NewTaskName.Text = strRBook
                 ' Unlisted script names leave the description as it was.
                 Select Case strRBook
@@ -94,6 +94,7 @@ Public Class FormNewRBook
             Try
                 Form1.PS.AddCommand("Get-AzAutomationRunbook").AddParameter("Name", NewTaskName.Text).AddParameter("ResourceGroupName", Form1.strSSRG).AddParameter("AutomationAccountName", "AVD-Automate")
                 Dim results = Form1.PS.Invoke()
+                Form1.PS.Commands.Clear()
                 ' Any returned object means the name is taken.
                 If results.Count > 0 Then
                     MsgBox("A Runbook named " & NewTaskName.Text & " exists already.", vbOKOnly, "New Runbook")

@@ -75,8 +75,71 @@ Public Class GetAzAutomationScheduledRunbook
     <Parameter> Public Property ResourceGroupName As String
     <Parameter> Public Property AutomationAccountName As String
     <Parameter> Public Property JobScheduleId As String
+    <Parameter> Public Property RunbookName As String
 
     Protected Overrides Sub ProcessRecord()
-        Emit(Find("jobSchedules", "ResourceGroupName", ResourceGroupName, "AutomationAccountName", AutomationAccountName, "JobScheduleId", JobScheduleId))
+        Emit(Find("jobSchedules", "ResourceGroupName", ResourceGroupName, "AutomationAccountName", AutomationAccountName, "JobScheduleId", JobScheduleId, "RunbookName", RunbookName))
+    End Sub
+End Class
+
+' Publishes a runbook from a script file, replacing one of the same name.
+<Cmdlet(VerbsData.Import, "AzAutomationRunbook")>
+Public Class ImportAzAutomationRunbook
+    Inherits AzCmdlet
+
+    <Parameter> Public Property Path As String
+    <Parameter> Public Property Name As String
+    <Parameter> Public Property ResourceGroupName As String
+    <Parameter> Public Property Type As String
+    <Parameter> Public Property AutomationAccountName As String
+    <Parameter> Public Property Description As String
+    <Parameter> Public Property Published As SwitchParameter
+    <Parameter> Public Property Force As SwitchParameter
+
+    Protected Overrides Sub ProcessRecord()
+        If Not Find("automationAccounts", "ResourceGroupName", ResourceGroupName, "AutomationAccountName", AutomationAccountName).Any() Then Fail("Automation account " & AutomationAccountName & " was not found.")
+        Dim runbook As New JObject From {{"Name", Name}, {"AutomationAccountName", AutomationAccountName}, {"ResourceGroupName", ResourceGroupName}, {"State", If(Published.IsPresent, "Published", "New")},
+                                         {"RunbookType", Type}, {"Description", Description}, {"Script", IO.File.ReadAllText(Path)}, {"LastModifiedTime", DateTime.UtcNow}}
+        State(Sub(s)
+                  CType(s("runbooks"), JArray).Cast(Of JObject).Where(Function(r) CStr(r("Name")) = Name AndAlso CStr(r("AutomationAccountName")) = AutomationAccountName).ToList().ForEach(Sub(r) r.Remove())
+                  CType(s("runbooks"), JArray).Add(runbook)
+              End Sub)
+        WriteObject(ToPS(runbook))
+    End Sub
+End Class
+
+<Cmdlet(VerbsCommon.Remove, "AzAutomationRunbook")>
+Public Class RemoveAzAutomationRunbook
+    Inherits AzCmdlet
+
+    <Parameter> <[Alias]("RunbookName")> Public Property Name As String
+    <Parameter> Public Property ResourceGroupName As String
+    <Parameter> Public Property AutomationAccountName As String
+    <Parameter> Public Property Force As SwitchParameter
+
+    Protected Overrides Sub ProcessRecord()
+        Remove("runbooks", "runbooks/" & Name, Function(r) Named(r, ResourceGroupName, Name) AndAlso CStr(r("AutomationAccountName")) = AutomationAccountName)
+    End Sub
+End Class
+
+' A new client secret for an application, valid until the given date; its text is shown once.
+<Cmdlet(VerbsCommon.[New], "AzADAppCredential")>
+Public Class NewAzADAppCredential
+    Inherits AzCmdlet
+
+    <Parameter> Public Property ApplicationId As String
+    <Parameter> Public Property EndDate As DateTime
+
+    Protected Overrides Sub ProcessRecord()
+        Dim app = Find("applications", "AppId", ApplicationId).FirstOrDefault()
+        If app Is Nothing Then Fail("Application with AppId " & ApplicationId & " was not found.")
+        Dim secret = Convert.ToBase64String(Security.Cryptography.RandomNumberGenerator.GetBytes(30))
+        Dim credential As New JObject From {{"KeyId", Guid.NewGuid().ToString()}, {"StartDateTime", DateTime.UtcNow}, {"EndDateTime", EndDate}, {"Hint", secret.Substring(0, 3)}}
+        Change("applications", CStr(app("Id")), Sub(a)
+                                                     If a("PasswordCredentials") Is Nothing Then a("PasswordCredentials") = New JArray
+                                                     CType(a("PasswordCredentials"), JArray).Add(credential)
+                                                 End Sub)
+        credential("SecretText") = secret
+        WriteObject(ToPS(credential))
     End Sub
 End Class

@@ -45,11 +45,15 @@ Public Module Runner
         File.WriteAllText(StatePath, If(change Is Nothing, seed, change(seed)))
     End Sub
 
+    <Runtime.InteropServices.DllImport("libc")>
+    Private Sub _exit(status As Integer)
+    End Sub
+
     Private Function RunAll() As Integer
         Dim passed = 0, failed = 0
         Harness.WaitForStart()
         ' Config comes before the jobs that need a loaded configuration.
-        For Each type In {GetType(StartTests), GetType(ConfigTests), GetType(PanelTests), GetType(VmJobTests)}
+        For Each type In {GetType(StartTests), GetType(ConfigTests), GetType(PanelTests), GetType(VmJobTests), GetType(AutomationTests)}
             For Each test In type.GetMethods(BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
                 ResetState()
                 Dim started = Date.Now
@@ -65,11 +69,13 @@ Public Module Runner
             Next
         Next
         Console.WriteLine(passed & " passed, " & failed & " failed")
-        ' Closing the window would ask about running jobs and end the process with code 0.
+        ' Closing the window would ask about running jobs and end the process with code 0, and
+        ' Mono's finalizers of the forms fail at a normal exit, so the process ends at once.
         For Each file In {StatePath, StatePath & ".mstsc", StatePath & ".browser"}
             IO.File.Delete(file)
         Next
-        Environment.Exit(If(failed = 0 AndAlso passed > 0, 0, 1))
+        Console.Out.Flush()
+        _exit(If(failed = 0 AndAlso passed > 0, 0, 1))
         Return 0
     End Function
 End Module
