@@ -112,9 +112,9 @@ End Class
 Public Class RemoveAzAutomationRunbook
     Inherits AzCmdlet
 
-    <Parameter> <[Alias]("RunbookName")> Public Property Name As String
-    <Parameter> Public Property ResourceGroupName As String
-    <Parameter> Public Property AutomationAccountName As String
+    <Parameter(ValueFromPipelineByPropertyName:=True)> <[Alias]("RunbookName")> Public Property Name As String
+    <Parameter(ValueFromPipelineByPropertyName:=True)> Public Property ResourceGroupName As String
+    <Parameter(ValueFromPipelineByPropertyName:=True)> Public Property AutomationAccountName As String
     <Parameter> Public Property Force As SwitchParameter
 
     Protected Overrides Sub ProcessRecord()
@@ -141,5 +141,71 @@ Public Class NewAzADAppCredential
                                                  End Sub)
         credential("SecretText") = secret
         WriteObject(ToPS(credential))
+    End Sub
+End Class
+
+<Cmdlet(VerbsCommon.[New], "AzAutomationAccount")>
+Public Class NewAzAutomationAccount
+    Inherits AzCmdlet
+
+    <Parameter> Public Property Name As String
+    <Parameter> Public Property Location As String
+    <Parameter> Public Property ResourceGroupName As String
+    <Parameter> Public Property AssignSystemIdentity As SwitchParameter
+
+    Protected Overrides Sub ProcessRecord()
+        If Find("automationAccounts", "ResourceGroupName", ResourceGroupName, "AutomationAccountName", Name).Any() Then Fail("Automation account " & Name & " already exists.")
+        Dim account As New JObject From {{"AutomationAccountName", Name}, {"ResourceGroupName", ResourceGroupName}, {"Location", Location}, {"State", "Ok"}, {"CreationTime", DateTime.UtcNow},
+                                         {"Identity", If(AssignSystemIdentity.IsPresent, New JObject From {{"Type", "SystemAssigned"}, {"PrincipalId", Guid.NewGuid().ToString()}, {"TenantId", State()("context")("tenantId")}}, Nothing)}}
+        Add("automationAccounts", account)
+        WriteObject(ToPS(account))
+    End Sub
+End Class
+
+<Cmdlet(VerbsCommon.Remove, "AzAutomationAccount")>
+Public Class RemoveAzAutomationAccount
+    Inherits AzCmdlet
+
+    <Parameter> Public Property Name As String
+    <Parameter> Public Property ResourceGroupName As String
+    <Parameter> Public Property Force As SwitchParameter
+
+    ' The account goes with what it holds: runbooks, schedules and their links.
+    Protected Overrides Sub ProcessRecord()
+        Remove("automationAccounts", "automationAccounts/" & Name, Function(a) CStr(a("AutomationAccountName")) = Name AndAlso CStr(a("ResourceGroupName")) = ResourceGroupName)
+        State(Sub(s)
+                  For Each kind In {"runbooks", "schedules", "jobSchedules"}
+                      CType(s(kind), JArray).Cast(Of JObject).Where(Function(c) CStr(c("AutomationAccountName")) = Name AndAlso CStr(c("ResourceGroupName")) = ResourceGroupName).ToList().ForEach(Sub(c) c.Remove())
+                  Next
+              End Sub)
+    End Sub
+End Class
+
+<Cmdlet(VerbsCommon.[New], "AzUserAssignedIdentity")>
+Public Class NewAzUserAssignedIdentity
+    Inherits AzCmdlet
+
+    <Parameter> Public Property Name As String
+    <Parameter> Public Property ResourceGroupName As String
+    <Parameter> Public Property Location As String
+
+    Protected Overrides Sub ProcessRecord()
+        If Find("identities", "Name", Name, "ResourceGroupName", ResourceGroupName).Any() Then Fail("Identity " & Name & " already exists.")
+        Dim identity As New JObject From {{"Name", Name}, {"ResourceGroupName", ResourceGroupName}, {"Location", Location}, {"Id", NewId(ResourceGroupName, "Microsoft.ManagedIdentity/userAssignedIdentities", Name)},
+                                          {"PrincipalId", Guid.NewGuid().ToString()}, {"ClientId", Guid.NewGuid().ToString()}, {"TenantId", State()("context")("tenantId")}}
+        Add("identities", identity)
+        WriteObject(ToPS(identity))
+    End Sub
+End Class
+
+<Cmdlet(VerbsCommon.Remove, "AzUserAssignedIdentity")>
+Public Class RemoveAzUserAssignedIdentity
+    Inherits AzCmdlet
+
+    <Parameter> Public Property Name As String
+    <Parameter> Public Property ResourceGroupName As String
+
+    Protected Overrides Sub ProcessRecord()
+        Remove("identities", "userAssignedIdentities/" & Name, Function(i) Named(i, ResourceGroupName, Name))
     End Sub
 End Class

@@ -1,10 +1,61 @@
 ' Runbook and application registration jobs against the Azure stand-in.
 Imports System.IO
+Imports System.Text.RegularExpressions
 
 Public Class AutomationTests
     Private Shared Function Click(item As String, ParamArray replies() As Object) As List(Of String)
         Return Trigger(Sub() Ctl(Of ToolStripMenuItem)(item).PerformClick(), replies)
     End Function
+
+    ' Waits for the newest job of that name to end, as the jobs grid shows it; returns its status.
+    Public Shared Function JobEnds(name As String) As String
+        Dim row As String() = Nothing
+        WaitFor(Function()
+                    row = JobRows().FirstOrDefault(Function(r) r(0) = name)
+                    Return row IsNot Nothing AndAlso row(2) <> ""
+                End Function, 180)
+        Return row(3)
+    End Function
+
+    Public Sub DeleteThenCreateTheAutomationAccount()
+        SelectNode("AVD-Automate")
+        Click("AutoDeleteAcc", DialogResult.OK)
+        Assert.Equal("Completed", JobEnds("DeleteAutomationAccount:AVD-Automate"))
+        Assert.Equal("", Resource("Scale-AVD"))
+        Assert.DoesNotContain("4c3b2a19-0000-4000-8000-0000000a0707", StateText())
+        Assert.DoesNotContain("""AutomationAccountName"": ""AVD-Automate""", StateText())
+        SelectNode("AutoNode")
+        Click("CreateNewAutoAcc", DialogResult.OK)
+        Assert.Equal("Completed", JobEnds("AssignContributor:AVD-Automate"))
+        Dim principal = Regex.Match(StateText(), """AutomationAccountName"": ""AVD-Automate"",[\s\S]*?""PrincipalId"": ""([^""]*)""").Groups(1).Value
+        Assert.Matches("""Scope"": ""[^""]*/rg-avd-scalesets"",[^}]*""ObjectId"": """ & principal & """,[^}]*""RoleDefinitionName"": ""Virtual Machine Contributor""", StateText())
+        Assert.Matches("""Scope"": ""[^""]*/rg-avd-hostpool"",[^}]*""ObjectId"": """ & principal & """,[^}]*""RoleDefinitionName"": ""Desktop Virtualization Contributor""", StateText())
+        ResetState(Function(seed) seed.Replace("""RoleDefinitionName"": ""Owner""", """RoleDefinitionName"": ""Reader"""))
+        Assert.Equal("Your account does not have sufficient permissions to the rg-avd-scalesets Resource Group to create AVD-Automate.", Click("CreateNewAutoAcc", DialogResult.OK)(1))
+    End Sub
+
+    Public Sub IdentityAndApplicationRegistrationAreDeletedAndCreated()
+        SelectNode("AVD-Join")
+        Assert.Equal({"There are one or more Federated Credentials assigned to AVD-Join. Please delete all Managed Identities before deleting AVD-Join."}, Click("DeleteWVDJoin"))
+        SelectNode("AVDManage")
+        Click("DeleteAVDManage", DialogResult.OK)
+        Assert.Equal("Completed", JobEnds("DeleteManagedIdentity:AVDManage"))
+        Assert.Equal("", Resource("AVDManage"))
+        Assert.DoesNotContain("AVDManage-3b8e1a44", StateText())
+        SelectNode("AVD-Join")
+        Click("DeleteWVDJoin", DialogResult.OK)
+        Assert.Equal("Completed", JobEnds("DeleteServicePrincipal:AVD-Join"))
+        Assert.DoesNotContain("""AVD-Join""", StateText())
+        SelectNode("ServicePrincipals")
+        Click("ServPCreate", DialogResult.OK)
+        Dim principal = Regex.Match(StateText(), """servicePrincipals"": \[\s*\{\s*""DisplayName"": ""AVD-Join"",\s*""Id"": ""([^""]*)""").Groups(1).Value
+        Assert.Matches("""Scope"": ""[^""]*/rg-avd-hostpool"",[^}]*""ObjectId"": """ & principal & """,[^}]*""RoleDefinitionName"": ""Desktop Virtualization Host Pool Contributor""", StateText())
+        Assert.Contains("Azure/Service Principals/AVD-Join", TreePaths())
+        SelectNode("ServicePrincipals")
+        Click("UMICreate", DialogResult.OK)
+        Dim subject = Regex.Match(Resource("AVDManage"), """PrincipalId"": ""([^""]*)""").Groups(1).Value
+        Assert.Contains("""Name"": ""AVDManage-" & subject & """", StateText())
+    End Sub
 
     Public Sub NewRunbookSuggestsNameAndDescriptionRefusesATakenNameAndPublishes()
         Dim script = Path.Combine(Path.GetTempPath(), "Task-Start-SS.ps1")
