@@ -51,7 +51,9 @@ Public Class FormNewTask
             ' above.
             Form1.PS.AddScript("Get-Azautomationschedule -name '" & Me.NewTaskName.Text & "' -ResourceGroupName " & Form1.strSSRG & " -automationaccountname AVD-Automate")
             ' Any returned schedule counts as a name clash.
-            If Form1.PS.Invoke().Count > 0 Then
+            Dim taken = Form1.PS.Invoke().Count > 0
+            Form1.PS.Commands.Clear()
+            If taken Then
                 MsgBox("A Task named " & Me.NewTaskName.Text & " exists already.", MsgBoxStyle.OkOnly, Title:="New Task")
                 Return
             End If

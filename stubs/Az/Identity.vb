@@ -209,3 +209,72 @@ Public Class RemoveAzUserAssignedIdentity
         Remove("identities", "userAssignedIdentities/" & Name, Function(i) Named(i, ResourceGroupName, Name))
     End Sub
 End Class
+
+' A schedule that runs once, every day or on the given days of every week, from its start time.
+<Cmdlet(VerbsCommon.[New], "AzAutomationSchedule")>
+Public Class NewAzAutomationSchedule
+    Inherits AzCmdlet
+
+    <Parameter> Public Property AutomationAccountName As String
+    <Parameter> Public Property ResourceGroupName As String
+    <Parameter> Public Property TimeZone As String
+    <Parameter> Public Property Name As String
+    <Parameter> Public Property StartTime As DateTimeOffset
+    <Parameter> Public Property OneTime As SwitchParameter
+    <Parameter> Public Property DayInterval As Integer
+    <Parameter> Public Property WeekInterval As Integer
+    <Parameter> Public Property DaysOfWeek As DayOfWeek()
+
+    Protected Overrides Sub ProcessRecord()
+        If Find("schedules", "ResourceGroupName", ResourceGroupName, "AutomationAccountName", AutomationAccountName, "Name", Name).Any() Then Fail("A schedule named " & Name & " already exists.")
+        Dim nextRun = StartTime
+        If WeekInterval > 0 Then
+            Do Until DaysOfWeek.Contains(nextRun.DayOfWeek)
+                nextRun = nextRun.AddDays(1)
+            Loop
+        End If
+        Dim schedule As New JObject From {{"Name", Name}, {"AutomationAccountName", AutomationAccountName}, {"ResourceGroupName", ResourceGroupName}, {"StartTime", StartTime},
+                                          {"ExpiryTime", If(OneTime.IsPresent, StartTime, DateTimeOffset.MaxValue)}, {"NextRun", nextRun},
+                                          {"Frequency", If(OneTime.IsPresent, "OneTime", If(WeekInterval > 0, "Week", "Day"))}, {"Interval", If(OneTime.IsPresent, Nothing, CType(Math.Max(DayInterval, WeekInterval), JToken))},
+                                          {"TimeZone", TimeZone}, {"IsEnabled", True},
+                                          {"WeeklyScheduleOptions", If(WeekInterval > 0, New JObject From {{"DaysOfWeek", New JArray(DaysOfWeek.Select(Function(d) d.ToString()))}}, Nothing)}}
+        Add("schedules", schedule)
+        WriteObject(ToPS(schedule))
+    End Sub
+End Class
+
+<Cmdlet(VerbsCommon.Remove, "AzAutomationSchedule")>
+Public Class RemoveAzAutomationSchedule
+    Inherits AzCmdlet
+
+    <Parameter> Public Property Name As String
+    <Parameter> Public Property ResourceGroupName As String
+    <Parameter> Public Property AutomationAccountName As String
+    <Parameter> Public Property Force As SwitchParameter
+
+    ' The runbooks linked to the schedule are unlinked with it.
+    Protected Overrides Sub ProcessRecord()
+        Remove("schedules", "schedules/" & Name, Function(s) Named(s, ResourceGroupName, Name) AndAlso CStr(s("AutomationAccountName")) = AutomationAccountName)
+        State(Sub(s) CType(s("jobSchedules"), JArray).Cast(Of JObject).Where(Function(j) CStr(j("ScheduleName")) = Name AndAlso CStr(j("AutomationAccountName")) = AutomationAccountName).ToList().ForEach(Sub(j) j.Remove()))
+    End Sub
+End Class
+
+<Cmdlet(VerbsLifecycle.Register, "AzAutomationScheduledRunbook")>
+Public Class RegisterAzAutomationScheduledRunbook
+    Inherits AzCmdlet
+
+    <Parameter> Public Property AutomationAccountName As String
+    <Parameter> Public Property ResourceGroupName As String
+    <Parameter> Public Property RunbookName As String
+    <Parameter> Public Property ScheduleName As String
+    <Parameter> Public Property Parameters As Hashtable
+
+    Protected Overrides Sub ProcessRecord()
+        If Not Find("runbooks", "ResourceGroupName", ResourceGroupName, "AutomationAccountName", AutomationAccountName, "Name", RunbookName).Any() Then Fail("Runbook " & RunbookName & " was not found.")
+        If Not Find("schedules", "ResourceGroupName", ResourceGroupName, "AutomationAccountName", AutomationAccountName, "Name", ScheduleName).Any() Then Fail("Schedule " & ScheduleName & " was not found.")
+        Dim link As New JObject From {{"JobScheduleId", Guid.NewGuid().ToString()}, {"RunbookName", RunbookName}, {"ScheduleName", ScheduleName}, {"AutomationAccountName", AutomationAccountName},
+                                      {"ResourceGroupName", ResourceGroupName}, {"Parameters", FromPS(Parameters)}}
+        Add("jobSchedules", link)
+        WriteObject(ToPS(link))
+    End Sub
+End Class

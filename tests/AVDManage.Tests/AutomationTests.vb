@@ -57,6 +57,38 @@ Public Class AutomationTests
         Assert.Contains("""Name"": ""AVDManage-" & subject & """", StateText())
     End Sub
 
+    ' Under Mono the task's start time reads empty once its dialog has closed, so the schedule
+    ' itself is not made here (see the README); the dialog's checks are.
+    Public Sub NewTaskRefusesATakenNameAndAWeekWithoutDays()
+        SelectNode("vmss-avd-pool")
+        Dim texts = Click("SSNewTask",
+                          New Action(Of Form)(Sub(f)
+                                                  Member(Of TextBox)(f, "NewTaskName").Text = "Weekday start"
+                                                  Member(Of ComboBox)(f, "NewTaskRunBook").SelectedItem = "Scale-AVD"
+                                                  Member(Of ComboBox)(f, "NewTaskFrequency").SelectedItem = "Weekly"
+                                                  Member(Of Button)(f, "NewTaskOK").PerformClick()
+                                              End Sub),
+                          DialogResult.OK,
+                          New Action(Of Form)(Sub(f)
+                                                  Member(Of TextBox)(f, "NewTaskName").Text = "Nightly stop"
+                                                  Member(Of Button)(f, "NewTaskOK").PerformClick()
+                                              End Sub),
+                          DialogResult.OK,
+                          New Action(Of Form)(Sub(f) Member(Of Button)(f, "NewTaskCancel").PerformClick()))
+        Assert.Equal({"A Task named Weekday start exists already.", "Please select the required days for your weekly schedule."}, texts)
+    End Sub
+
+    Public Sub ViewAndDeleteASchedule()
+        SelectNode("AVD-Automate")
+        UI(Sub() Ctl(Of DataGridView)("AutoAccJobs").Rows(0).Selected = True)
+        Dim shown = Click("AutoViewSched").Single()
+        Assert.StartsWith("Name: Weekday start", shown)
+        Assert.Contains("Monday, Tuesday, Wednesday, Thursday, Friday", shown)
+        Click("AutoDeleteJob")
+        Assert.DoesNotContain("Weekday start", StateText())
+        Assert.Empty(Rows("AutoAccJobs"))
+    End Sub
+
     Public Sub NewRunbookSuggestsNameAndDescriptionRefusesATakenNameAndPublishes()
         Dim script = Path.Combine(Path.GetTempPath(), "Task-Start-SS.ps1")
         File.WriteAllText(script, "param($SSRG, $SS)" & vbLf & "Start-AzVmss -ResourceGroupName $SSRG -VMScaleSetName $SS")
