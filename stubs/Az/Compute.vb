@@ -123,3 +123,57 @@ Public Class GetAzVMImage
         Emit(Find("vmImages", "PublisherName", PublisherName, "Offer", Offer, "Skus", Skus).Where(Function(i) i("Locations").Any(Function(l) String.Equals(CStr(l), Location, StringComparison.OrdinalIgnoreCase))).OrderBy(Function(i) Version.Parse(CStr(i("Version")))))
     End Sub
 End Class
+
+' Start, stop and restart a scale set's instances ("*" for all): a Uniform set's own instances,
+' or the VMs of a Flexible one.
+Public MustInherit Class VmssPowerCmdlet
+    Inherits AzCmdlet
+
+    <Parameter> Public Property ResourceGroupName As String
+    <Parameter> Public Property VMScaleSetName As String
+    <Parameter> Public Property InstanceId As String()
+
+    Protected Sub Power(powerState As String)
+        Dim vmss = Find("scaleSets", "ResourceGroupName", ResourceGroupName, "Name", VMScaleSetName).FirstOrDefault()
+        If vmss Is Nothing Then Fail("The Resource 'Microsoft.Compute/virtualMachineScaleSets/" & VMScaleSetName & "' under resource group '" & ResourceGroupName & "' was not found.")
+        Dim all = InstanceId Is Nothing OrElse InstanceId.Contains("*")
+        State(Sub(s)
+                  Dim instances = If(CStr(vmss("OrchestrationMode")) = "Flexible",
+                      CType(s("virtualMachines"), JArray).Cast(Of JObject).Where(Function(v) CStr(v.SelectToken("VirtualMachineScaleSet.Id")) = CStr(vmss("Id"))).Select(Function(v) New With {.Vm = v, .Key = CStr(v("Name"))}),
+                      CType(s("scaleSetVMs"), JArray).Cast(Of JObject).Where(Function(v) CStr(v("VMScaleSetName")) = VMScaleSetName AndAlso CStr(v("ResourceGroupName")) = ResourceGroupName).Select(Function(v) New With {.Vm = v, .Key = CStr(v("InstanceId"))}))
+                  For Each instance In instances.Where(Function(i) all OrElse InstanceId.Contains(i.Key)).ToList()
+                      instance.Vm("PowerState") = powerState
+                  Next
+              End Sub)
+        WriteObject(ToPS(New JObject From {{"Status", "Succeeded"}, {"StartTime", DateTime.UtcNow}}))
+    End Sub
+End Class
+
+<Cmdlet(VerbsLifecycle.Start, "AzVmss")>
+Public Class StartAzVmss
+    Inherits VmssPowerCmdlet
+
+    Protected Overrides Sub ProcessRecord()
+        Power("VM running")
+    End Sub
+End Class
+
+<Cmdlet(VerbsLifecycle.Stop, "AzVmss")>
+Public Class StopAzVmss
+    Inherits VmssPowerCmdlet
+
+    <Parameter> Public Property Force As SwitchParameter
+
+    Protected Overrides Sub ProcessRecord()
+        Power("VM deallocated")
+    End Sub
+End Class
+
+<Cmdlet(VerbsLifecycle.Restart, "AzVmss")>
+Public Class RestartAzVmss
+    Inherits VmssPowerCmdlet
+
+    Protected Overrides Sub ProcessRecord()
+        Power("VM running")
+    End Sub
+End Class

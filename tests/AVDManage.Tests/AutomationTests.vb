@@ -114,6 +114,18 @@ Public Class AutomationTests
         Assert.Contains("Start-AzVmss -ResourceGroupName $SSRG", Resource("Task-Start-SS"))
     End Sub
 
+    Public Sub ModifyRunbookReimportsItFromANewScript()
+        Dim script = Path.Combine(Path.GetTempPath(), "Scale-AVD-v2.ps1")
+        File.WriteAllText(script, "param($SSRG, $SS)" & vbLf & "Restart-AzVmss -ResourceGroupName $SSRG -VMScaleSetName $SS")
+        SelectNode("AVD-Automate")
+        UI(Sub() Ctl(Of DataGridView)("AutoAccRunBooks").Rows(0).Selected = True)
+        Click("AutoRBModify", New Action(Of Form)(Sub(f) Member(Of Button)(f, "NewTaskBrowse").PerformClick()), script,
+              New Action(Of Form)(Sub(f) Member(Of Button)(f, "NewTaskOK").PerformClick()))
+        File.Delete(script)
+        Assert.Contains("Restart-AzVmss -ResourceGroupName $SSRG", Resource("Scale-AVD"))
+        Assert.Contains("""Description"": ""Starts and stops scale set instances on a schedule""", Resource("Scale-AVD"))
+    End Sub
+
     Public Sub DeleteRunbookRefusedWhileAScheduleUsesIt()
         SelectNode("AVD-Automate")
         UI(Sub() Ctl(Of DataGridView)("AutoAccRunBooks").Rows(0).Selected = True)

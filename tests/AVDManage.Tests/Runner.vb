@@ -53,7 +53,7 @@ Public Module Runner
         Dim passed = 0, failed = 0
         Harness.WaitForStart()
         ' Config comes before the jobs that need a loaded configuration.
-        For Each type In {GetType(StartTests), GetType(ConfigTests), GetType(PanelTests), GetType(VmJobTests), GetType(AutomationTests)}
+        For Each type In {GetType(StartTests), GetType(ConfigTests), GetType(PanelTests), GetType(VmJobTests), GetType(AutomationTests), GetType(ScaleSetTests)}
             For Each test In type.GetMethods(BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
                 ResetState()
                 Dim started = Date.Now

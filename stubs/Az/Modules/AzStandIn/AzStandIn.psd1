@@ -67,6 +67,7 @@
         'Remove-AzUserAssignedIdentity',
         'Remove-AzVM',
         'Restart-AzVM',
+        'Restart-AzVmss',
         'Select-AzSubscription',
         'Set-AzContext',
         'Set-AzImageOsDisk',
@@ -79,7 +80,9 @@
         'Set-AzVMSecurityProfile',
         'Set-AzVMSourceImage',
         'Start-AzVM',
+        'Start-AzVmss',
         'Stop-AzVM',
+        'Stop-AzVmss',
         'Update-AzVM'
     )
 }
