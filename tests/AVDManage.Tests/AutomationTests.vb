@@ -3,20 +3,6 @@ Imports System.IO
 Imports System.Text.RegularExpressions
 
 Public Class AutomationTests
-    Private Shared Function Click(item As String, ParamArray replies() As Object) As List(Of String)
-        Return Trigger(Sub() Ctl(Of ToolStripMenuItem)(item).PerformClick(), replies)
-    End Function
-
-    ' Waits for the newest job of that name to end, as the jobs grid shows it; returns its status.
-    Public Shared Function JobEnds(name As String) As String
-        Dim row As String() = Nothing
-        WaitFor(Function()
-                    row = JobRows().FirstOrDefault(Function(r) r(0) = name)
-                    Return row IsNot Nothing AndAlso row(2) <> ""
-                End Function, 180)
-        Return row(3)
-    End Function
-
     Public Sub DeleteThenCreateTheAutomationAccount()
         SelectNode("AVD-Automate")
         Click("AutoDeleteAcc", DialogResult.OK)

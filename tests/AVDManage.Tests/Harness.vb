@@ -160,6 +160,21 @@ Public Module Views
                        End Sub, replies)
     End Function
 
+    ' Clicks a menu item of the main window; returns the message boxes' texts.
+    Public Function Click(item As String, ParamArray replies() As Object) As List(Of String)
+        Return Trigger(Sub() Ctl(Of ToolStripMenuItem)(item).PerformClick(), replies)
+    End Function
+
+    ' Waits for the newest job of that name to end, as the jobs grid shows it; returns its status.
+    Public Function JobEnds(name As String) As String
+        Dim row As String() = Nothing
+        WaitFor(Function()
+                    row = JobRows().FirstOrDefault(Function(r) r(0) = name)
+                    Return row IsNot Nothing AndAlso row(2) <> ""
+                End Function, 180)
+        Return row(3)
+    End Function
+
     ' A resource of the Azure stand-in's state by its name, as its JSON text ("" when absent).
     Public Function Resource(name As String) As String
         Return If(System.Text.RegularExpressions.Regex.Matches(StateText(), "\n    \{[\s\S]*?\n    \}").Cast(Of System.Text.RegularExpressions.Match)().Select(Function(m) m.Value).FirstOrDefault(Function(r) r.Contains("""Name"": """ & name & """")), "")

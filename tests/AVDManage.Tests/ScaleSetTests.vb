@@ -1,18 +1,14 @@
 ' Scale set jobs against the Azure stand-in.
 
 Public Class ScaleSetTests
-    Private Shared Function Click(item As String, ParamArray replies() As Object) As List(Of String)
-        Return Trigger(Sub() Ctl(Of ToolStripMenuItem)(item).PerformClick(), replies)
-    End Function
-
     Public Sub PowerStopsStartsAndRestartsAllInstances()
         SelectNode("vmss-avd-flex")
         Click("SSStopAll", DialogResult.OK)
-        Assert.Equal("Completed", AutomationTests.JobEnds("StopVMs:vmss-avd-flex"))
+        Assert.Equal("Completed", JobEnds("StopVMs:vmss-avd-flex"))
         Assert.Contains("""PowerState"": ""VM deallocated""", Resource("vmss-avd-flex_5e7a1c2d"))
         SelectNode("vmss-avd-flex")
         Click("SSStartAll", DialogResult.OK)
-        Assert.Equal("Completed", AutomationTests.JobEnds("StartVMs:vmss-avd-flex"))
+        Assert.Equal("Completed", JobEnds("StartVMs:vmss-avd-flex"))
         Assert.Contains("""PowerState"": ""VM running""", Resource("vmss-avd-flex_5e7a1c2d"))
         SelectNode("vmss-avd-flex")
         Click("SSRestartAll", DialogResult.Cancel)

@@ -1,20 +1,6 @@
 ' The virtual machine jobs: each starts from its menu item, runs its background job and changes
 ' the Azure stand-in's state.
 Public Class VmJobTests
-    Private Shared Function Click(item As String, ParamArray replies() As Object) As List(Of String)
-        Return Trigger(Sub() Ctl(Of ToolStripMenuItem)(item).PerformClick(), replies)
-    End Function
-
-    ' Waits for the newest job of that name to end, as the jobs grid shows it; returns its status.
-    Private Shared Function JobEnds(name As String) As String
-        Dim row As String() = Nothing
-        WaitFor(Function()
-                    row = JobRows().FirstOrDefault(Function(r) r(0) = name)
-                    Return row IsNot Nothing AndAlso row(2) <> ""
-                End Function, 180)
-        Return row(3)
-    End Function
-
     Private Shared Sub Choose(dialog As Form, combo As String, item As String)
         Member(Of ComboBox)(dialog, combo).SelectedItem = item
     End Sub
