@@ -16,4 +16,22 @@ Public Class ScaleSetTests
         SelectNode("vmss-avd-flex")
         Assert.Equal({"There are no VM instances in the scaleset."}, Click("SSRestartAll"))
     End Sub
+
+    Public Sub InstanceStopStartAndRestartCheckItsState()
+        Dim instance = "vmss-avd-flex_5e7a1c2d"
+        Dim pick = Sub()
+                       SelectNode("vmss-avd-flex")
+                       UI(Sub() Ctl(Of DataGridView)("VSSInstanceGridView").Rows(0).Selected = True)
+                   End Sub
+        pick()
+        Assert.Equal({"Cannot start " & instance & ". It is either running or updating."}, Click("StartVMToolStripMenuItem"))
+        Click("StopVMToolStripMenuItem", DialogResult.OK)
+        Assert.Equal("Completed", JobEnds("StopVM:" & instance))
+        Assert.Contains("""PowerState"": ""VM deallocated""", Resource(instance))
+        pick()
+        Assert.Equal("Cannot restart avdflex5e7a1c. It is either not running or updating.", Click("RestartVMToolStripMenuItem", DialogResult.OK)(1))
+        Click("StartVMToolStripMenuItem")
+        Assert.Equal("Completed", JobEnds("StartVM:" & instance))
+        Assert.Contains("""PowerState"": ""VM running""", Resource(instance))
+    End Sub
 End Class
