@@ -124,7 +124,7 @@ Public Class GetAzVMImage
     End Sub
 End Class
 
-' Start, stop and restart a scale set's instances ("*" for all): a Uniform set's own instances,
+' Start, stop, restart, update, re-deploy and re-image a scale set's instances ("*" for all): a Uniform set's own instances,
 ' or the VMs of a Flexible one.
 Public MustInherit Class VmssPowerCmdlet
     Inherits AzCmdlet
@@ -134,6 +134,11 @@ Public MustInherit Class VmssPowerCmdlet
     <Parameter> Public Property InstanceId As String()
 
     Protected Sub Power(powerState As String)
+        ForInstances(Sub(vm, vmss) vm("PowerState") = powerState)
+    End Sub
+
+    ' Changes each chosen instance, given with its scale set.
+    Protected Sub ForInstances(change As Action(Of JObject, JObject))
         Dim vmss = Find("scaleSets", "ResourceGroupName", ResourceGroupName, "Name", VMScaleSetName).FirstOrDefault()
         If vmss Is Nothing Then Fail("The Resource 'Microsoft.Compute/virtualMachineScaleSets/" & VMScaleSetName & "' under resource group '" & ResourceGroupName & "' was not found.")
         Dim all = InstanceId Is Nothing OrElse InstanceId.Contains("*")
@@ -142,7 +147,7 @@ Public MustInherit Class VmssPowerCmdlet
                       CType(s("virtualMachines"), JArray).Cast(Of JObject).Where(Function(v) CStr(v.SelectToken("VirtualMachineScaleSet.Id")) = CStr(vmss("Id"))).Select(Function(v) New With {.Vm = v, .Key = CStr(v("Name"))}),
                       CType(s("scaleSetVMs"), JArray).Cast(Of JObject).Where(Function(v) CStr(v("VMScaleSetName")) = VMScaleSetName AndAlso CStr(v("ResourceGroupName")) = ResourceGroupName).Select(Function(v) New With {.Vm = v, .Key = CStr(v("InstanceId"))}))
                   For Each instance In instances.Where(Function(i) all OrElse InstanceId.Contains(i.Key)).ToList()
-                      instance.Vm("PowerState") = powerState
+                      change(instance.Vm, vmss)
                   Next
               End Sub)
         WriteObject(ToPS(New JObject From {{"Status", "Succeeded"}, {"StartTime", DateTime.UtcNow}}))
@@ -175,5 +180,37 @@ Public Class RestartAzVmss
 
     Protected Overrides Sub ProcessRecord()
         Power("VM running")
+    End Sub
+End Class
+
+' Brings instances to the scale set's current model (image included).
+<Cmdlet(VerbsData.Update, "AzVmssInstance")>
+Public Class UpdateAzVmssInstance
+    Inherits VmssPowerCmdlet
+
+    Protected Overrides Sub ProcessRecord()
+        ForInstances(Sub(vm, vmss)
+                         vm("LatestModelApplied") = True
+                         vm("StorageProfile")("ImageReference") = vmss.SelectToken("VirtualMachineProfile.StorageProfile.ImageReference").DeepClone()
+                     End Sub)
+        WriteObject(ToPS(New JObject From {{"Status", "Succeeded"}}))
+    End Sub
+End Class
+
+' -ReDeploy moves instances to new hosts and -ReImage rebuilds their OS disks; both leave them
+' running.
+<Cmdlet(VerbsCommon.Set, "AzVmss")>
+Public Class SetAzVmss
+    Inherits VmssPowerCmdlet
+
+    <Parameter> Public Property ReDeploy As SwitchParameter
+    <Parameter> Public Property ReImage As SwitchParameter
+
+    Protected Overrides Sub ProcessRecord()
+        ForInstances(Sub(vm, vmss)
+                         vm("PowerState") = "VM running"
+                         If ReImage Then vm("ReimagedTime") = DateTime.UtcNow
+                     End Sub)
+        WriteObject(ToPS(New JObject From {{"Status", "Succeeded"}}))
     End Sub
 End Class

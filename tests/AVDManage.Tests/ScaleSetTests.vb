@@ -17,6 +17,21 @@ Public Class ScaleSetTests
         Assert.Equal({"There are no VM instances in the scaleset."}, Click("SSRestartAll"))
     End Sub
 
+    Public Sub OperationsUpdateAndReimageAllInstances()
+        ResetState(Function(seed) seed.Replace("""LatestModelApplied"": true", """LatestModelApplied"": false"))
+        SelectNode("vmss-avd-pool")
+        Assert.Equal({"False", "False"}, Rows("VSSInstanceGridView").Select(Function(r) r(6)))
+        Click("SSUpdateAll", DialogResult.OK)
+        Assert.Equal("Completed", JobEnds("UpdateScaleSet:vmss-avd-pool"))
+        Assert.Contains("""LatestModelApplied"": true", Resource("vmss-avd-pool_1"))
+        Assert.Contains(":vmss-avd-pool;", Resource("vm-master-01"))
+        SelectNode("vmss-avd-pool")
+        Assert.Equal({"True", "True"}, Rows("VSSInstanceGridView").Select(Function(r) r(6)))
+        Click("SSReImageAll", DialogResult.OK)
+        Assert.Equal("Completed", JobEnds("ReImageScaleSet:vmss-avd-pool"))
+        Assert.Contains("ReimagedTime", Resource("vmss-avd-pool_0"))
+    End Sub
+
     Public Sub InstanceStopStartAndRestartCheckItsState()
         Dim instance = "vmss-avd-flex_5e7a1c2d"
         Dim pick = Sub()

@@ -79,10 +79,12 @@
         'Set-AzVMRunCommand',
         'Set-AzVMSecurityProfile',
         'Set-AzVMSourceImage',
+        'Set-AzVmss',
         'Start-AzVM',
         'Start-AzVmss',
         'Stop-AzVM',
         'Stop-AzVmss',
-        'Update-AzVM'
+        'Update-AzVM',
+        'Update-AzVmssInstance'
     )
 }
