@@ -32,6 +32,21 @@ Public Class ScaleSetTests
         Assert.Contains("ReimagedTime", Resource("vmss-avd-pool_0"))
     End Sub
 
+    Public Sub NewTokenAndInstanceLogonsChangeTheHostPool()
+        SelectNode("vmss-avd-pool")
+        Trigger(Sub() Ctl(Of Button)("VSSGenWVDToken").PerformClick())
+        Dim expiry = Date.Parse(Text("VSSAVDTokenExpiry"))
+        Assert.InRange(expiry, Date.Now.AddHours(7), Date.Now.AddHours(9))
+        UI(Sub() Ctl(Of DataGridView)("VSSInstanceGridView").Rows(1).Selected = True)
+        Click("WVDDisableLogons")
+        Assert.Contains("""AllowNewSession"": false", Resource("hp-avd-pooled/avdpool000001.contoso.com"))
+        SelectNode("vmss-avd-pool")
+        Assert.Equal("False", Rows("VSSInstanceGridView")(1)(8))
+        UI(Sub() Ctl(Of DataGridView)("VSSInstanceGridView").Rows(1).Selected = True)
+        Click("WVDEnableLogons")
+        Assert.Contains("""AllowNewSession"": true", Resource("hp-avd-pooled/avdpool000001.contoso.com"))
+    End Sub
+
     Public Sub InstanceStopStartAndRestartCheckItsState()
         Dim instance = "vmss-avd-flex_5e7a1c2d"
         Dim pick = Sub()

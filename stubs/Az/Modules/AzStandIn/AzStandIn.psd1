@@ -52,6 +52,7 @@
         'New-AzUserAssignedIdentity',
         'New-AzVM',
         'New-AzVMConfig',
+        'New-AzWvdRegistrationInfo',
         'Register-AzAutomationScheduledRunbook',
         'Remove-AzADAppCredential',
         'Remove-AzADAppFederatedCredential',
@@ -85,6 +86,7 @@
         'Stop-AzVM',
         'Stop-AzVmss',
         'Update-AzVM',
-        'Update-AzVmssInstance'
+        'Update-AzVmssInstance',
+        'Update-AzWvdSessionHost'
     )
 }
