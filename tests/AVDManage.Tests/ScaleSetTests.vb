@@ -47,6 +47,13 @@ Public Class ScaleSetTests
         Assert.Contains("""AllowNewSession"": true", Resource("hp-avd-pooled/avdpool000001.contoso.com"))
     End Sub
 
+    Public Sub GetVmsListsEveryInstanceWithItsSessionHost()
+        SelectNode("vmss-avd-pool")
+        UI(Sub() Ctl(Of DataGridView)("VSSInstanceGridView").Rows.Clear())
+        Trigger(Sub() Ctl(Of Button)("Button2").PerformClick())
+        Assert.Equal({"avdpool000000.contoso.com", "avdpool000001.contoso.com"}, Rows("VSSInstanceGridView").Select(Function(r) r(10)))
+    End Sub
+
     Public Sub InstanceStopStartAndRestartCheckItsState()
         Dim instance = "vmss-avd-flex_5e7a1c2d"
         Dim pick = Sub()
