@@ -17,7 +17,7 @@ Public Class ScaleSetTests
         Assert.Equal({"There are no VM instances in the scaleset."}, Click("SSRestartAll"))
     End Sub
 
-    Public Sub OperationsUpdateAndReimageAllInstances()
+    Public Sub OperationsUpdateReimageAndRedeployAllInstances()
         ResetState(Function(seed) seed.Replace("""LatestModelApplied"": true", """LatestModelApplied"": false"))
         SelectNode("vmss-avd-pool")
         Assert.Equal({"False", "False"}, Rows("VSSInstanceGridView").Select(Function(r) r(6)))
@@ -30,6 +30,13 @@ Public Class ScaleSetTests
         Click("SSReImageAll", DialogResult.OK)
         Assert.Equal("Completed", JobEnds("ReImageScaleSet:vmss-avd-pool"))
         Assert.Contains("ReimagedTime", Resource("vmss-avd-pool_0"))
+        ResetState(Function(seed) seed.Replace("""VM running"",
+      ""TimeCreated"": ""2026-12-05T10:02:00+00:00""", """VM deallocated"",
+      ""TimeCreated"": ""2026-12-05T10:02:00+00:00"""))
+        SelectNode("vmss-avd-flex")
+        Click("SSRedployAll", DialogResult.OK)
+        Assert.Equal("Completed", JobEnds("ReDeployScaleSet:vmss-avd-flex"))
+        Assert.Contains("""PowerState"": ""VM running""", Resource("vmss-avd-flex_5e7a1c2d"))
     End Sub
 
     Public Sub NewTokenAndInstanceLogonsChangeTheHostPool()
