@@ -61,6 +61,29 @@ Public Class ScaleSetTests
         Assert.Equal({"avdpool000000.contoso.com", "avdpool000001.contoso.com"}, Rows("VSSInstanceGridView").Select(Function(r) r(10)))
     End Sub
 
+    Public Sub InstanceUpdateReimageAndRedeploy()
+        ResetState(Function(seed) seed.Replace("""LatestModelApplied"": true", """LatestModelApplied"": false").Replace("""VM running"",
+      ""TimeCreated"": ""2026-12-05T10:02:00+00:00""", """VM deallocated"",
+      ""TimeCreated"": ""2026-12-05T10:02:00+00:00"""))
+        Dim pick = Sub(scaleSet As String)
+                       SelectNode(scaleSet)
+                       UI(Sub() Ctl(Of DataGridView)("VSSInstanceGridView").Rows(0).Selected = True)
+                   End Sub
+        pick("vmss-avd-pool")
+        Click("SSVMUpdate", DialogResult.OK)
+        Assert.Equal("Completed", JobEnds("UpdateVM:vmss-avd-pool_0"))
+        Assert.Contains("""LatestModelApplied"": true", Resource("vmss-avd-pool_0"))
+        Assert.Contains("""LatestModelApplied"": false", Resource("vmss-avd-pool_1"))
+        pick("vmss-avd-pool")
+        Click("SSVMReimage", DialogResult.OK)
+        Assert.Equal("Completed", JobEnds("ReImageVM:vmss-avd-pool_0"))
+        Assert.Contains("ReimagedTime", Resource("vmss-avd-pool_0"))
+        pick("vmss-avd-flex")
+        Click("SSVMRedeploy", DialogResult.OK)
+        Assert.Equal("Completed", JobEnds("ReDeployVM:vmss-avd-flex_5e7a1c2d"))
+        Assert.Contains("""PowerState"": ""VM running""", Resource("vmss-avd-flex_5e7a1c2d"))
+    End Sub
+
     Public Sub InstanceStopStartAndRestartCheckItsState()
         Dim instance = "vmss-avd-flex_5e7a1c2d"
         Dim pick = Sub()
