@@ -54,6 +54,15 @@ Public Class ScaleSetTests
         Assert.Contains("""AllowNewSession"": true", Resource("hp-avd-pooled/avdpool000001.contoso.com"))
     End Sub
 
+    Public Sub ScaleSetLogonsDisableAndEnableEverySessionHost()
+        SelectNode("vmss-avd-pool")
+        Click("SSWVDDisableLogons", DialogResult.OK)
+        Assert.Equal(2, System.Text.RegularExpressions.Regex.Matches(StateText(), """AllowNewSession"": false").Count)
+        SelectNode("vmss-avd-pool")
+        Click("SSWVDEnableLogons", DialogResult.OK)
+        Assert.DoesNotContain("""AllowNewSession"": false", StateText())
+    End Sub
+
     Public Sub GetVmsListsEveryInstanceWithItsSessionHost()
         SelectNode("vmss-avd-pool")
         UI(Sub() Ctl(Of DataGridView)("VSSInstanceGridView").Rows.Clear())
