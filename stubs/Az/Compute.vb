@@ -214,3 +214,23 @@ Public Class SetAzVmss
         WriteObject(ToPS(New JObject From {{"Status", "Succeeded"}}))
     End Sub
 End Class
+
+' A script for a Uniform scale set's instance: recorded on the instance, not run.
+<Cmdlet(VerbsLifecycle.Invoke, "AzVmssVMRunCommand")>
+Public Class InvokeAzVmssVMRunCommand
+    Inherits AzCmdlet
+
+    <Parameter> Public Property ResourceGroupName As String
+    <Parameter> Public Property VMScaleSetName As String
+    <Parameter> Public Property InstanceId As String
+    <Parameter> Public Property CommandId As String
+    <Parameter> Public Property ScriptString As String
+
+    Protected Overrides Sub ProcessRecord()
+        Dim instance = Find("scaleSetVMs", "ResourceGroupName", ResourceGroupName, "VMScaleSetName", VMScaleSetName, "InstanceId", InstanceId).FirstOrDefault()
+        If instance Is Nothing Then Fail("Instance " & InstanceId & " of scale set " & VMScaleSetName & " was not found.")
+        Dim command As New JObject From {{"Name", CommandId}, {"Source", New JObject From {{"Script", ScriptString}}}, {"ProvisioningState", "Succeeded"}}
+        State(Sub(s) SetAzVMRunCommand.RecordOn(s, "scaleSetVMs", instance, command))
+        WriteObject(ToPS(New JObject From {{"Status", "Succeeded"}, {"Value", New JArray}}))
+    End Sub
+End Class

@@ -63,6 +63,24 @@ Public Class ScaleSetTests
         Assert.DoesNotContain("""AllowNewSession"": false", StateText())
     End Sub
 
+    Public Sub ResetAgentOfASessionHostThatNeedsAssistance()
+        ResetState(Function(seed) seed.Replace("""Status"": ""Available"",
+      ""AllowNewSession"": true,
+      ""Session"": 0,", """Status"": ""NeedsAssistance"",
+      ""AllowNewSession"": true,
+      ""Session"": 0,"))
+        SelectNode("vmss-avd-pool")
+        UI(Sub()
+               Ctl(Of DataGridView)("VSSInstanceGridView").Rows(0).Selected = True
+               Ctl(Of ContextMenuStrip)("SSVMContextMenu").Show(App, 0, 0)
+           End Sub)
+        Assert.True(UI(Function() Ctl(Of ToolStripMenuItem)("WVDResetAgent").Available))
+        UI(Sub() Ctl(Of ContextMenuStrip)("SSVMContextMenu").Close())
+        Click("WVDResetAgent")
+        Assert.Equal("Completed", JobEnds("ResetAVDAgent:avdpool000000.contoso.com"))
+        Assert.Contains("RDAgentBootLoader", Resource("vmss-avd-pool_0"))
+    End Sub
+
     Public Sub GetVmsListsEveryInstanceWithItsSessionHost()
         SelectNode("vmss-avd-pool")
         UI(Sub() Ctl(Of DataGridView)("VSSInstanceGridView").Rows.Clear())

@@ -36,6 +36,7 @@
         'Get-AzWvdRegistrationInfo',
         'Get-AzWvdSessionHost',
         'Import-AzAutomationRunbook',
+        'Invoke-AzVmssVMRunCommand',
         'New-AzADAppCredential',
         'New-AzADAppFederatedCredential',
         'New-AzADServicePrincipal',
