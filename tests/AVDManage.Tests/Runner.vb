@@ -12,11 +12,6 @@ Public Module Runner
     Private exitCode As Integer
 
     Public Function Main(args As String()) As Integer
-        ' The desktop's browser, as the tests point it here: records the address it was given.
-        If args(0) = "browser" Then
-            File.AppendAllText(Environment.GetEnvironmentVariable("AVDMANAGE_BROWSER_LOG"), args(1) & vbLf)
-            Return 0
-        End If
         Repo = AppDomain.CurrentDomain.BaseDirectory
         Do Until Directory.Exists(Path.Combine(Repo, "stubs"))
             Repo = Path.GetDirectoryName(Repo.TrimEnd("/"c))
@@ -27,8 +22,6 @@ Public Module Runner
         Environment.SetEnvironmentVariable("PATH", Path.Combine(Repo, ".tools") & ":" & Environment.GetEnvironmentVariable("PATH"))
         Environment.SetEnvironmentVariable("Windir", Path.Combine(Repo, "stubs/windir"))
         Environment.SetEnvironmentVariable("AVDMANAGE_MSTSC_LOG", StatePath & ".mstsc")
-        Environment.SetEnvironmentVariable("AVDMANAGE_BROWSER_LOG", StatePath & ".browser")
-        Environment.SetEnvironmentVariable("BROWSER", "mono " & GetType(Runner).Assembly.Location & " browser %s")
         Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Quavavex", False)
         ResetState(If(args.Length > 1, Function(seed) Children.Prepare(args(1), seed), Nothing))
 
@@ -71,7 +64,7 @@ Public Module Runner
         Console.WriteLine(passed & " passed, " & failed & " failed")
         ' Closing the window would ask about running jobs and end the process with code 0, and
         ' Mono's finalizers of the forms fail at a normal exit, so the process ends at once.
-        For Each file In {StatePath, StatePath & ".mstsc", StatePath & ".browser"}
+        For Each file In {StatePath, StatePath & ".mstsc"}
             IO.File.Delete(file)
         Next
         Console.Out.Flush()
