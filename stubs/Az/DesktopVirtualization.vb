@@ -62,3 +62,29 @@ Public Class UpdateAzWvdSessionHost
         WriteObject(ToPS(Find("sessionHosts", "Name", fullName).First()))
     End Sub
 End Class
+
+<Cmdlet(VerbsCommon.Get, "AzWvdHostPool")>
+Public Class GetAzWvdHostPool
+    Inherits AzCmdlet
+
+    <Parameter> Public Property ResourceGroupName As String
+    <Parameter> Public Property Name As String
+
+    Protected Overrides Sub ProcessRecord()
+        Emit(Find("hostPools", "ResourceGroupName", ResourceGroupName, "Name", Name))
+    End Sub
+End Class
+
+<Cmdlet(VerbsCommon.Remove, "AzWvdSessionHost")>
+Public Class RemoveAzWvdSessionHost
+    Inherits AzCmdlet
+
+    <Parameter> Public Property HostPoolName As String
+    <Parameter> Public Property ResourceGroupName As String
+    <Parameter> Public Property Name As String
+
+    Protected Overrides Sub ProcessRecord()
+        Dim fullName = HostPoolName & "/" & Name
+        Remove("sessionHosts", fullName, Function(h) String.Equals(CStr(h("Name")), fullName, StringComparison.OrdinalIgnoreCase) AndAlso String.Equals(CStr(h("ResourceGroupName")), ResourceGroupName, StringComparison.OrdinalIgnoreCase))
+    End Sub
+End Class

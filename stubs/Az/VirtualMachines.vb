@@ -25,7 +25,7 @@ Public MustInherit Class ConfigCmdlet
     End Sub
 
     ' The object at a path of properties, made where it is missing.
-    Protected Shared Function Part(config As JObject, ParamArray path() As String) As JObject
+    Friend Shared Function Part(config As JObject, ParamArray path() As String) As JObject
         For Each name In path
             If config(name) Is Nothing OrElse config(name).Type <> JTokenType.Object Then config(name) = New JObject
             config = CType(config(name), JObject)

@@ -1,6 +1,94 @@
 ' Scale set jobs against the Azure stand-in.
 
 Public Class ScaleSetTests
+    Private Shared Sub Choose(dialog As Form, combo As String, item As String)
+        Member(Of ComboBox)(dialog, combo).SelectedItem = item
+    End Sub
+
+    ' The dialog's network, subnet, name, prefix, instances and local admin.
+    Private Shared Sub Place(dialog As Form, name As String, mode As String, instances As Integer)
+        Choose(dialog, "NewVSVirtNetwork", "vnet-avd")
+        Member(Of ComboBox)(dialog, "NewVSVirtSubnet").SelectedIndex = 0
+        Member(Of TextBox)(dialog, "NewVSName").Text = name
+        Choose(dialog, "NewVSOrchMode", mode)
+        Member(Of TextBox)(dialog, "NewVSVMNamePrefix").Text = "avdnew"
+        Member(Of NumericUpDown)(dialog, "NewVSInstances").Value = instances
+        Member(Of TextBox)(dialog, "NewVMLocalAdmin").Text = "avdadmin"
+        Member(Of TextBox)(dialog, "NewVMLocalPwd").Text = "Welcome-2026x"
+    End Sub
+
+    Public Sub NewUniformSetFromAManagedImageRefusesATakenNameAndAWeakPasswordThenJoinsAdAndTheHostPool()
+        SelectNode("ScaleSets")
+        Dim fill = New Action(Of Form)(Sub(f)
+                                           Choose(f, "NewVMImageSource", "Managed Image")
+                                           Choose(f, "NewVMSource", "img-avd-2026-11")
+                                           Choose(f, "NewVMOSDiskType", "Ephemeral")
+                                           Choose(f, "NewVSEphDiskLoc", "ResourceDisk")
+                                           Choose(f, "NewVSVMSize", "Standard_D4ds_v5")
+                                           Place(f, "vmss-avd-pool", "Uniform", 2)
+                                           Member(Of CheckBox)(f, "NewVMJoinADDomain").Checked = True
+                                           Member(Of TextBox)(f, "NewVMJoinADDomainName").Text = "contoso.com"
+                                           Member(Of TextBox)(f, "NewVMJoinOrgUnit").Text = "OU=Hosts,DC=contoso,DC=com"
+                                           Member(Of TextBox)(f, "NewVMJoinADUser").Text = "avdjoin"
+                                           Member(Of TextBox)(f, "NewVMJoinADUserPwd").Text = "Join-2026x"
+                                           Member(Of CheckBox)(f, "VSSJoinAVDHostPool").Checked = True
+                                           Choose(f, "VSSAVDHostPools", "hp-avd-pooled")
+                                           Member(Of Button)(f, "NewVSOK").PerformClick()
+                                       End Sub)
+        Dim rename = New Action(Of Form)(Sub(f)
+                                             Member(Of TextBox)(f, "NewVSName").Text = "vmss-avd-new"
+                                             Member(Of TextBox)(f, "NewVMLocalPwd").Text = "welcome2026"
+                                             Member(Of Button)(f, "NewVSOK").PerformClick()
+                                         End Sub)
+        Dim strong = New Action(Of Form)(Sub(f)
+                                             Member(Of TextBox)(f, "NewVMLocalPwd").Text = "Welcome-2026x"
+                                             Member(Of Button)(f, "NewVSOK").PerformClick()
+                                         End Sub)
+        Dim texts = Click("NewVSS", fill, DialogResult.OK, rename, DialogResult.OK, strong)
+        Assert.Equal("A Scale Set With the name: vmss-avd-pool already exists", texts(0))
+        Assert.StartsWith("The Local Administrator password must contain", texts(1))
+        Assert.Equal(2, texts.Count)
+        Assert.Equal("Completed", JobEnds("CreateScaleSet:vmss-avd-new"))
+        Dim created = Resource("vmss-avd-new")
+        Assert.Contains("""Capacity"": 2", created)
+        Assert.Contains("""Placement"": ""ResourceDisk""", created)
+        Assert.Contains("userAssignedIdentities/AVDManage", created)
+        Assert.Contains("/subnets/default", created)
+        Assert.Contains("avdnew000001", Resource("vmss-avd-new_1"))
+        SelectNode("vmss-avd-new")
+        Assert.Equal("Active Directory", Text("Label39"))
+        Assert.Equal("hp-avd-pooled", Text("VSSWVDHostPool"))
+        Assert.Equal("img-avd-2026-11", Text("VSSVMImageID"))
+    End Sub
+
+    Public Sub NewFlexibleSetFromTheAzureGalleryJoinsEntraId()
+        SelectNode("ScaleSets")
+        Dim fill = New Action(Of Form)(Sub(f)
+                                           Choose(f, "NewVMImageSource", "Azure Gallery")
+                                           Choose(f, "NewVMAzurePublisher", "microsoftwindowsdesktop")
+                                           Choose(f, "NewVMAzureOffer", "windows-11")
+                                           Choose(f, "NewVMAzureSKU", "win11-24h2-avd")
+                                           Member(Of ComboBox)(f, "NewVMAzureSKUVersion").SelectedIndex = 0
+                                           Choose(f, "NewVMOSDiskType", "Persistent")
+                                           Choose(f, "NewVMPersistDiskType", "Premium_LRS")
+                                           Choose(f, "NewVSVMSize", "Standard_D4s_v5")
+                                           Place(f, "vmss-avd-entra", "Flexible", 1)
+                                           Member(Of CheckBox)(f, "NewVMJoinEntraID").Checked = True
+                                           Member(Of TextBox)(f, "NewVMJoinADDomainName").Text = "contoso.com"
+                                           Member(Of Button)(f, "NewVSOK").PerformClick()
+                                       End Sub)
+        Assert.Empty(Click("NewVSS", fill))
+        Assert.Equal("Completed", JobEnds("CreateScaleSet:vmss-avd-entra"))
+        Dim created = Resource("vmss-avd-entra")
+        Assert.Contains("""OrchestrationMode"": ""Flexible""", created)
+        Assert.Contains("""StorageAccountType"": ""Premium_LRS""", created)
+        Assert.Contains("""EntraDNSSuffix"": ""contoso.com""", created)
+        Assert.Contains("userAssignedIdentities/AVDManage", created)
+        SelectNode("vmss-avd-entra")
+        Assert.Equal("Entra ID", Text("Label39"))
+        Assert.Equal("Azure Gallery", Text("VSImageVal"))
+        Assert.Single(Rows("VSSInstanceGridView"))
+    End Sub
     Public Sub PowerStopsStartsAndRestartsAllInstances()
         SelectNode("vmss-avd-flex")
         Click("SSStopAll", DialogResult.OK)
