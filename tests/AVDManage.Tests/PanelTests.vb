@@ -62,7 +62,7 @@ Public Class PanelTests
         Assert.Equal("hp-avd-pooled", Text("VSSWVDHostPool"))
         Assert.Equal("Managed Image", Text("VSImageVal"))
         Assert.Equal("Generalized", Text("VSSVMImageOsState"))
-        Assert.Equal({"0", "avdpool000000", "VM running", "Succeeded", "vmss-avd-pool_0", "Standard_D4s_v5", "True", "Available", "True", "0", "avdpool000000.contoso.com"}, Rows("VSSInstanceGridView")(0))
+        Assert.Equal({"0", "avdpool000000", "VM running", "Succeeded", "vmss-avd-pool_0", "Standard_D4ds_v5", "True", "Available", "True", "0", "avdpool000000.contoso.com"}, Rows("VSSInstanceGridView")(0))
         SelectNode("vmss-avd-flex")
         Assert.Equal("Flexible", Text("VSSOrchMode"))
         Assert.Equal("Azure Gallery", Text("VSImageVal"))

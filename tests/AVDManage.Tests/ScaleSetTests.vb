@@ -216,4 +216,86 @@ Public Class ScaleSetTests
         Assert.Equal("Completed", JobEnds("StartVM:" & instance))
         Assert.Contains("""PowerState"": ""VM running""", Resource(instance))
     End Sub
+
+    Public Sub ModifyResizesAndGrowsAFlexibleSet()
+        SelectNode("vmss-avd-flex")
+        Dim grow = New Action(Of Form)(Sub(f)
+                                           Choose(f, "NewVSVMSize", "Standard_D4s_v5")
+                                           Member(Of NumericUpDown)(f, "NewVSInstances").Value = 2
+                                           Member(Of Button)(f, "NewVSUpdate").PerformClick()
+                                       End Sub)
+        Assert.Empty(Click("ModifyScaleSet", grow))
+        Assert.Equal("Completed", JobEnds("ModifyScaleSet:vmss-avd-flex"))
+        Dim flex = Resource("vmss-avd-flex")
+        Assert.Contains("""Capacity"": 2", flex)
+        Assert.Contains("""Name"": ""Standard_D4s_v5""", flex)
+        SelectNode("vmss-avd-flex")
+        Assert.Equal(2, Rows("VSSInstanceGridView").Count)
+    End Sub
+
+    Public Sub ModifyShrinksAUniformSetAndRemovesTheLastHostsSessionHostAndComputer()
+        Trigger(Sub() Ctl(Of CheckBox)("PrefDelADComp").Checked = True)
+        SelectNode("vmss-avd-pool")
+        Dim shrink = New Action(Of Form)(Sub(f)
+                                             Member(Of NumericUpDown)(f, "NewVSInstances").Value = 1
+                                             Member(Of Button)(f, "NewVSUpdate").PerformClick()
+                                         End Sub)
+        Assert.Empty(Click("ModifyScaleSet", shrink))
+        Assert.Equal("Completed", JobEnds("ReduceScaleSet:vmss-avd-pool"))
+        Assert.Equal("Completed", JobEnds("RemoveAVDSessionHosts:vmss-avd-pool"))
+        Assert.Equal("Completed", JobEnds("RemoveADComputers:vmss-avd-pool"))
+        Assert.Contains("""Capacity"": 1", Resource("vmss-avd-pool"))
+        Assert.Equal("", Resource("vmss-avd-pool_1"))
+        Assert.NotEqual("", Resource("vmss-avd-pool_0"))
+        Assert.Equal("", Resource("hp-avd-pooled/avdpool000001.contoso.com"))
+        Assert.DoesNotContain("CN=AVDPOOL000001", StateText())
+        Assert.Contains("CN=AVDPOOL000000", StateText())
+    End Sub
+
+    Public Sub DeleteScaleSetOnlyWhenSettledThenCleansUpItsHosts()
+        ResetState(Function(seed) seed.Replace("""ProvisioningState"": ""Succeeded"",
+      ""OrchestrationMode"": ""Uniform""", """ProvisioningState"": ""Updating"",
+      ""OrchestrationMode"": ""Uniform"""))
+        SelectNode("vmss-avd-pool")
+        Assert.Equal("vmss-avd-pool cannot be currently deleted. ProvisioningState: Updating", Click("DeleteScaleSet", DialogResult.OK, DialogResult.OK)(1))
+        ResetState()
+        Trigger(Sub() Ctl(Of CheckBox)("PrefDelADComp").Checked = True)
+        SelectNode("vmss-avd-pool")
+        Click("DeleteScaleSet", DialogResult.OK)
+        Assert.Equal("Completed", JobEnds("DeleteScaleSet:vmss-avd-pool"))
+        Assert.Equal("Completed", JobEnds("DeleteAVDSessionHosts:hp-avd-pooled"))
+        Assert.Equal("Completed", JobEnds("DeleteADComputer:contoso.com"))
+        Assert.Equal("", Resource("vmss-avd-pool"))
+        Assert.Equal("", Resource("vmss-avd-pool_0"))
+        Assert.DoesNotContain("hp-avd-pooled/avdpool", StateText())
+        Assert.DoesNotContain("CN=AVDPOOL", StateText())
+        Assert.DoesNotContain("Azure/rg-avd-scalesets/Scale Sets/vmss-avd-pool", TreePaths())
+    End Sub
+
+    Public Sub DeleteVmInstanceWithItsSessionHostComputerAndEntraDevice()
+        Trigger(Sub()
+                    Ctl(Of CheckBox)("PrefDelADComp").Checked = True
+                    Ctl(Of CheckBox)("PrefDelEntraDevice").Checked = True
+                End Sub)
+        Dim pick = Sub(scaleSet As String)
+                       SelectNode(scaleSet)
+                       UI(Sub() Ctl(Of DataGridView)("VSSInstanceGridView").Rows(0).Selected = True)
+                   End Sub
+        pick("vmss-avd-pool")
+        Click("SSVMDelete", DialogResult.OK)
+        Assert.Equal("Completed", JobEnds("DeleteVM:avdpool000000"))
+        Assert.Equal("Completed", JobEnds("DeleteAVDSessionHost:avdpool000000.contoso.com"))
+        Assert.Equal("Completed", JobEnds("DeleteADComputer:avdpool000000"))
+        Assert.Equal("", Resource("vmss-avd-pool_0"))
+        Assert.Contains("""Capacity"": 1", Resource("vmss-avd-pool"))
+        Assert.Equal("", Resource("hp-avd-pooled/avdpool000000.contoso.com"))
+        Assert.DoesNotContain("CN=AVDPOOL000000", StateText())
+        ResetState(Function(seed) seed.Replace("""ExtensionProfile"": null", """ExtensionProfile"": {""Extensions"": [{""Name"": ""AVDTurbo"", ""Settings"": {""EntraDNSSuffix"": ""None""}}]}"))
+        pick("vmss-avd-flex")
+        Click("SSVMDelete", DialogResult.OK)
+        Assert.Equal("Completed", JobEnds("DeleteVM:avdflex5e7a1c"))
+        Assert.Equal("Completed", JobEnds("DeleteEntraDevice:avdflex5e7a1c"))
+        Assert.Equal("", Resource("vmss-avd-flex_5e7a1c2d"))
+        Assert.DoesNotContain("""DisplayName"": ""avdflex5e7a1c""", StateText())
+    End Sub
 End Class
