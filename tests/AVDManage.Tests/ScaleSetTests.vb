@@ -55,6 +55,7 @@ Public Class ScaleSetTests
         Assert.Contains("userAssignedIdentities/AVDManage", created)
         Assert.Contains("/subnets/default", created)
         Assert.Contains("avdnew000001", Resource("vmss-avd-new_1"))
+        Assert.Contains("RegistrationTokenOperation", Resource("hp-avd-pooled"))
         SelectNode("vmss-avd-new")
         Assert.Equal("Active Directory", Text("Label39"))
         Assert.Equal("hp-avd-pooled", Text("VSSWVDHostPool"))
