@@ -218,11 +218,13 @@ Public Class ScaleSetTests
         Assert.Contains("""PowerState"": ""VM running""", Resource(instance))
     End Sub
 
-    Public Sub ModifyResizesAndGrowsAFlexibleSet()
+    Public Sub ModifyResizesGrowsAndJoinsAFlexibleSetToEntraId()
         SelectNode("vmss-avd-flex")
         Dim grow = New Action(Of Form)(Sub(f)
                                            Choose(f, "NewVSVMSize", "Standard_D4s_v5")
                                            Member(Of NumericUpDown)(f, "NewVSInstances").Value = 2
+                                           Member(Of CheckBox)(f, "NewVMJoinEntraID").Checked = True
+                                           Member(Of TextBox)(f, "NewVMJoinADDomainName").Text = "contoso.com"
                                            Member(Of Button)(f, "NewVSUpdate").PerformClick()
                                        End Sub)
         Assert.Empty(Click("ModifyScaleSet", grow))
@@ -230,8 +232,10 @@ Public Class ScaleSetTests
         Dim flex = Resource("vmss-avd-flex")
         Assert.Contains("""Capacity"": 2", flex)
         Assert.Contains("""Name"": ""Standard_D4s_v5""", flex)
+        Assert.Contains("userAssignedIdentities/AVDManage", flex)
         SelectNode("vmss-avd-flex")
         Assert.Equal(2, Rows("VSSInstanceGridView").Count)
+        Assert.Equal("Entra ID", Text("Label39"))
     End Sub
 
     Public Sub ModifyShrinksAUniformSetAndRemovesTheLastHostsSessionHostAndComputer()
