@@ -124,7 +124,7 @@ Public Class GetAzVMImage
     End Sub
 End Class
 
-' Start, stop, restart, update, re-deploy and re-image a scale set's instances ("*" for all): a Uniform set's own instances,
+' Start, stop, restart, update, re-deploy, re-image and remove a scale set's instances ("*" for all): a Uniform set's own instances,
 ' or the VMs of a Flexible one.
 Public MustInherit Class VmssPowerCmdlet
     Inherits AzCmdlet
@@ -139,19 +139,23 @@ Public MustInherit Class VmssPowerCmdlet
 
     ' Changes each chosen instance, given with its scale set.
     Protected Sub ForInstances(change As Action(Of JObject, JObject))
-        Dim vmss = Find("scaleSets", "ResourceGroupName", ResourceGroupName, "Name", VMScaleSetName).FirstOrDefault()
-        If vmss Is Nothing Then Fail("The Resource 'Microsoft.Compute/virtualMachineScaleSets/" & VMScaleSetName & "' under resource group '" & ResourceGroupName & "' was not found.")
-        Dim all = InstanceId Is Nothing OrElse InstanceId.Contains("*")
-        State(Sub(s)
-                  Dim instances = If(CStr(vmss("OrchestrationMode")) = "Flexible",
-                      CType(s("virtualMachines"), JArray).Cast(Of JObject).Where(Function(v) CStr(v.SelectToken("VirtualMachineScaleSet.Id")) = CStr(vmss("Id"))).Select(Function(v) New With {.Vm = v, .Key = CStr(v("Name"))}),
-                      CType(s("scaleSetVMs"), JArray).Cast(Of JObject).Where(Function(v) CStr(v("VMScaleSetName")) = VMScaleSetName AndAlso CStr(v("ResourceGroupName")) = ResourceGroupName).Select(Function(v) New With {.Vm = v, .Key = CStr(v("InstanceId"))}))
-                  For Each instance In instances.Where(Function(i) all OrElse InstanceId.Contains(i.Key)).ToList()
-                      change(instance.Vm, vmss)
-                  Next
-              End Sub)
+        Dim vmss = ScaleSet()
+        State(Sub(s) Chosen(s, vmss).ForEach(Sub(vm) change(vm, vmss)))
         WriteObject(ToPS(New JObject From {{"Status", "Succeeded"}, {"StartTime", DateTime.UtcNow}}))
     End Sub
+
+    Protected Function ScaleSet() As JObject
+        Dim vmss = Find("scaleSets", "ResourceGroupName", ResourceGroupName, "Name", VMScaleSetName).FirstOrDefault()
+        If vmss Is Nothing Then Fail("The Resource 'Microsoft.Compute/virtualMachineScaleSets/" & VMScaleSetName & "' under resource group '" & ResourceGroupName & "' was not found.")
+        Return vmss
+    End Function
+
+    ' The scale set's instances in the state that InstanceId names: instance IDs of a Uniform
+    ' set, VM names of a Flexible one; all when none or "*" is given.
+    Protected Function Chosen(s As JObject, vmss As JObject) As List(Of JObject)
+        Dim key = If(CStr(vmss("OrchestrationMode")) = "Flexible", "Name", "InstanceId")
+        Return NewAzVmss.Instances(s, vmss).Where(Function(v) InstanceId Is Nothing OrElse InstanceId.Contains("*") OrElse InstanceId.Contains(CStr(v(key)))).ToList()
+    End Function
 End Class
 
 <Cmdlet(VerbsLifecycle.Start, "AzVmss")>

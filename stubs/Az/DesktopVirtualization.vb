@@ -68,10 +68,9 @@ Public Class GetAzWvdHostPool
     Inherits AzCmdlet
 
     <Parameter> Public Property ResourceGroupName As String
-    <Parameter> Public Property Name As String
 
     Protected Overrides Sub ProcessRecord()
-        Emit(Find("hostPools", "ResourceGroupName", ResourceGroupName, "Name", Name))
+        Emit(Find("hostPools", "ResourceGroupName", ResourceGroupName))
     End Sub
 End Class
 

@@ -31,10 +31,8 @@ End Class
 Public Class GetMgDevice
     Inherits AzCmdlet
 
-    <Parameter> Public Property DeviceId As String
-
     Protected Overrides Sub ProcessRecord()
-        Emit(Find("devices", "Id", DeviceId))
+        Emit(List("devices"))
     End Sub
 End Class
 

@@ -8,14 +8,13 @@ Public Class NewAzVmssConfig
 
     <Parameter> Public Property Location As String
     <Parameter> Public Property SkuName As String
-    <Parameter> Public Property SkuCapacity As Integer?
     <Parameter> Public Property SecurityType As String
     <Parameter> Public Property OrchestrationMode As String
     <Parameter> Public Property UpgradePolicyMode As String
     <Parameter> Public Property Overprovision As Boolean?
 
     Protected Overrides Sub ProcessRecord()
-        WriteObject(ToPS(New JObject From {{"Location", Location}, {"Sku", New JObject From {{"Name", SkuName}, {"Tier", "Standard"}, {"Capacity", SkuCapacity}}},
+        WriteObject(ToPS(New JObject From {{"Location", Location}, {"Sku", New JObject From {{"Name", SkuName}, {"Tier", "Standard"}, {"Capacity", 0}}},
                                            {"OrchestrationMode", OrchestrationMode}, {"UpgradePolicy", New JObject From {{"Mode", UpgradePolicyMode}}}, {"Overprovision", Overprovision},
                                            {"VirtualMachineProfile", New JObject From {{"SecurityProfile", New JObject From {{"SecurityType", SecurityType}}}}}}))
     End Sub
@@ -38,12 +37,6 @@ Public MustInherit Class VmssConfigCmdlet
 
     ' Changes the configuration's VirtualMachineProfile.
     Protected MustOverride Sub ChangeProfile(profile As JObject)
-
-    ' The list at a path of properties, made where it is missing.
-    Protected Shared Function Items(config As JObject, name As String) As JArray
-        If config(name) Is Nothing OrElse config(name).Type <> JTokenType.Array Then config(name) = New JArray
-        Return CType(config(name), JArray)
-    End Function
 End Class
 
 <Cmdlet(VerbsCommon.Set, "AzVmssOsProfile")>
@@ -172,7 +165,6 @@ Public Class NewAzVmss
         vmss("ProvisioningState") = "Succeeded"
         vmss("TimeCreated") = DateTime.UtcNow
         vmss("Identity") = Nothing
-        If vmss("Sku")("Capacity").Type = JTokenType.Null Then vmss("Sku")("Capacity") = 0
         Dim profile = CType(vmss("VirtualMachineProfile"), JObject)
         profile("TimeCreated") = vmss("TimeCreated")
         Dim disk = CType(profile.SelectToken("StorageProfile.OsDisk"), JObject)
@@ -298,20 +290,15 @@ End Class
 ' Uniform set, VM names of a Flexible one), lowering its capacity.
 <Cmdlet(VerbsCommon.Remove, "AzVmss")>
 Public Class RemoveAzVmss
-    Inherits AzCmdlet
+    Inherits VmssPowerCmdlet
 
-    <Parameter> Public Property ResourceGroupName As String
-    <Parameter> Public Property VMScaleSetName As String
-    <Parameter> Public Property InstanceId As String()
     <Parameter> Public Property Force As SwitchParameter
 
     Protected Overrides Sub ProcessRecord()
-        Dim vmss = Find("scaleSets", "ResourceGroupName", ResourceGroupName, "Name", VMScaleSetName).FirstOrDefault()
-        If vmss Is Nothing Then Fail("The Resource 'Microsoft.Compute/virtualMachineScaleSets/" & VMScaleSetName & "' under resource group '" & ResourceGroupName & "' was not found.")
-        Dim flexible = CStr(vmss("OrchestrationMode")) = "Flexible"
+        Dim vmss = ScaleSet()
         State(Sub(s)
                   Dim stored = CType(s("scaleSets"), JArray).Cast(Of JObject).First(Function(o) CStr(o("Id")) = CStr(vmss("Id")))
-                  Dim removed = NewAzVmss.Instances(s, stored).Where(Function(v) InstanceId Is Nothing OrElse InstanceId.Contains(CStr(v(If(flexible, "Name", "InstanceId"))))).ToList()
+                  Dim removed = Chosen(s, stored)
                   removed.ForEach(Sub(v) v.Remove())
                   If InstanceId Is Nothing Then stored.Remove() Else stored("Sku")("Capacity") = CInt(stored("Sku")("Capacity")) - removed.Count
               End Sub)

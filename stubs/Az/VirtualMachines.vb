@@ -24,6 +24,12 @@ Public MustInherit Class ConfigCmdlet
         WriteObject(target)
     End Sub
 
+    ' The list of a property, made where it is missing.
+    Protected Shared Function Items(config As JObject, name As String) As JArray
+        If config(name) Is Nothing OrElse config(name).Type <> JTokenType.Array Then config(name) = New JArray
+        Return CType(config(name), JArray)
+    End Function
+
     ' The object at a path of properties, made where it is missing.
     Friend Shared Function Part(config As JObject, ParamArray path() As String) As JObject
         For Each name In path
@@ -116,9 +122,7 @@ Public Class AddAzVMNetworkInterface
     End Sub
 
     Protected Overrides Sub Change(config As JObject)
-        Dim nics = Part(config, "NetworkProfile")
-        If nics("NetworkInterfaces") Is Nothing OrElse nics("NetworkInterfaces").Type <> JTokenType.Array Then nics("NetworkInterfaces") = New JArray
-        CType(nics("NetworkInterfaces"), JArray).Add(New JObject From {{"Id", Id}, {"DeleteOption", DeleteOption}})
+        Items(Part(config, "NetworkProfile"), "NetworkInterfaces").Add(New JObject From {{"Id", Id}, {"DeleteOption", DeleteOption}})
     End Sub
 End Class
 

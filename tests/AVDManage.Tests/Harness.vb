@@ -48,6 +48,11 @@ Public Module Harness
         Loop
     End Function
 
+    ' Picks an item of a dialog's combo box, as a user does.
+    Public Sub Choose(dialog As Form, combo As String, item As String)
+        Member(Of ComboBox)(dialog, combo).SelectedItem = item
+    End Sub
+
     Public Function Ctl(Of T)(name As String) As T
         Return Member(Of T)(App, name)
     End Function

@@ -1,10 +1,6 @@
 ' Scale set jobs against the Azure stand-in.
 
 Public Class ScaleSetTests
-    Private Shared Sub Choose(dialog As Form, combo As String, item As String)
-        Member(Of ComboBox)(dialog, combo).SelectedItem = item
-    End Sub
-
     ' The dialog's network, subnet, name, prefix, instances and local admin.
     Private Shared Sub Place(dialog As Form, name As String, mode As String, instances As Integer)
         Choose(dialog, "NewVSVirtNetwork", "vnet-avd")

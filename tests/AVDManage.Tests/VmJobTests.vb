@@ -1,10 +1,6 @@
 ' The virtual machine jobs: each starts from its menu item, runs its background job and changes
 ' the Azure stand-in's state.
 Public Class VmJobTests
-    Private Shared Sub Choose(dialog As Form, combo As String, item As String)
-        Member(Of ComboBox)(dialog, combo).SelectedItem = item
-    End Sub
-
     Public Sub NewVmFromTheGalleryRefusesATakenNameAndAWeakPasswordThenRuns()
         SelectNode("VMs")
         Dim fill = New Action(Of Form)(Sub(f)
