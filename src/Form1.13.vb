@@ -379,8 +379,7 @@ Partial Public Class Form1
                 Select Case r.Members.Item("RoleDefinitionName").Value
                     Case Is = "Owner"
                         OKtoContinue = 1
-                    ' The match is exact, including trailing spaces.
-                    Case Is = "Role Based Access Control Administrator "
+                    Case Is = "Role Based Access Control Administrator"
                         OKtoContinue = 1
                     Case Is = "User Access Administrator"
                         OKtoContinue = 1

@@ -403,7 +403,7 @@ Partial Public Class Form1
             Next
             If ValRBAC = 0 Then
                 Me.Cursor = Cursors.Default
-                MsgBox("Your account does not have sufficient permissions to the " & strWVDRG & " Resource Group to delete AVDManage.", MsgBoxStyle.OkOnly, "Delete AVDManage")
+                MsgBox("Your account does not have sufficient permissions to the " & strSSRG & " Resource Group to delete AVDManage.", MsgBoxStyle.OkOnly, "Delete AVDManage")
                 Exit Sub
             End If
             'Remove Federated Credential for User Managed Identity from AVD-Join Entra Service Principal and remove User Managed Identity

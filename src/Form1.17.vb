@@ -343,7 +343,7 @@ Partial Public Class Form1
                     My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADComputer", "False")
                 Else
                     PrefDelADComp.Enabled = True
-                    If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADComputer", Nothing) <> Nothing Then
+                    If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADComputer", Nothing) = "True" Then
                         DeleteAD = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADComputer", Nothing).ToString
                         PrefDelADComp.Checked = True
                         PrefDelADComp.Enabled = True

@@ -359,7 +359,6 @@ Partial Public Class Form1
 
                 'set display before loading
                 BaseStatus.Text = "Loading Config"
-                ConfigPanel.Visible = False
 
                 ' FileMode.Open throws if the file no longer exists, and the catch reports it.
                 ' Exit Sub inside the Using still closes the reader.
@@ -427,6 +426,7 @@ Partial Public Class Form1
                     End If
 
                 End Using
+                ConfigPanel.Visible = False
 
             End If
             ' Set before the controls are filled further down. The change handlers check this flag

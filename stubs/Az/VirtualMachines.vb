@@ -152,6 +152,7 @@ Public Class SetAzVMOSDisk
         If CreateOption IsNot Nothing Then disk("CreateOption") = CreateOption
         If Caching IsNot Nothing Then disk("Caching") = Caching
         If Windows Then disk("OsType") = "Windows"
+        If DeleteOption IsNot Nothing Then disk("DeleteOption") = DeleteOption
         If DiffDiskSetting IsNot Nothing Then disk("DiffDiskSettings") = New JObject From {{"Option", DiffDiskSetting}, {"Placement", DiffDiskPlacement}}
         If ManagedDiskId IsNot Nothing Then Part(disk, "ManagedDisk")("Id") = ManagedDiskId
         If StorageAccountType IsNot Nothing Then Part(disk, "ManagedDisk")("StorageAccountType") = StorageAccountType
@@ -198,8 +199,10 @@ Public Class NewAzVM
         If disk("Name") Is Nothing Then disk("Name") = name & "_OsDisk_1"
         If disk("Caching") Is Nothing Then disk("Caching") = "ReadWrite"
         disk("OsType") = "Windows"
-        Dim image = Find("images", "Id", CStr(vm.SelectToken("StorageProfile.ImageReference.Id"))).FirstOrDefault()
-        Dim attached = Find("disks", "Id", CStr(disk.SelectToken("ManagedDisk.Id"))).FirstOrDefault()
+        ' Only an ID the VM holds is looked up: Find would take a missing one for any.
+        Dim imageId = CStr(vm.SelectToken("StorageProfile.ImageReference.Id")), attachedId = CStr(disk.SelectToken("ManagedDisk.Id"))
+        Dim image = If(imageId Is Nothing, Nothing, Find("images", "Id", imageId).FirstOrDefault())
+        Dim attached = If(attachedId Is Nothing, Nothing, Find("disks", "Id", attachedId).FirstOrDefault())
         disk("DiskSizeGB") = If(attached?("DiskSizeGB"), If(image?.SelectToken("StorageProfile.OsDisk.DiskSizeGB"), 127))
         If disk("DiffDiskSettings") Is Nothing AndAlso attached Is Nothing Then
             Dim sku = If(CStr(disk.SelectToken("ManagedDisk.StorageAccountType")), "Premium_LRS")
@@ -306,13 +309,19 @@ Public Class RemoveAzVM
     <Parameter> Public Property ResourceGroupName As String
     <Parameter> Public Property Force As SwitchParameter
 
-    ' The VM goes; its disks and NICs stay, as Azure leaves them, no longer attached.
+    ' The VM goes with the OS disk and NICs it was given with DeleteOption Delete; the others
+    ' stay, as Azure detaches them, no longer attached.
     Protected Overrides Sub ProcessRecord()
         Dim vm = Find("virtualMachines", "ResourceGroupName", ResourceGroupName, "Name", Name).FirstOrDefault()
         Remove("virtualMachines", "Microsoft.Compute/virtualMachines/" & Name, Function(v) Named(v, ResourceGroupName, Name))
+        Dim deleted = vm.SelectTokens("StorageProfile.OsDisk").Concat(vm.SelectTokens("NetworkProfile.NetworkInterfaces[*]")).Where(Function(r) CStr(r("DeleteOption")) = "Delete").
+            Select(Function(r) CStr(If(r.SelectToken("ManagedDisk.Id"), r("Id")))).ToList()
         State(Sub(s)
                   For Each attached In s.SelectTokens("$.disks[?(@.ManagedBy)]").Concat(s.SelectTokens("$.networkInterfaces[?(@.VirtualMachine)]")).Cast(Of JObject).ToList()
-                      If String.Equals(CStr(If(attached("ManagedBy"), attached.SelectToken("VirtualMachine.Id"))), CStr(vm("Id")), StringComparison.OrdinalIgnoreCase) Then
+                      If Not String.Equals(CStr(If(attached("ManagedBy"), attached.SelectToken("VirtualMachine.Id"))), CStr(vm("Id")), StringComparison.OrdinalIgnoreCase) Then Continue For
+                      If deleted.Contains(CStr(attached("Id")), StringComparer.OrdinalIgnoreCase) Then
+                          attached.Remove()
+                      Else
                           attached(If(attached("ManagedBy") IsNot Nothing, "ManagedBy", "VirtualMachine")) = Nothing
                       End If
                   Next

@@ -36,7 +36,7 @@ Public Class ConfigTests
     End Sub
 
     Public Sub OpenConfigOfAnotherFormatSaysSo()
-        File.WriteAllText(ConfigFile, "TenantID=72f988bf-0000-4000-8000-00000000c0de" & vbLf)
+        File.WriteAllText(ConfigFile, "TenantID=72f988bf-0000-4000-8000-00000000c0de" & vbLf & "Location=westeurope" & vbLf)
         Dim texts = Trigger(Sub() Ctl(Of Button)("ButOpenConfig").PerformClick(), ConfigFile)
         Assert.Contains("File format incorrect. Please select a valid config file", texts.Single())
         Assert.True(UI(Function() Ctl(Of Panel)("ConfigPanel").Visible AndAlso Ctl(Of Button)("ButOpenConfig").Enabled))
@@ -95,6 +95,7 @@ Public Class ConfigTests
         Trigger(Sub() Ctl(Of Button)("ButtonSavePrefs").PerformClick())
         Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADProxy", "vm-master-02,vm-master-01")
         Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADDNS", "True")
+        Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADComputer", "False")
         UI(Sub() Ctl(Of TextBox)("PrefOrgUnit").Text = "")
         Trigger(Sub() Ctl(Of CheckBox)("PrefDelADDeviceProxy").Checked = True)
         Assert.Equal("OU=Hosts,DC=contoso,DC=com", Text("PrefOrgUnit"))
@@ -102,6 +103,8 @@ Public Class ConfigTests
         Assert.Equal(Color.Green, UI(Function() Ctl(Of Label)("LabelADProxy").ForeColor))
         Assert.True(UI(Function() Ctl(Of CheckBox)("PrefDelADDNS").Checked AndAlso Ctl(Of Button)("ButtonSyncEntraConnect").Enabled))
         Assert.True(UI(Function() Ctl(Of CheckBox)("PrefDelEntraDevice").Enabled))
+        Assert.False(UI(Function() Ctl(Of CheckBox)("PrefDelADComp").Checked))
+        Assert.Equal("False", Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADComputer", Nothing))
         Trigger(Sub() Ctl(Of CheckBox)("PrefDelADDNS").Checked = False)
         Assert.Equal("False", Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADDNS", Nothing))
     End Sub

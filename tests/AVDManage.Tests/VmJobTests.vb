@@ -37,6 +37,8 @@ Public Class VmJobTests
         Assert.Contains("""VmSize"": ""Standard_D4s_v5""", created)
         Assert.Contains("""Sku"": ""win11-24h2-avd""", created)
         Assert.Contains("vm-build-03-nic", created)
+        Assert.Contains("disks/vm-build-03-OSDisk-", created)
+        Assert.Matches("""ManagedBy"": ""[^""]*/vm-master-01""", StateText())
         SelectNode("vm-build-03")
         Assert.Equal("10.10.1.6", Text("VMIPVal"))
     End Sub
@@ -121,6 +123,7 @@ Public Class VmJobTests
         Assert.Equal("Completed", JobEnds("DeleteVM:vm-master-02"))
         Assert.Equal("", Resource("snap-vm-master-01-2026-12-01"))
         Assert.Equal("", Resource("vm-master-02"))
+        Assert.Equal("", Resource("nic-vm-master-02"))
         Assert.DoesNotContain("Azure/rg-avd-master/Virtual Machines/vm-master-02", TreePaths())
     End Sub
 End Class
