@@ -93,9 +93,13 @@ Public Class ConfigTests
                Ctl(Of TextBox)("PrefADAdmin").Text = "contoso\joinadmin"
            End Sub)
         Trigger(Sub() Ctl(Of Button)("ButtonSavePrefs").PerformClick())
+        ' With no AD proxy to take, the AD module is probed and the stored False stays off.
+        Trigger(Sub() Ctl(Of CheckBox)("PrefDelADDeviceProxy").Checked = True)
+        Assert.False(UI(Function() Ctl(Of CheckBox)("PrefDelADComp").Checked))
+        Assert.Equal("False", Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADComputer", Nothing))
+        UI(Sub() Ctl(Of CheckBox)("PrefDelADDeviceProxy").Checked = False)
         Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADProxy", "vm-master-02,vm-master-01")
         Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADDNS", "True")
-        Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADComputer", "False")
         UI(Sub() Ctl(Of TextBox)("PrefOrgUnit").Text = "")
         Trigger(Sub() Ctl(Of CheckBox)("PrefDelADDeviceProxy").Checked = True)
         Assert.Equal("OU=Hosts,DC=contoso,DC=com", Text("PrefOrgUnit"))
@@ -103,8 +107,6 @@ Public Class ConfigTests
         Assert.Equal(Color.Green, UI(Function() Ctl(Of Label)("LabelADProxy").ForeColor))
         Assert.True(UI(Function() Ctl(Of CheckBox)("PrefDelADDNS").Checked AndAlso Ctl(Of Button)("ButtonSyncEntraConnect").Enabled))
         Assert.True(UI(Function() Ctl(Of CheckBox)("PrefDelEntraDevice").Enabled))
-        Assert.False(UI(Function() Ctl(Of CheckBox)("PrefDelADComp").Checked))
-        Assert.Equal("False", Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADComputer", Nothing))
         Trigger(Sub() Ctl(Of CheckBox)("PrefDelADDNS").Checked = False)
         Assert.Equal("False", Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADDNS", Nothing))
     End Sub
