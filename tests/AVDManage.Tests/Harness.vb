@@ -171,11 +171,12 @@ Public Module Views
     End Function
 
     ' Waits for the newest job of that name to end, as the jobs grid shows it; returns its status.
+    ' The state decides, as under Mono a running job's row may carry an earlier row's end time.
     Public Function JobEnds(name As String) As String
         Dim row As String() = Nothing
         WaitFor(Function()
                     row = JobRows().FirstOrDefault(Function(r) r(0) = name)
-                    Return row IsNot Nothing AndAlso row(2) <> ""
+                    Return row IsNot Nothing AndAlso row(2) <> "" AndAlso row(3) <> "Running" AndAlso row(3) <> "NotStarted"
                 End Function, 180)
         Return row(3)
     End Function

@@ -89,7 +89,7 @@ Public Class PanelTests
         WaitFor(Function() StateText().Contains("Start-ADSyncSyncCycle"))
         ResetState(Function(seed) seed.Replace("vm-master-01", "vm-renamed"))
         Trigger(Sub() Ctl(Of Button)("ButtonSyncEntraConnect").PerformClick())
-        WaitFor(Function() JobRows().Count = before + 2 AndAlso JobRows().Take(2).All(Function(r) r(2) <> ""))
+        WaitFor(Function() JobRows().Count = before + 2 AndAlso JobRows().Take(2).All(Function(r) r(2) <> "" AndAlso r(3) <> "Running"))
         Dim rows = JobRows().Take(2).ToList()
         Assert.Equal({"EntraConnectSync", "EntraConnectSync"}, rows.Select(Function(r) r(0)))
         Assert.True(Date.Parse(rows(0)(1)) >= Date.Parse(rows(1)(1)))
