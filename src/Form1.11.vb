@@ -58,6 +58,7 @@ Partial Public Class Form1
             ' Clears PS4 so a failed script is not replayed by the next job query.
             PS4.Commands.Clear()
             Dim jobs = Nothing
+            MsgBox(ex.Message, vbExclamation)
         End Try
     End Sub
 
@@ -255,6 +256,7 @@ Partial Public Class Form1
             PS.Commands.Clear()
             VSSInstanceGridView.AllowUserToAddRows = False
             Me.Cursor = Cursors.Default
+            MsgBox(ex.Message, vbExclamation)
         End Try
         Try
             Dim rowheight = VSSInstanceGridView.Rows(0).Height
@@ -390,6 +392,7 @@ Partial Public Class Form1
                 PS2.Commands.Clear()
             Catch ex As Exception
                 PS2.Commands.Clear()
+                MsgBox(ex.Message, vbExclamation)
             End Try
             PSresults = Nothing
             Thread.Sleep(1500)

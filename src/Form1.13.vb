@@ -493,6 +493,7 @@ Partial Public Class Form1
             PS.Commands.Clear()
             PS2.Commands.Clear()
             Me.Cursor = Cursors.Default
+            MsgBox(ex.Message, vbExclamation)
         End Try
 
         results = Nothing

@@ -418,6 +418,7 @@ Partial Public Class Form1
             Else
                 MsgBox("There are no runbooks to create a task. Please create a runbook.", , "Create Task")
                 ' With no runbooks the task dialog is never shown.
+                FormNewTask.Dispose()
                 Exit Sub
             End If
         Catch ex As Exception

@@ -304,6 +304,7 @@ Partial Public Class Form1
             Catch ex As Exception
                 PS.Commands.Clear()
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+                Exit Sub
             End Try
 
             Dim vmstate As String = results(0).Members.Item("PowerState").Value
@@ -405,7 +406,7 @@ Partial Public Class Form1
             Catch ex As Exception
                 PS2.Commands.Clear()
                 Me.Cursor = Cursors.Default
-
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             End Try
             FormCreateAZImageVersion.Dispose()
         End If
@@ -622,6 +623,7 @@ Partial Public Class Form1
         Catch ex As Exception
             PS.Commands.Clear()
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            Exit Sub
         End Try
 
         ' A non-empty scale set list blocks deletion. This check runs after the provisioning state
@@ -650,6 +652,7 @@ Partial Public Class Form1
             End If
         Catch ex As Exception
             PS2.Commands.Clear()
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
         results = Nothing

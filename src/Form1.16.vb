@@ -28,6 +28,7 @@ Partial Public Class Form1
         Catch ex As Exception
             PS.Commands.Clear()
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            Exit Sub
         End Try
         ' Any image version, even one, blocks deletion; only an empty result lets it continue.
         If results.Count > 0 Then
@@ -87,6 +88,7 @@ Partial Public Class Form1
         Catch ex As Exception
             PS.Commands.Clear()
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, Nothing)
+            Exit Sub
         End Try
 
         Try
@@ -96,6 +98,8 @@ Partial Public Class Form1
             PS.Commands.Clear()
         Catch ex As Exception
             PS.Commands.Clear()
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, Nothing)
+            Exit Sub
         End Try
         ' A gallery that still holds any image definition is refused.
         If results.Count > 0 Then
@@ -368,6 +372,7 @@ Partial Public Class Form1
             PS.Commands.Clear()
             UMICreate.Visible = True
             Me.Cursor = Cursors.Default
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
         results = Nothing
         PSresults = Nothing
@@ -488,6 +493,8 @@ Partial Public Class Form1
             PS.Commands.Clear()
         Catch ex As Exception
             PS.Commands.Clear()
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            Exit Sub
         End Try
         Dim vmsname2 As String
         Dim FullCmd As String

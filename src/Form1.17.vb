@@ -42,6 +42,8 @@ Partial Public Class Form1
                 PS.Commands.Clear()
             Catch ex As Exception
                 PS.Commands.Clear()
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+                Exit Sub
             End Try
             Dim allcommands As String
             Dim rfqdn As String
@@ -293,7 +295,7 @@ Partial Public Class Form1
                     ' This decides on the last lookup's result. After Exit For that is the running
                     ' VM; otherwise it is the last candidate, and the proxy options are turned
                     ' off.
-                    If results(0).Members("PowerState").Value <> "VM running" Then
+                    If results.Count <> 1 OrElse results(0).Members("PowerState").Value <> "VM running" Then
                         PrefDelADDeviceProxy.Enabled = False
                         LabelADProxy.ForeColor = Color.Red
                         DeleteADProxy = Nothing

@@ -355,7 +355,7 @@ Partial Public Class Form1
             results = Nothing
 
             If BypassAuth = "False" Then
-                Azauth()
+                If Azauth() <> "Complete" Then Exit Function
             End If
             PS.AddScript("Get-AzAccessToken")
             results = PS.Invoke()
@@ -445,6 +445,7 @@ Partial Public Class Form1
             MsgBox("Unable to acquire Access Token. Exit." & vbCrLf & ex.Message, MsgBoxStyle.OkOnly, "Azure Authentication")
             Close()
             Application.Exit()
+            Return "Failed"
         End Try
 
         Return "Complete"

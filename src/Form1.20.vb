@@ -26,6 +26,7 @@ Partial Public Class Form1
                 End If
             Catch ex As Exception
                 PS.Commands.Clear()
+                authcomplete = 2
             End Try
         End Sub)
     End Function

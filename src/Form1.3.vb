@@ -295,6 +295,7 @@ Partial Public Class Form1
                                 PS.Commands.Clear()
                             Catch caughtexceptionid As Exception
                                 PS.Commands.Clear()
+                                results = New Collection(Of PSObject)
                                 MsgBox(caughtexceptionid.Message, vbExclamation)
                             End Try
 
@@ -318,6 +319,7 @@ Partial Public Class Form1
                                         PS.Commands.Clear()
                                     Catch caughtexceptionhub As Exception
                                         PS.Commands.Clear()
+                                        results = New Collection(Of PSObject)
                                         MsgBox(caughtexceptionhub.Message, vbExclamation)
                                     End Try
 
@@ -462,7 +464,7 @@ Partial Public Class Form1
         ' Clearing the selection first means the assignment that follows is always a change from
         ' no selection.
         AZTreeView.SelectedNode = Nothing
-        AZTreeView.SelectedNode = currentnode
+        AZTreeView.SelectedNode = If(currentnode Is Nothing, Nothing, AZTreeView.Nodes.Find(currentnode.Name, True).FirstOrDefault())
         AZTreeView.Enabled = True
         ' Records when the tree was last fully rebuilt.
         lastloadtree = Date.Now

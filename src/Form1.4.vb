@@ -77,6 +77,7 @@ Partial Public Class Form1
 
         Catch ex As Exception
             PS5.Commands.Clear()
+            MsgBox(ex.Message, vbExclamation)
         End Try
 
 
@@ -238,11 +239,11 @@ Partial Public Class Form1
 
             Dim vmid As String = VMIDVal.Text
 
-            PS.AddCommand("Get-AzVM").AddParameter("Name", selectednoode).AddParameter("Status")
-            results = PS.Invoke
-            PS.Commands.Clear()
-            Dim powerstate = CStr(results.Item(0).Members.Item("PowerState").Value)
             Try
+                PS.AddCommand("Get-AzVM").AddParameter("Name", selectednoode).AddParameter("Status")
+                results = PS.Invoke
+                PS.Commands.Clear()
+                Dim powerstate = CStr(results.Item(0).Members.Item("PowerState").Value)
                 ' Only these exact power-state strings allow a start; any other state is reported
                 ' and nothing is queued.
                 If powerstate = "VM deallocated" Or powerstate = "VM stopped" Then
@@ -264,6 +265,7 @@ Partial Public Class Form1
             Catch ex As Exception
                 PS.Commands.Clear()
                 PS2.Commands.Clear()
+                MsgBox(ex.Message, vbExclamation)
             End Try
 
 

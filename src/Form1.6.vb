@@ -72,7 +72,9 @@ Partial Public Class Form1
             PS.Commands.Clear()
         Catch ex As Exception
             PS.Commands.Clear()
+            Me.Cursor = Cursors.Default
             MsgBox(ex.Message, vbExclamation)
+            Exit Sub
         End Try
 
 
@@ -86,7 +88,7 @@ Partial Public Class Form1
 
         ' The subscription is still selected and its name shown before this exit. Only the
         ' location list is skipped after a config has been opened.
-        If openconfig = 1 Then Exit Sub
+        If openconfig = 1 Then Me.Cursor = Cursors.Default : Exit Sub
 
         Try
             PS.AddScript("Get-AzLocation | select Location | sort-object -property Location")
@@ -249,6 +251,8 @@ Partial Public Class Form1
                     fs.WriteLine("AVDRG=" & strWVDRG)
                 End Using
 
+            Else
+                Exit Sub
             End If
             'Load the config
             BaseStatus.Text = "Setting Azure Context"
@@ -287,7 +291,9 @@ Partial Public Class Form1
             results = Nothing
 
             MsgBox(ex.Message, vbExclamation)
-
+            BaseStatus.Text = ""
+            ConfigPanel.Visible = True
+            Exit Sub
 
         End Try
 
@@ -357,9 +363,6 @@ Partial Public Class Form1
 
                 'Load the config
 
-                'set display before loading
-                BaseStatus.Text = "Loading Config"
-
                 ' FileMode.Open throws if the file no longer exists, and the catch reports it.
                 ' Exit Sub inside the Using still closes the reader.
                 Using strmReader As New StreamReader(File.Open(sConfig, FileMode.Open))
@@ -426,6 +429,8 @@ Partial Public Class Form1
                     End If
 
                 End Using
+                'set display before loading
+                BaseStatus.Text = "Loading Config"
                 ConfigPanel.Visible = False
 
             End If
@@ -440,8 +445,6 @@ Partial Public Class Form1
             results = Nothing
             PS.Commands.Clear()
 
-            ' The name comes from the label set by the subscription handler.
-            strSubscriptionName = LabSubName.Text
             BaseStatus.Text = "Loading Resource Groups"
 
             'get NRG and LA ID and Location
@@ -474,6 +477,7 @@ Partial Public Class Form1
             BaseStatus.Text = ""
             ConfigPanel.BringToFront()
             ConfigPanel.Visible = True
+            openconfig = 0
             Exit Sub
 
 
@@ -482,6 +486,8 @@ Partial Public Class Form1
         LabConfigName.Text = strConfig
         CBTenantID.Text = strTenantID
         CBSubscriptionID.Text = strSubscriptionID
+        ' The name comes from the label set by the subscription handler.
+        strSubscriptionName = LabSubName.Text
 
         ' Each loaded value is added to its list so the control can show it. With openconfig = 1
         ' the lists are not refilled from Azure.
@@ -705,6 +711,7 @@ Partial Public Class Form1
                 PS.Commands.Clear()
 
                 MsgBox(ex.Message, vbExclamation)
+                Exit Sub
             End Try
 
             Dim powerstate As String = results(0).Members("PowerState").Value
@@ -762,6 +769,7 @@ Partial Public Class Form1
 
         Catch ex As Exception
             PS.Commands.Clear()
+            PS2.Commands.Clear()
             MsgBox(ex.Message, vbExclamation)
         End Try
 

@@ -43,6 +43,7 @@ Partial Public Class Form1
                 ' AddScript appends to Commands. Clearing here stops a failed script from running
                 ' again with the next invoke.
                 PS2.Commands.Clear()
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             End Try
             Thread.Sleep(1000)
             currentnode = SShotsnode
@@ -60,15 +61,17 @@ Partial Public Class Form1
         Dim strPS As String
         If selectednodeType = "VM" Then
             Dim strVMID As String = VMIDVal.Text
+            Dim strPowerstate As String
             Try
                 PS.AddScript("Get-AzVM -name " & QuotePS(selectednodeText) & " -status")
                 results = PS.Invoke()
                 PS.Commands.Clear()
+                strPowerstate = results(0).Members("PowerState").Value
             Catch ex As Exception
                 PS.Commands.Clear()
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+                Exit Sub
             End Try
-            Dim strPowerstate As String = results(0).Members("PowerState").Value
             ' Image capture is allowed only from a stopped or deallocated machine. The comparison
             ' ignores case.
             If LCase(strPowerstate) = "vm deallocated" Or LCase(strPowerstate) = "vm stopped" Then
@@ -124,7 +127,10 @@ Partial Public Class Form1
                 AZTreeView.SelectedNode = VMsnode
                 AZTreeView.Enabled = True
             Catch ex As Exception
+                PS.Commands.Clear()
                 PS2.Commands.Clear()
+                FormCreateImage.Dispose()
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             End Try
             results = Nothing
             Thread.Sleep(1000)
@@ -183,6 +189,7 @@ Partial Public Class Form1
             Catch ex As Exception
                 PS.Commands.Clear()
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+                Exit Sub
             End Try
             Dim strPowerstate As String = (results(0).Members("PowerState").Value)
             ' Restore requires exactly "VM deallocated". This is stricter than image capture,
@@ -204,6 +211,7 @@ Partial Public Class Form1
         Catch ex As Exception
             PS.Commands.Clear()
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            Exit Sub
         End Try
         ' An empty list ends here before the dialog opens, so the dialog never shows without a
         ' snapshot to pick.
@@ -229,9 +237,9 @@ Partial Public Class Form1
             Dim SnapshotName As String = FormRestoreSnapshot.RSnapshotName.Text
             FormRestoreSnapshot.Dispose()
             Try
-                ' The lookup is by name only across resource groups, and the first match's ID is
-                ' used as the copy source.
-                PS.AddScript("get-AZSnapshot -name " & QuotePS(SnapshotName))
+                ' The lookup is by name in the VM's resource group, where the list above came
+                ' from, and the match's ID is used as the copy source.
+                PS.AddScript("get-AZSnapshot -name " & QuotePS(SnapshotName) & " -ResourceGroupName " & QuotePS(VMRGVal.Text))
                 results = PS.Invoke()
                 PS.Commands.Clear()
                 Dim DiskID As String = (results(0).Members("ID").Value).ToString

@@ -46,7 +46,7 @@ Partial Public Class Form1
 
             'create nic
             Dim selsubnet As String = FormCreateVM.NewVMVirtSubnet.Text
-            Dim strsubnet As String = selsubnet.Split("-")(0)
+            Dim strsubnet As String = System.Text.RegularExpressions.Regex.Replace(selsubnet, "-[^-]*$", "")
             strosdisk = FormCreateVM.NewVMName.Text & "-OSDisk-" & datenow.ToString("yyyyMMMdd-HHmm")
             Dim snetid As Object
             Try
@@ -65,14 +65,15 @@ Partial Public Class Form1
                 Me.Cursor = Cursors.Default
                 MsgBox(ex.Message, vbExclamation)
                 MsgBox("Unable to create the NIC. Please check your permissions for Virtual Network: " & FormCreateVM.NewVMVirtNetwork.Text & " and the Resource Group", vbOKOnly, "Create VM")
+                FormCreateVM.Dispose()
                 Exit Sub
             End Try
 
             Dim AzVMcreate As String = Nothing
             Select Case FormCreateVM.NewVMImageSource.Text
                 Case "Azure Gallery"
-                    AzVMcreate = "$LocPass=ConvertTo-SecureString '" + FormCreateVM.NewVMLocalPwd.Text + "' -AsPlainText -Force;"
-                    AzVMcreate += "$LocalCreds = New-Object System.Management.Automation.PSCredential ('" + FormCreateVM.NewVMLocalAdmin.Text + "', $LocPass);"
+                    AzVMcreate = "$LocPass=ConvertTo-SecureString " + PSQuote(FormCreateVM.NewVMLocalPwd.Text) + " -AsPlainText -Force;"
+                    AzVMcreate += "$LocalCreds = New-Object System.Management.Automation.PSCredential (" + PSQuote(FormCreateVM.NewVMLocalAdmin.Text) + ", $LocPass);"
                     AzVMcreate += "$VirtualMachine = New-AzVMConfig -VMName " + FormCreateVM.NewVMName.Text + " -VMSize " + FormCreateVM.NewVMSize.Text + ";"
                     If FormCreateVM.NewVMSecType.Text = "TrustedLaunch" Then
                         AzVMcreate += "$VirtualMachine = Set-AzVMSecurityProfile -VM $VirtualMachine -SecurityType " + FormCreateVM.NewVMSecType.Text + ";"
@@ -83,8 +84,8 @@ Partial Public Class Form1
                     AzVMcreate += "$VirtualMachine = Set-AzVMOperatingSystem -VM $VirtualMachine -Windows -ComputerName " + FormCreateVM.NewVMName.Text + " -ProvisionVMAgent -Credential $LocalCreds;"
                     AzVMcreate += "$VirtualMachine = Add-AzVMNetworkInterface -VM $VirtualMachine -Id " + NICID + " -DeleteOption Delete;"
                 Case "Managed Image"
-                    AzVMcreate = "$LocPass=ConvertTo-SecureString '" + FormCreateVM.NewVMLocalPwd.Text + "' -AsPlainText -Force;"
-                    AzVMcreate += "$LocalCreds = New-Object System.Management.Automation.PSCredential ('" + FormCreateVM.NewVMLocalAdmin.Text + "', $LocPass);"
+                    AzVMcreate = "$LocPass=ConvertTo-SecureString " + PSQuote(FormCreateVM.NewVMLocalPwd.Text) + " -AsPlainText -Force;"
+                    AzVMcreate += "$LocalCreds = New-Object System.Management.Automation.PSCredential (" + PSQuote(FormCreateVM.NewVMLocalAdmin.Text) + ", $LocPass);"
                     AzVMcreate += "$VirtualMachine = New-AzVMConfig -VMName " + FormCreateVM.NewVMName.Text + " -VMSize " + FormCreateVM.NewVMSize.Text + ";"
                     AzVMcreate += "$CustomSourceImageUri=(get-AzImage -name " + FormCreateVM.NewVMSource.Text + ").id;"
                     AzVMcreate += "$VirtualMachine = Set-AzVMSourceImage -VM $VirtualMachine -Id $CustomSourceImageUri;"
@@ -95,8 +96,8 @@ Partial Public Class Form1
                     AzVMcreate += "$VirtualMachine = Add-AzVMNetworkInterface -VM $VirtualMachine -Id " + NICID + " -DeleteOption Delete;"
                 Case "Compute Gallery"
                     If FormCreateVM.NewVMImageVersion.Text <> "Specialized" Then
-                        AzVMcreate = "$LocPass=ConvertTo-SecureString '" + FormCreateVM.NewVMLocalPwd.Text + "' -AsPlainText -Force;"
-                        AzVMcreate += "$LocalCreds = New-Object System.Management.Automation.PSCredential ('" + FormCreateVM.NewVMLocalAdmin.Text + "', $LocPass);"
+                        AzVMcreate = "$LocPass=ConvertTo-SecureString " + PSQuote(FormCreateVM.NewVMLocalPwd.Text) + " -AsPlainText -Force;"
+                        AzVMcreate += "$LocalCreds = New-Object System.Management.Automation.PSCredential (" + PSQuote(FormCreateVM.NewVMLocalAdmin.Text) + ", $LocPass);"
                     End If
                     AzVMcreate += "$VirtualMachine = New-AzVMConfig -VMName " + FormCreateVM.NewVMName.Text + " -VMSize " + FormCreateVM.NewVMSize.Text + ";"
                     If FormCreateVM.NewVMSecType.Text = "TrustedLaunch" Then
@@ -143,8 +144,8 @@ Partial Public Class Form1
                         'add extension for rename
                         If FormCreateVM.NewVMJoinADDomain.Checked = True Then
                             fileuri = "https://scripts.example/AVDManage/AVD-Turbo5.ps1"
-                            AzVMcreate += "$Settings = @{""fileUris""=,""" + fileuri + """ ; ""ADDomain""='" + FormCreateVM.NewVMJoinADDomainName.Text + "' ; ""ADAdmin""='" + FormCreateVM.NewVMJoinADUser.Text + "'; ""OU""='" + FormCreateVM.NewVMJoinOrgUnit.Text + "'};"
-                            AzVMcreate += "$PSettings = @{""commandToExecute""=""powershell.exe -ExecutionPolicy ByPass -NoProfile -NoLogo -NoProfile -NoLogo -File AVD-Turbo5.ps1 -Rename " + strrename + " -ADDomain " + FormCreateVM.NewVMJoinADDomainName.Text + " -OU " + FormCreateVM.NewVMJoinOrgUnit.Text + " -ADAdmin " + FormCreateVM.NewVMJoinADUser.Text + " -ADAdminPW " + FormCreateVM.NewVMJoinADUserPwd.Text + """};"
+                            AzVMcreate += "$Settings = @{""fileUris""=,""" + fileuri + """ ; ""ADDomain""=" + PSQuote(FormCreateVM.NewVMJoinADDomainName.Text) + " ; ""ADAdmin""=" + PSQuote(FormCreateVM.NewVMJoinADUser.Text) + "; ""OU""=" + PSQuote(FormCreateVM.NewVMJoinOrgUnit.Text) + "};"
+                            AzVMcreate += "$PSettings = @{""commandToExecute""=" + PSQuote("powershell.exe -ExecutionPolicy ByPass -NoProfile -NoLogo -NoProfile -NoLogo -File AVD-Turbo5.ps1 -Rename " + strrename + " -ADDomain " + CmdArg(FormCreateVM.NewVMJoinADDomainName.Text) + " -OU " + CmdArg(FormCreateVM.NewVMJoinOrgUnit.Text) + " -ADAdmin " + CmdArg(FormCreateVM.NewVMJoinADUser.Text) + " -ADAdminPW " + CmdArg(FormCreateVM.NewVMJoinADUserPwd.Text)) + "};"
                             AzVMcreate += "$VirtualMachine=Set-AzVMExtension -Name 'AVDTurbo' -VMName " + FormCreateVM.NewVMName.Text + " -ResourceGroupName " + FormCreateVM.NewVMRG.Text + " -Publisher Microsoft.Compute -Type CustomScriptExtension -TypeHandlerVersion 1.10 -Settings $Settings -ProtectedSettings $PSettings;"
                         Else
                             fileuri = "https://scripts.example/AVDManage/AVD-Turbo5.ps1"
@@ -156,8 +157,8 @@ Partial Public Class Form1
                         strrename = "N"
                         If FormCreateVM.NewVMJoinADDomain.Checked = True Then
                             fileuri = "https://scripts.example/AVDManage/AVD-Turbo5.ps1"
-                            AzVMcreate += "$Settings = @{""fileUris""=,""" + fileuri + """ ; ""ADDomain""='" + FormCreateVM.NewVMJoinADDomainName.Text + "' ; ""ADAdmin""='" + FormCreateVM.NewVMJoinADUser.Text + "'; ""OU""='" + FormCreateVM.NewVMJoinOrgUnit.Text + "'};"
-                            AzVMcreate += "$PSettings = @{""commandToExecute""=""powershell.exe -ExecutionPolicy ByPass -NoProfile -NoLogo -NoProfile -NoLogo -File AVD-Turbo5.ps1 -Rename " + strrename + " -ADDomain " + FormCreateVM.NewVMJoinADDomainName.Text + " -OU " + FormCreateVM.NewVMJoinOrgUnit.Text + " -ADAdmin " + FormCreateVM.NewVMJoinADUser.Text + " -ADAdminPW " + FormCreateVM.NewVMJoinADUserPwd.Text + """};"
+                            AzVMcreate += "$Settings = @{""fileUris""=,""" + fileuri + """ ; ""ADDomain""=" + PSQuote(FormCreateVM.NewVMJoinADDomainName.Text) + " ; ""ADAdmin""=" + PSQuote(FormCreateVM.NewVMJoinADUser.Text) + "; ""OU""=" + PSQuote(FormCreateVM.NewVMJoinOrgUnit.Text) + "};"
+                            AzVMcreate += "$PSettings = @{""commandToExecute""=" + PSQuote("powershell.exe -ExecutionPolicy ByPass -NoProfile -NoLogo -NoProfile -NoLogo -File AVD-Turbo5.ps1 -Rename " + strrename + " -ADDomain " + CmdArg(FormCreateVM.NewVMJoinADDomainName.Text) + " -OU " + CmdArg(FormCreateVM.NewVMJoinOrgUnit.Text) + " -ADAdmin " + CmdArg(FormCreateVM.NewVMJoinADUser.Text) + " -ADAdminPW " + CmdArg(FormCreateVM.NewVMJoinADUserPwd.Text)) + "};"
                             AzVMcreate += "$VirtualMachine=Set-AzVMExtension -Name 'AVDTurbo' -VMName " + FormCreateVM.NewVMName.Text + " -ResourceGroupName " + FormCreateVM.NewVMRG.Text + " -Publisher Microsoft.Compute -Type CustomScriptExtension -TypeHandlerVersion 1.10 -Settings $Settings -ProtectedSettings $PSettings;"
                         End If
                 End Select

@@ -42,6 +42,7 @@ Partial Public Class Form1
             PS.Commands.Clear()
             Me.Cursor = Cursors.Default
             MsgBox(ex.Message, vbExclamation)
+            Exit Sub
         End Try
 
         For Each resultItem As PSObject In results
@@ -83,7 +84,7 @@ Partial Public Class Form1
             Dim bvnet As Boolean = False
 
             arrSubnet = FormCreateVSS.NewVSVirtSubnet.Text.Split(New Char() {"-"c})
-            strVNet = arrSubnet(0)
+            strVNet = Regex.Replace(FormCreateVSS.NewVSVirtSubnet.Text, "-[^-]*$", "")
 
             ' The dialog can stay open for any length of time, so tokens are checked again before
             ' the next call.
@@ -316,11 +317,10 @@ Partial Public Class Form1
                     AVDDeployScriptFileUri = "@(" + """" + "https://raw.githubusercontent.com/MidaZa/AVDManage/refs/heads/main/AVD-Turbo5.ps1" + """" + "," + """" +
                         "https://raw.githubusercontent.com/MidaZa/AVDManage/refs/heads/main/AVD-EntraReg.ps1" + """" + ")"
                     Script = Script + "$Settings = @{" + """fileUris""=" + AVDDeployScriptFileUri + ";" + """ADDomain""=" + PSLiteral(FormCreateVSS.NewVMJoinADDomainName.Text) + ";" + """ADAdmin""=" + PSLiteral(FormCreateVSS.NewVMJoinADUser.Text) + ";" + """OU""=" + PSLiteral(FormCreateVSS.NewVMJoinOrgUnit.Text) + "};"
-                    ' The command is built as one single-quoted literal with its values joined by
-                    ' single spaces and no quotes of their own. Each value must be a single token
-                    ' to reach the script as one argument. The password goes only into
-                    ' ProtectedSetting, never into the public $Settings.
-                    Script = Script + "$PSettings = @{" + """commandToExecute""=" + PSLiteral("powershell.exe -ExecutionPolicy ByPass -NoProfile -NoLogo -File AVD-Turbo5.ps1 -Rename " + specialized + " -EntraJoin N -EntraDNSSuffix None -ADDomain " + FormCreateVSS.NewVMJoinADDomainName.Text + " -OU " + FormCreateVSS.NewVMJoinOrgUnit.Text + " -ADAdmin " + FormCreateVSS.NewVMJoinADUser.Text + " -ADAdminPW " + FormCreateVSS.NewVMJoinADUserPwd.Text) + "};"
+                    ' The command is built as one single-quoted literal with its typed values each
+                    ' quoted by CmdArg, so each reaches the script as one argument. The password
+                    ' goes only into ProtectedSetting, never into the public $Settings.
+                    Script = Script + "$PSettings = @{" + """commandToExecute""=" + PSLiteral("powershell.exe -ExecutionPolicy ByPass -NoProfile -NoLogo -File AVD-Turbo5.ps1 -Rename " + specialized + " -EntraJoin N -EntraDNSSuffix None -ADDomain " + CmdArg(FormCreateVSS.NewVMJoinADDomainName.Text) + " -OU " + CmdArg(FormCreateVSS.NewVMJoinOrgUnit.Text) + " -ADAdmin " + CmdArg(FormCreateVSS.NewVMJoinADUser.Text) + " -ADAdminPW " + CmdArg(FormCreateVSS.NewVMJoinADUserPwd.Text)) + "};"
                     Script = Script + "Add-AzVmssExtension -VirtualMachineScaleSet $VMSS -Name AVDTurbo -Publisher Microsoft.Compute -Type CustomScriptExtension -TypeHandlerVersion 1.10 -Setting $Settings -ProtectedSetting $PSettings -AutoUpgradeMinorVersion $true;"
                 End If
                 '*****************************************************************************************************************************
@@ -331,7 +331,7 @@ Partial Public Class Form1
                     AVDDeployScriptFileUri = "@(" + """" + "https://raw.githubusercontent.com/MidaZa/AVDManage/refs/heads/main/AVD-Turbo5.ps1" + """" + "," + """" +
                         "https://raw.githubusercontent.com/MidaZa/AVDManage/refs/heads/main/AVD-EntraReg.ps1" + """" + ")"
                     Script = Script + "$Settings = @{" + """fileUris""=" + AVDDeployScriptFileUri + ";" + """ADDomain""=" + PSLiteral(FormCreateVSS.NewVMJoinADDomainName.Text) + ";" + """ADAdmin""=" + PSLiteral(FormCreateVSS.NewVMJoinADUser.Text) + ";" + """OU""=" + PSLiteral(FormCreateVSS.NewVMJoinOrgUnit.Text) + " ; " + """HostPool""=" + PSLiteral(FormCreateVSS.VSSAVDHostPools.Text) + " ; " + """AVDLogons""=" + PSLiteral(DisableAVDLogons) + "};"
-                    Script = Script + "$PSettings = @{" + """commandToExecute""=" + PSLiteral("powershell.exe -ExecutionPolicy ByPass -NoProfile -NoLogo -File AVD-Turbo5.ps1 -Rename " + specialized + " -EntraJoin N -EntraDNSSuffix None -ADDomain " + FormCreateVSS.NewVMJoinADDomainName.Text + " -OU " + FormCreateVSS.NewVMJoinOrgUnit.Text + " -ADAdmin " + FormCreateVSS.NewVMJoinADUser.Text + " -ADAdminPW " + FormCreateVSS.NewVMJoinADUserPwd.Text + " -HostPool " + FormCreateVSS.VSSAVDHostPools.Text + " -RG " + strWVDRG + " -AVDLogons " + DisableAVDLogons + " -ClientID " + strAVDJoinAppID + " -SubjectID " + strUMIsubject + " -TenantID " + strTenantID + " -SubID " + strSubscriptionID + " -Audience " + audience2 + " -issuer " + issuer2 + " -ExchURI " + exchangeURI2 + " -scope " + scope2 + " -cat " + clientassertiontype2 + " -creds " + granttype2) + "};"
+                    Script = Script + "$PSettings = @{" + """commandToExecute""=" + PSLiteral("powershell.exe -ExecutionPolicy ByPass -NoProfile -NoLogo -File AVD-Turbo5.ps1 -Rename " + specialized + " -EntraJoin N -EntraDNSSuffix None -ADDomain " + CmdArg(FormCreateVSS.NewVMJoinADDomainName.Text) + " -OU " + CmdArg(FormCreateVSS.NewVMJoinOrgUnit.Text) + " -ADAdmin " + CmdArg(FormCreateVSS.NewVMJoinADUser.Text) + " -ADAdminPW " + CmdArg(FormCreateVSS.NewVMJoinADUserPwd.Text) + " -HostPool " + FormCreateVSS.VSSAVDHostPools.Text + " -RG " + strWVDRG + " -AVDLogons " + DisableAVDLogons + " -ClientID " + strAVDJoinAppID + " -SubjectID " + strUMIsubject + " -TenantID " + strTenantID + " -SubID " + strSubscriptionID + " -Audience " + audience2 + " -issuer " + issuer2 + " -ExchURI " + exchangeURI2 + " -scope " + scope2 + " -cat " + clientassertiontype2 + " -creds " + granttype2) + "};"
                     Script = Script + "Add-AzVmssExtension -VirtualMachineScaleSet $VMSS -Name AVDTurbo -Publisher Microsoft.Compute -Type CustomScriptExtension -TypeHandlerVersion 1.10 -Setting $Settings -ProtectedSetting $PSettings -AutoUpgradeMinorVersion $true;"
                 End If
                 '*****************************************************************************************************************************
@@ -444,6 +444,15 @@ Partial Public Class Form1
     Private Shared Function PSLiteral(value As String) As String
         If value Is Nothing Then value = ""
         Return "'" + System.Management.Automation.Language.CodeGeneration.EscapeSingleQuotedStringContent(value) + "'"
+    End Function
+
+    ''' <summary>
+    ''' Returns the value as one argument of a Windows command line: in double quotes, with its
+    ''' double quotes and the backslashes before them or at its end escaped. For example,
+    ''' My "Pass" becomes "My \"Pass\"", and Nothing becomes "".
+    ''' </summary>
+    Private Shared Function CmdArg(value As String) As String
+        Return """" + Regex.Replace(If(value, ""), "(\\*)(""|$)", Function(m) m.Groups(1).Value + m.Groups(1).Value + If(m.Groups(2).Value = "", "", "\""")) + """"
     End Function
 
 End Class

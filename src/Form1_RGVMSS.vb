@@ -37,6 +37,7 @@ Partial Public Class Form1
         Catch ex As Exception
             PS.Commands.Clear()
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            Exit Sub
         End Try
         If LicValid = "True" Then FormCreateVSS.NewVMImageSource.Items.Add("Compute Gallery")
 
@@ -214,16 +215,16 @@ Partial Public Class Form1
                 ' AD JOIN NO AVD
                 fileUrl = "@(""https://raw.githubusercontent.com/QuavavexLimited/AVDManage/refs/heads/main/AVD-Turbo5.ps1"",""https://raw.githubusercontent.com/QuavavexLimited/AVDManage/refs/heads/main/AVD-EntraReg.ps1"")"
                 strVMSS = strVMSS & "$ErrorActionPreference='SilentlyContinue';Remove-AzVmssExtension -VirtualMachineScaleSet $vmss -Name AVDTurbo -ErrorAction SilentlyContinue;Remove-AzVmssExtension -VirtualMachineScaleSet $vmss -Name Join-AD -ErrorAction SilentlyContinue;"
-                strVMSS = strVMSS & "$Settings = @{""fileUris""=" & fileUrl & ";""ADDomain""='" & FormCreateVSS.NewVMJoinADDomainName.Text & "';""ADAdmin""='" & FormCreateVSS.NewVMJoinADUser.Text & "';""OU""='" & FormCreateVSS.NewVMJoinOrgUnit.Text & "'};"
-                strVMSS = strVMSS & "$PSettings = @{""commandToExecute""=""powershell.exe -ExecutionPolicy ByPass -NoProfile -NoLogo -File AVD-Turbo5.ps1 -Rename " & strNewComputerName & " -EntraJoin N -EntraDNSSuffix None -ADDomain " & FormCreateVSS.NewVMJoinADDomainName.Text & " -OU " & FormCreateVSS.NewVMJoinOrgUnit.Text & " -ADAdmin " & FormCreateVSS.NewVMJoinADUser.Text & " -ADAdminPW " & FormCreateVSS.NewVMJoinADUserPwd.Text & """};"
+                strVMSS = strVMSS & "$Settings = @{""fileUris""=" & fileUrl & ";""ADDomain""=" & PSQuote(FormCreateVSS.NewVMJoinADDomainName.Text) & ";""ADAdmin""=" & PSQuote(FormCreateVSS.NewVMJoinADUser.Text) & ";""OU""=" & PSQuote(FormCreateVSS.NewVMJoinOrgUnit.Text) & "};"
+                strVMSS = strVMSS & "$PSettings = @{""commandToExecute""=" & PSQuote("powershell.exe -ExecutionPolicy ByPass -NoProfile -NoLogo -File AVD-Turbo5.ps1 -Rename " & strNewComputerName & " -EntraJoin N -EntraDNSSuffix None -ADDomain " & CmdArg(FormCreateVSS.NewVMJoinADDomainName.Text) & " -OU " & CmdArg(FormCreateVSS.NewVMJoinOrgUnit.Text) & " -ADAdmin " & CmdArg(FormCreateVSS.NewVMJoinADUser.Text) & " -ADAdminPW " & CmdArg(FormCreateVSS.NewVMJoinADUserPwd.Text)) & "};"
                 strVMSS = strVMSS & "Add-AzVmssExtension -VirtualMachineScaleSet $VMSS -Name AVDTurbo -Publisher Microsoft.Compute -Type CustomScriptExtension -TypeHandlerVersion 1.10 -Setting $Settings -ProtectedSetting $PSettings -AutoUpgradeMinorVersion $true;"
                 strVMSS = strVMSS & "Update-Azvmss -ResourceGroupName" & Space(1) & strSSRG & Space(1) & "-VMScaleSetName" & Space(1) & "" & CurrentScaleSet & Space(1) & "-VirtualMachineScaleSet $vmss;"
             End If
             If FormCreateVSS.NewVMJoinADDomain.Checked = True And FormCreateVSS.VSSAVDHostPools.Text.Length > 0 Then
                 fileUrl = "@(""https://raw.githubusercontent.com/QuavavexLimited/AVDManage/refs/heads/main/AVD-Turbo5.ps1"",""https://raw.githubusercontent.com/QuavavexLimited/AVDManage/refs/heads/main/AVD-EntraReg.ps1"")"
                 strVMSS = strVMSS & "$ErrorActionPreference='SilentlyContinue';Remove-AzVmssExtension -VirtualMachineScaleSet $vmss -Name AVDTurbo -ErrorAction SilentlyContinue;Remove-AzVmssExtension -VirtualMachineScaleSet $vmss -Name Join-AD -ErrorAction SilentlyContinue;"
-                strVMSS = strVMSS & "$Settings = @{""fileUris""=" & fileUrl & ";""ADDomain""='" & FormCreateVSS.NewVMJoinADDomainName.Text & "';""ADAdmin""='" & FormCreateVSS.NewVMJoinADUser.Text & "';""OU""='" & FormCreateVSS.NewVMJoinOrgUnit.Text & "' ; ""HostPool""='" & FormCreateVSS.VSSAVDHostPools.Text & "' ; ""AVDLogons""='" & strAVDLogons & "'};"
-                strVMSS = strVMSS & "$PSettings = @{""commandToExecute""=""powershell.exe -ExecutionPolicy ByPass -NoProfile -NoLogo -File AVD-Turbo5.ps1 -Rename " & strNewComputerName & " -EntraJoin N -EntraDNSSuffix None -ADDomain " & FormCreateVSS.NewVMJoinADDomainName.Text & " -OU " & FormCreateVSS.NewVMJoinOrgUnit.Text & " -ADAdmin " & FormCreateVSS.NewVMJoinADUser.Text & " -ADAdminPW " & FormCreateVSS.NewVMJoinADUserPwd.Text & " -HostPool " & FormCreateVSS.VSSAVDHostPools.Text & " -RG " & strWVDRG & " -AVDLogons " & strAVDLogons & " -ClientID " + strAVDJoinAppID + " -SubjectID " + strUMIsubject + " -TenantID " + strTenantID + " -SubID " + strSubscriptionID + " -Audience " + Audience + " -issuer " + issuer + " -ExchURI " + ExchURI + " -scope " + scope + " -cat " + cat + " -creds " & creds & """};"
+                strVMSS = strVMSS & "$Settings = @{""fileUris""=" & fileUrl & ";""ADDomain""=" & PSQuote(FormCreateVSS.NewVMJoinADDomainName.Text) & ";""ADAdmin""=" & PSQuote(FormCreateVSS.NewVMJoinADUser.Text) & ";""OU""=" & PSQuote(FormCreateVSS.NewVMJoinOrgUnit.Text) & " ; ""HostPool""='" & FormCreateVSS.VSSAVDHostPools.Text & "' ; ""AVDLogons""='" & strAVDLogons & "'};"
+                strVMSS = strVMSS & "$PSettings = @{""commandToExecute""=" & PSQuote("powershell.exe -ExecutionPolicy ByPass -NoProfile -NoLogo -File AVD-Turbo5.ps1 -Rename " & strNewComputerName & " -EntraJoin N -EntraDNSSuffix None -ADDomain " & CmdArg(FormCreateVSS.NewVMJoinADDomainName.Text) & " -OU " & CmdArg(FormCreateVSS.NewVMJoinOrgUnit.Text) & " -ADAdmin " & CmdArg(FormCreateVSS.NewVMJoinADUser.Text) & " -ADAdminPW " & CmdArg(FormCreateVSS.NewVMJoinADUserPwd.Text) & " -HostPool " & FormCreateVSS.VSSAVDHostPools.Text & " -RG " & strWVDRG & " -AVDLogons " & strAVDLogons & " -ClientID " + strAVDJoinAppID + " -SubjectID " + strUMIsubject + " -TenantID " + strTenantID + " -SubID " + strSubscriptionID + " -Audience " + Audience + " -issuer " + issuer + " -ExchURI " + ExchURI + " -scope " + scope + " -cat " + cat + " -creds " & creds) & "};"
                 strVMSS = strVMSS & "Add-AzVmssExtension -VirtualMachineScaleSet $VMSS -Name AVDTurbo -Publisher Microsoft.Compute -Type CustomScriptExtension -TypeHandlerVersion 1.10 -Setting $Settings -ProtectedSetting $PSettings -AutoUpgradeMinorVersion $true;"
                 strVMSS = strVMSS & "Update-Azvmss -ResourceGroupName" & Space(1) & strSSRG & Space(1) & "-VMScaleSetName" & Space(1) & "" & CurrentScaleSet & Space(1) & "-VirtualMachineScaleSet $vmss -IdentityType UserAssigned -IdentityId " + strUMIResourceID + ";"
             End If
@@ -268,7 +269,7 @@ Partial Public Class Form1
                     If NewImageID IsNot Nothing AndAlso NewImageID <> VMSSIMAGEID.Text Then strVMSS = strVMSS & "Update-Azvmss -ResourceGroupName" & Space(1) & strSSRG & Space(1) & "-VMScaleSetName" & Space(1) & "" & CurrentScaleSet & Space(1) & "-VirtualMachineScaleSet $vmss -ImageReferenceId " + NewImageID + ";"
                     Exit Select
                 Case "Azure Gallery"
-                    If FormCreateVSS.NewVMImageVersion.Text <> VSSVMImageID.Text And VSSVMImageID.Text <> "N/A" Then strVMSS = strVMSS & "Update-Azvmss -ResourceGroupName" & Space(1) & strSSRG & Space(1) & "-VMScaleSetName" & Space(1) & "" & CurrentScaleSet & Space(1) & "-ImageReferencePublisher " & FormCreateVSS.NewVMAzurePublisher.Text & " -ImageReferenceOffer " & FormCreateVSS.NewVMAzureOffer.Text & " -ImageReferenceSKU " & FormCreateVSS.NewVMAzureSKU.Text & " -ImageReferenceVersion " & FormCreateVSS.NewVMAzureSKUVersion.Text & ";"
+                    If FormCreateVSS.NewVMAzureSKUVersion.Text <> VSSVMImageID.Text And VSSVMImageID.Text <> "N/A" Then strVMSS = strVMSS & "Update-Azvmss -ResourceGroupName" & Space(1) & strSSRG & Space(1) & "-VMScaleSetName" & Space(1) & "" & CurrentScaleSet & Space(1) & "-ImageReferencePublisher " & FormCreateVSS.NewVMAzurePublisher.Text & " -ImageReferenceOffer " & FormCreateVSS.NewVMAzureOffer.Text & " -ImageReferenceSKU " & FormCreateVSS.NewVMAzureSKU.Text & " -ImageReferenceVersion " & FormCreateVSS.NewVMAzureSKUVersion.Text & ";"
                     Exit Select
                 Case "Compute Gallery"
                     Try
@@ -278,6 +279,7 @@ Partial Public Class Form1
                         NewImageID = results(0).Members("Id").Value.ToString
                     Catch ex As Exception
                         PS.Commands.Clear()
+                        MsgBox(ex.Message, MsgBoxStyle.Exclamation)
                     End Try
                     If NewImageID IsNot Nothing AndAlso NewImageID <> VMSSIMAGEID.Text Then strVMSS = strVMSS & "Update-Azvmss -ResourceGroupName" & Space(1) & strSSRG & Space(1) & "-VMScaleSetName" & Space(1) & "" & CurrentScaleSet & Space(1) & "-VirtualMachineScaleSet $vmss -ImageReferenceId " + NewImageID + ";"
             End Select
@@ -293,7 +295,7 @@ Partial Public Class Form1
             Dim strHostPool As String = VSSWVDHostPool.Text
             If AddedInstances < VMInstances Then
                 strDeleteEntraHosts = "$at=(Get-AzAccessToken -ResourceTypeName MSGraph).Token;Connect-MgGraph -AccessToken $at;"
-                If RemoveVMs.Count > 0 Then
+                If RemoveVMs IsNot Nothing AndAlso RemoveVMs.Count > 0 Then
                     Try
                         strDeleteVMs = "remove-azvmss -ResourceGroupName" & Space(1) & strSSRG & Space(1) & "-VMScaleSetName" & Space(1) & "" & CurrentScaleSet & Space(1) & "-InstanceId "
                         For Each RemoveVM In RemoveVMs

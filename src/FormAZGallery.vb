@@ -48,7 +48,9 @@ Public Class FormAZGallery
             End If
 
         Catch ex As Exception
+            Form1.PS.Commands.Clear()
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            Exit Sub
         End Try
 
 

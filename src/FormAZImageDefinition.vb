@@ -168,7 +168,9 @@ Public Class FormAZImageDefinition
             Next
 
         Catch ex As Exception
+            Form1.PS.Commands.Clear()
             MsgBox(ex.Message, 48)
+            Exit Sub
         End Try
 
         ' Reached when no check above exits early. The caller then sees OK.

@@ -27,7 +27,9 @@ Public Class FormCreateAZImageVersion
             Results = Form1.PS.Invoke()
             Form1.PS.Commands.Clear()
         Catch ex As Exception
+            Form1.PS.Commands.Clear()
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            Exit Sub
         End Try
         ' Uses the resource group of the first gallery returned for this name.
         RGName = Results.Item(0).Members("ResourceGroupName").Value
@@ -44,7 +46,9 @@ Public Class FormCreateAZImageVersion
             Results = Form1.PS.Invoke()
             Form1.PS.Commands.Clear()
         Catch ex As Exception
+            Form1.PS.Commands.Clear()
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            Exit Sub
         End Try
 
         ' load all image definitions in combo box
@@ -108,7 +112,9 @@ Public Class FormCreateAZImageVersion
             Results = Form1.PS.Invoke()
             Form1.PS.Commands.Clear()
         Catch ex As Exception
+            Form1.PS.Commands.Clear()
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            Exit Sub
         End Try
         RGName = Results.Item(0).Members("ResourceGroupName").Value
         ' Get Image definitions matching gallery name
@@ -118,7 +124,9 @@ Public Class FormCreateAZImageVersion
             Results = Form1.PS.Invoke()
             Form1.PS.Commands.Clear()
         Catch ex As Exception
+            Form1.PS.Commands.Clear()
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            Exit Sub
         End Try
         ' ToString gives the state name that the TextChanged handler compares, for example
         ' "Generalized".

@@ -46,6 +46,7 @@ Public Class FormCreateVM
                     NewVMRG.Text = Form1.strMasterRG
                 Next
             Catch ex As Exception
+                Form1.PS.Commands.Clear()
             End Try
         Else
             NewVMRG.Items.Add(Form1.strMasterRG)
@@ -293,6 +294,8 @@ Public Class FormCreateVM
         Me.NewVMmem.Text = ""
         Me.NewVMOSDiskSize.Text = ""
         Me.NewVMResDiskSize.Text = ""
+        Me.NewVMNVMEDiskSize.Text = ""
+        Me.NewVMDISKC.Text = ""
         NewVMIOPS.Text = ""
         NewVMXLNIC.Checked = False
         NewVMXLNIC.Enabled = False
@@ -365,7 +368,6 @@ Public Class FormCreateVM
                 NewVMAzurePublisher.Items.Clear()
                 NewVMAzurePublisher.Items.Add("microsoftwindowsdesktop")
                 NewVMAzurePublisher.Items.Add("microsoftwindowsserver")
-                NewVMSecType.Text = "Standard"
             Case "Managed Image"
                 NewVMSecType.Text = "Standard"
                 NewVMSecType.Enabled = False
@@ -648,7 +650,7 @@ Public Class FormCreateVM
                     ' Selecting the stored size fires NewVMSize_SelectedIndexChanged, which fills
                     ' the spec labels.
                     If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultVM", Nothing) <> Nothing Then
-                        NewVMSize.SelectedItem = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultVM", Nothing).ToString
+                        NewVMSize.SelectedItem = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultVM", Nothing)
                     End If
                 Catch ex As Exception
                     MsgBox(ex.Message, vbExclamation)
@@ -663,7 +665,7 @@ Public Class FormCreateVM
                         End If
                     Next
                     If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultVM", Nothing) <> Nothing Then
-                        NewVMSize.SelectedItem = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultVM", Nothing).ToString
+                        NewVMSize.SelectedItem = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultVM", Nothing)
                     End If
                 Catch ex As Exception
                     MsgBox(ex.Message, vbExclamation)
@@ -701,7 +703,7 @@ Public Class FormCreateVM
                         End If
                     Next
                     If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultVM", Nothing) <> Nothing Then
-                        NewVMSize.SelectedItem = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultVM", Nothing).ToString
+                        NewVMSize.SelectedItem = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultVM", Nothing)
                     End If
                 Catch ex As Exception
                     MsgBox(ex.Message, vbExclamation)
@@ -724,7 +726,7 @@ Public Class FormCreateVM
                         End If
                     Next
                     If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultVM", Nothing) <> Nothing Then
-                        NewVMSize.SelectedItem = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultVM", Nothing).ToString
+                        NewVMSize.SelectedItem = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultVM", Nothing)
                     End If
                     Me.Cursor = Cursors.Default
                 Catch ex As Exception

@@ -203,15 +203,15 @@ Public Class FormCreateVSS
         'VMNamprefix check for Gallery Img, Managed Image or Generalized Source Img Verstion 
         If (NewVMImageSource.Text  = "Azure Gallery" Or NewVMImageSource.Text  = "Managed Image" Or NewVMImageVersion.text = "Generalized") AndAlso NewVSVMNamePrefix.Text.length < 1 then
             MsgBox("Please provide a VM Name Prefix", 0, Me.Text)
-            For Each c As Char In NewVSVMNamePrefix.Text
-                If Not Regex.IsMatch(c, "[A-Za-z0-9-]") Then
-                    MsgBox("Invalid Name. VM names can only contain AlphaNumeric characters And hyphens.", 0, Me.Text)
-                    Exit Sub
-                End If
-            Next
             NewVSVMNamePrefix.Select()
             Exit Sub
         End If
+        For Each c As Char In NewVSVMNamePrefix.Text
+            If Not Regex.IsMatch(c, "[A-Za-z0-9-]") Then
+                MsgBox("Invalid Name. VM names can only contain AlphaNumeric characters And hyphens.", 0, Me.Text)
+                Exit Sub
+            End If
+        Next
         If NewVSUpdateMode.Text.length < 1 Then
             MsgBox("Please provide a Scale Set update mode", 0, Me.Text)
             NewVSUpdateMode.Select()
@@ -358,9 +358,10 @@ Public Class FormCreateVSS
     End Sub
 
     Private Sub NewVMImageSource_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles NewVMImageSource.SelectedIndexChanged
-        ' Only visibility is reset here. The text that the OK checks read keeps its last value
-        ' until another OsState lookup writes it.
+        ' The OS state is reset with its visibility, so the OK checks never read the state of
+        ' the source chosen before.
         NewVMImageVersion.Visible = false
+        NewVMImageVersion.Text = ""
         NewVSName.MaxLength  = 15
         NewVMAzurePublisher.Visible = false
         NewVMAzureOffer.Visible = false
@@ -564,12 +565,9 @@ Public Class FormCreateVSS
                     Form1.PS.AddScript("Get-AzGalleryImageDefinition -GalleryName " + PSQuote(azGallery) + " -ResourceGroupName " + PSQuote(azGalleryRG) + " -name " + PSQuote(azgalleryimdef) + " | Select -ExpandProperty Features | Where-Object {$_.Name -eq 'SecurityType'}")
                     PSOutput = Form1.PS.Invoke
                     Form1.PS.Commands.Clear()
-                    ' PSOutput(0) needs the definition to have a SecurityType feature. Without
-                    ' one, indexing throws, and the empty Catch below skips every remaining step,
-                    ' so OsState, the prefix state and the name length keep their earlier values.
-                    ' A value of None maps to Standard, because the list only offers Standard and
-                    ' TrustedLaunch.
-                    If PSOutput(0).Members("Value").Value = "None" Then
+                    ' A definition without a SecurityType feature, or with the value None, maps
+                    ' to Standard, because the list only offers Standard and TrustedLaunch.
+                    If PSOutput.Count = 0 OrElse PSOutput(0).Members("Value").Value = "None" Then
                         NewVSSecType.Text = "Standard"
                     Else
                         NewVSSecType.Text = PSOutput(0).Members("Value").Value.ToString
@@ -660,10 +658,9 @@ Public Class FormCreateVSS
                             End If
                         End If
                     Next
-                    ' If DefaultVM is missing, ToString on Nothing throws and the Catch shows the
-                    ' message, although the list is already filled. A stored name that is not in
-                    ' the list leaves nothing selected.
-                    NewVSVMSize.SelectedItem = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultVM", Nothing).ToString
+                    ' A missing DefaultVM, or a stored name that is not in the list, leaves
+                    ' nothing selected.
+                    NewVSVMSize.SelectedItem = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultVM", Nothing)
                 Catch ex As Exception
                     MsgBox(ex.Message, MsgBoxStyle.Exclamation)
                 End Try
@@ -674,7 +671,7 @@ Public Class FormCreateVSS
                             NewVSVMSize.Items.Add(vm.Members("Name").Value)
                         End If
                     Next
-                    NewVSVMSize.SelectedItem = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultVM", Nothing).ToString
+                    NewVSVMSize.SelectedItem = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultVM", Nothing)
                 Catch ex As Exception
                     MsgBox(ex.Message, MsgBoxStyle.Exclamation)
                 End Try
@@ -710,7 +707,7 @@ Public Class FormCreateVSS
                             End If
                         End If
                     Next
-                    NewVSVMSize.SelectedItem = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultVM", Nothing).ToString
+                    NewVSVMSize.SelectedItem = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultVM", Nothing)
                 Catch ex As Exception
                     MsgBox(ex.Message, MsgBoxStyle.Exclamation)
                 End Try
@@ -725,7 +722,7 @@ Public Class FormCreateVSS
                             End If
                         End If
                     Next
-                    NewVSVMSize.SelectedItem = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultVM", Nothing).ToString
+                    NewVSVMSize.SelectedItem = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultVM", Nothing)
                 Catch ex As Exception
                     MsgBox(ex.Message, MsgBoxStyle.Exclamation)
                 End Try
@@ -740,7 +737,7 @@ Public Class FormCreateVSS
                             End If
                         End If
                     Next
-                    NewVSVMSize.SelectedItem = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultVM", Nothing).ToString
+                    NewVSVMSize.SelectedItem = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultVM", Nothing)
                 Catch ex As Exception
                     MsgBox(ex.Message, MsgBoxStyle.Exclamation)
                 End Try
@@ -1058,10 +1055,11 @@ Public Class FormCreateVSS
                 Form1.PS.AddScript("Get-AzVMImage -Location " + PSQuote(Form1.strLocation) + " -PublisherName " + PSQuote(NewVMAzurePublisher.Text) + " -Offer " + PSQuote(NewVMAzureOffer.Text) + " -skus " + PSQuote(NewVMAzureSKU.Text) + " | Sort-Object -Property Version -Descending")
                 Dim PSOutput As Collection(Of PSObject) = Form1.PS.Invoke
                 Form1.PS.Commands.Clear()
-                ' No versions leaves the version list from the previous SKU in place.
+                ' No versions empties and hides the version list of the previous SKU.
                 If PSOutput.Count = 0 Then
                     MsgBox("There are currently no versions available of this image. Please select another Image.", 0, "Create Virtual Machine")
-                    NewVMImageVersion.Visible = False
+                    NewVMAzureSKUVersion.Items.Clear()
+                    NewVMAzureSKUVersion.Visible = False
                 Else
                     NewVMAzureSKUVersion.Items.Clear()
                     For Each vm In PSOutput

@@ -73,10 +73,9 @@ Public Class FormNewRBook
         End If
 
         Dim inputval = NewTaskName.Text
-        ' Each character is tested alone against the class of letters, digits, hyphen, slash and
-        ' whitespace.
+        ' Each character is tested alone against the class of letters, digits and hyphen.
         For Each pChar As String In inputval
-            If System.Text.RegularExpressions.Regex.IsMatch(pChar, ("[A-Za-z0-9-/\s/]")) = False Then
+            If System.Text.RegularExpressions.Regex.IsMatch(pChar, ("[A-Za-z0-9-]")) = False Then
                 MsgBox("Invalid Name. Runbook names can only contain AlphaNumeric characters and hyphens and cannot start with a hyphen.", vbOKOnly, "New Runbook")
                 Exit Sub
             End If
@@ -101,8 +100,10 @@ Public Class FormNewRBook
                     Exit Sub
                 End If
             Catch ex As Exception
-                ' A failed lookup only shows the message; validation continues.
+                ' A failed lookup shows the message and the dialog stays open.
+                Form1.PS.Commands.Clear()
                 MsgBox(ex.Message, vbExclamation)
+                Exit Sub
             End Try
         End If
 

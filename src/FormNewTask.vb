@@ -58,7 +58,9 @@ Public Class FormNewTask
                 Return
             End If
         Catch ex As Exception
+            Form1.PS.Commands.Clear()
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            Return
         End Try
 
         If Me.NewTaskRunBook.Text.Length < 1 Then
