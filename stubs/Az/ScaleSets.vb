@@ -129,7 +129,7 @@ Public Class AddAzVmssExtension
 
     Protected Overrides Sub ChangeProfile(profile As JObject)
         Items(Part(profile, "ExtensionProfile"), "Extensions").Add(New JObject From {{"Name", Name}, {"Publisher", Publisher}, {"Type", [Type]},
-            {"TypeHandlerVersion", TypeHandlerVersion}, {"AutoUpgradeMinorVersion", AutoUpgradeMinorVersion}, {"Settings", FromPS(Setting)}})
+            {"TypeHandlerVersion", TypeHandlerVersion}, {"AutoUpgradeMinorVersion", AutoUpgradeMinorVersion}, {"Settings", FromPS(Setting)}, {"ProtectedSettings", FromPS(ProtectedSetting)}})
     End Sub
 End Class
 

@@ -22,6 +22,12 @@ Public Class ConfigTests
 
     Public Sub PickSubscriptionShowsItsNameAndLocations()
         Pick("CBTenantID", "72f988bf-0000-4000-8000-00000000c0de")
+        ' A subscription that can no longer be selected is reported and the cursor comes back.
+        ResetState(Function(seed) seed.Replace("""Id"": ""5f1c2d3e-1111-4222-8333-944455556666""", """Id"": ""retired"""))
+        Assert.Single(Trigger(Sub() Ctl(Of ComboBox)("CBSubscriptionID").SelectedItem = "5f1c2d3e-1111-4222-8333-944455556666"))
+        Assert.Equal(Cursors.Default, UI(Function() App.Cursor))
+        ResetState()
+        Trigger(Sub() Ctl(Of ComboBox)("CBSubscriptionID").SelectedIndex = -1)
         Pick("CBSubscriptionID", "5f1c2d3e-1111-4222-8333-944455556666")
         Assert.Equal("Contoso AVD", Text("LabSubName"))
         Assert.Equal({"eastus", "northeurope", "westeurope"}, Items("CBLocation"))
@@ -40,6 +46,14 @@ Public Class ConfigTests
         Dim texts = Trigger(Sub() Ctl(Of Button)("ButOpenConfig").PerformClick(), ConfigFile)
         Assert.Contains("File format incorrect. Please select a valid config file", texts.Single())
         Assert.True(UI(Function() Ctl(Of Panel)("ConfigPanel").Visible AndAlso Ctl(Of Button)("ButOpenConfig").Enabled))
+        Assert.NotEqual("Loading Config", Text("BaseStatus"))
+        ' A config naming a group that is not there is refused and the panel still loads lists.
+        File.WriteAllLines(ConfigFile, {"TenantID=72f988bf-0000-4000-8000-00000000c0de", "SubscriptionID=5f1c2d3e-1111-4222-8333-944455556666", "Location=westeurope",
+                                        "ScaleSetRG=rg-gone", "MasterVMRG=rg-avd-master", "AVDRG=rg-avd-hostpool"})
+        Assert.Single(Trigger(Sub() Ctl(Of Button)("ButOpenConfig").PerformClick(), ConfigFile))
+        Pick("CBLocation", "eastus")
+        Assert.Equal({"rg-network-eastus"}, Items("CBScaleSetRG"))
+        Pick("CBLocation", "westeurope")
     End Sub
 
     Public Sub OpenConfigReadsASavedFileAndLoadsTheTree()
@@ -54,6 +68,14 @@ Public Class ConfigTests
         Pick("CBScaleSetRG", "rg-avd-scalesets")
         Pick("CBMasterVMRG", "rg-avd-master")
         Pick("CBMasterWVDRG", "rg-avd-hostpool")
+        ' A cancelled file dialog, or a group gone from the location, leaves the panel open.
+        Assert.Empty(Trigger(Sub() Ctl(Of Button)("ButSaveConfig").PerformClick()))
+        Assert.True(UI(Function() Ctl(Of Button)("ButSaveConfig").Visible AndAlso Ctl(Of ComboBox)("CBLocation").Enabled))
+        ResetState(Function(seed) seed.Replace("""Location"": ""westeurope""," & vbLf & "      ""ProvisioningState"": ""Succeeded""," & vbLf & "      ""ResourceId"": ""/subscriptions/5f1c2d3e-1111-4222-8333-944455556666/resourceGroups/rg-avd-master""", """Location"": ""eastus""," & vbLf & "      ""ProvisioningState"": ""Succeeded""," & vbLf & "      ""ResourceId"": ""/subscriptions/5f1c2d3e-1111-4222-8333-944455556666/resourceGroups/rg-avd-master"""))
+        Assert.Single(Trigger(Sub() Ctl(Of Button)("ButSaveConfig").PerformClick(), ConfigFile))
+        Assert.True(UI(Function() Ctl(Of Button)("ButSaveConfig").Visible AndAlso Ctl(Of Panel)("ConfigPanel").Visible))
+        ResetState()
+        File.Delete(ConfigFile)
         Assert.Empty(Trigger(Sub() Ctl(Of Button)("ButSaveConfig").PerformClick(), ConfigFile))
         Assert.Equal({"TenantID=72f988bf-0000-4000-8000-00000000c0de", "SubscriptionID=5f1c2d3e-1111-4222-8333-944455556666", "Location=westeurope",
                       "ScaleSetRG=rg-avd-scalesets", "MasterVMRG=rg-avd-master", "AVDRG=rg-avd-hostpool"}, File.ReadAllLines(ConfigFile))
@@ -97,6 +119,11 @@ Public Class ConfigTests
         Trigger(Sub() Ctl(Of CheckBox)("PrefDelADDeviceProxy").Checked = True)
         Assert.False(UI(Function() Ctl(Of CheckBox)("PrefDelADComp").Checked))
         Assert.Equal("False", Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADComputer", Nothing))
+        UI(Sub() Ctl(Of CheckBox)("PrefDelADDeviceProxy").Checked = False)
+        ' A last candidate that is gone leaves no proxy.
+        Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADProxy", "vm-master-02,vm-gone")
+        Trigger(Sub() Ctl(Of CheckBox)("PrefDelADDeviceProxy").Checked = True)
+        Assert.Equal(Color.Red, UI(Function() Ctl(Of Label)("LabelADProxy").ForeColor))
         UI(Sub() Ctl(Of CheckBox)("PrefDelADDeviceProxy").Checked = False)
         Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADProxy", "vm-master-02,vm-master-01")
         Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DeleteADDNS", "True")

@@ -72,6 +72,7 @@ Public Module Harness
     Public Function Answer(modal As Form, reply As Object) As String
         Select Case modal.GetType().Name
             Case "MessageBoxForm"
+                If TypeOf reply Is [Delegate] Then Throw New Exception("Unexpected message: " & Member(Of String)(modal, "msgbox_text"))
                 UI(Sub() modal.DialogResult = If(reply, DialogResult.OK))
                 Return Member(Of String)(modal, "msgbox_text")
             Case "DialogForm"

@@ -14,6 +14,7 @@ Public Class ScaleSetTests
     End Sub
 
     Public Sub NewUniformSetFromAManagedImageRefusesATakenNameAndAWeakPasswordThenJoinsAdAndTheHostPool()
+        ResetState(Function(seed) seed.Replace("/subnets/default", "/subnets/snet-default").Replace("""Name"": ""default""", """Name"": ""snet-default"""))
         SelectNode("ScaleSets")
         Dim fill = New Action(Of Form)(Sub(f)
                                            Choose(f, "NewVMImageSource", "Managed Image")
@@ -26,7 +27,7 @@ Public Class ScaleSetTests
                                            Member(Of TextBox)(f, "NewVMJoinADDomainName").Text = "contoso.com"
                                            Member(Of TextBox)(f, "NewVMJoinOrgUnit").Text = "OU=Hosts,DC=contoso,DC=com"
                                            Member(Of TextBox)(f, "NewVMJoinADUser").Text = "avdjoin"
-                                           Member(Of TextBox)(f, "NewVMJoinADUserPwd").Text = "Join-2026x"
+                                           Member(Of TextBox)(f, "NewVMJoinADUserPwd").Text = "Join$Key-2026"
                                            Member(Of CheckBox)(f, "VSSJoinAVDHostPool").Checked = True
                                            Choose(f, "VSSAVDHostPools", "hp-avd-pooled")
                                            Member(Of Button)(f, "NewVSOK").PerformClick()
@@ -38,18 +39,25 @@ Public Class ScaleSetTests
                                          End Sub)
         Dim strong = New Action(Of Form)(Sub(f)
                                              Member(Of TextBox)(f, "NewVMLocalPwd").Text = "Welcome-2026x"
+                                             Member(Of TextBox)(f, "NewVSVMNamePrefix").Text = "avd_new"
                                              Member(Of Button)(f, "NewVSOK").PerformClick()
                                          End Sub)
-        Dim texts = Click("NewVSS", fill, DialogResult.OK, rename, DialogResult.OK, strong)
+        Dim prefix = New Action(Of Form)(Sub(f)
+                                             Member(Of TextBox)(f, "NewVSVMNamePrefix").Text = "avdnew"
+                                             Member(Of Button)(f, "NewVSOK").PerformClick()
+                                         End Sub)
+        Dim texts = Click("NewVSS", fill, DialogResult.OK, rename, DialogResult.OK, strong, DialogResult.OK, prefix)
         Assert.Equal("A Scale Set With the name: vmss-avd-pool already exists", texts(0))
         Assert.StartsWith("The Local Administrator password must contain", texts(1))
-        Assert.Equal(2, texts.Count)
+        Assert.StartsWith("Invalid Name.", texts(2))
+        Assert.Equal(3, texts.Count)
         Assert.Equal("Completed", JobEnds("CreateScaleSet:vmss-avd-new"))
         Dim created = Resource("vmss-avd-new")
         Assert.Contains("""Capacity"": 2", created)
         Assert.Contains("""Placement"": ""ResourceDisk""", created)
         Assert.Contains("userAssignedIdentities/AVDManage", created)
-        Assert.Contains("/subnets/default", created)
+        Assert.Contains("/subnets/snet-default", created)
+        Assert.Contains("-ADAdmin \""avdjoin\"" -ADAdminPW \""Join$Key-2026\""", created)
         Assert.Contains("avdnew000001", Resource("vmss-avd-new_1"))
         Assert.Contains("RegistrationTokenOperation", Resource("hp-avd-pooled"))
         SelectNode("vmss-avd-new")
@@ -59,8 +67,12 @@ Public Class ScaleSetTests
     End Sub
 
     Public Sub NewFlexibleSetFromTheAzureGalleryJoinsEntraId()
+        ' The admin checks skipped for a specialized image come back for the Azure Gallery.
+        ResetState(Function(seed) seed.Replace("""OsState"": ""Generalized""", """OsState"": ""Specialized"""))
         SelectNode("ScaleSets")
         Dim fill = New Action(Of Form)(Sub(f)
+                                           Choose(f, "NewVMImageSource", "Managed Image")
+                                           Choose(f, "NewVMSource", "img-avd-2026-11")
                                            Choose(f, "NewVMImageSource", "Azure Gallery")
                                            Choose(f, "NewVMAzurePublisher", "microsoftwindowsdesktop")
                                            Choose(f, "NewVMAzureOffer", "windows-11")
@@ -72,9 +84,14 @@ Public Class ScaleSetTests
                                            Place(f, "vmss-avd-entra", "Flexible", 1)
                                            Member(Of CheckBox)(f, "NewVMJoinEntraID").Checked = True
                                            Member(Of TextBox)(f, "NewVMJoinADDomainName").Text = "contoso.com"
+                                           Member(Of TextBox)(f, "NewVMLocalAdmin").Text = ""
                                            Member(Of Button)(f, "NewVSOK").PerformClick()
                                        End Sub)
-        Assert.Empty(Click("NewVSS", fill))
+        Dim admin = New Action(Of Form)(Sub(f)
+                                            Member(Of TextBox)(f, "NewVMLocalAdmin").Text = "avdadmin"
+                                            Member(Of Button)(f, "NewVSOK").PerformClick()
+                                        End Sub)
+        Assert.Equal({"Please supply a Local VM Admin Name"}, Click("NewVSS", fill, DialogResult.OK, admin))
         Assert.Equal("Completed", JobEnds("CreateScaleSet:vmss-avd-entra"))
         Dim created = Resource("vmss-avd-entra")
         Assert.Contains("""OrchestrationMode"": ""Flexible""", created)
@@ -216,6 +233,9 @@ Public Class ScaleSetTests
 
     Public Sub ModifyResizesGrowsAndJoinsAFlexibleSetToEntraId()
         SelectNode("vmss-avd-flex")
+        ResetState(Function(seed) seed.Replace("""Name"": ""vmss-avd-flex""", """Name"": ""vmss-gone"""))
+        Assert.Single(Click("ModifyScaleSet"))
+        ResetState()
         Dim grow = New Action(Of Form)(Sub(f)
                                            Choose(f, "NewVSVMSize", "Standard_D4s_v5")
                                            Member(Of NumericUpDown)(f, "NewVSInstances").Value = 2

@@ -2,6 +2,7 @@
 ' the Azure stand-in's state.
 Public Class VmJobTests
     Public Sub NewVmFromTheGalleryRefusesATakenNameAndAWeakPasswordThenRuns()
+        ResetState(Function(seed) seed.Replace("/subnets/default", "/subnets/snet-default").Replace("""Name"": ""default""", """Name"": ""snet-default"""))
         SelectNode("VMs")
         Dim fill = New Action(Of Form)(Sub(f)
                                            Choose(f, "NewVMImageSource", "Azure Gallery")
@@ -14,8 +15,13 @@ Public Class VmJobTests
                                            Choose(f, "NewVMVirtNetwork", "vnet-avd")
                                            Member(Of ComboBox)(f, "NewVMVirtSubnet").SelectedIndex = 0
                                            Member(Of TextBox)(f, "NewVMName").Text = "vm-master-01"
-                                           Member(Of TextBox)(f, "NewVMLocalAdmin").Text = "avdadmin"
+                                           Member(Of TextBox)(f, "NewVMLocalAdmin").Text = "o'brien"
                                            Member(Of TextBox)(f, "NewVMLocalPwd").Text = "Welcome-2026x"
+                                           Member(Of CheckBox)(f, "NewVMJoinADDomain").Checked = True
+                                           Member(Of TextBox)(f, "NewVMJoinADDomainName").Text = "contoso.com"
+                                           Member(Of TextBox)(f, "NewVMJoinOrgUnit").Text = "OU=Hosts,DC=contoso,DC=com"
+                                           Member(Of TextBox)(f, "NewVMJoinADUser").Text = "contoso\joinadmin"
+                                           Member(Of TextBox)(f, "NewVMJoinADUserPwd").Text = "Join$Key-2026"
                                            Member(Of Button)(f, "NewVMOK").PerformClick()
                                        End Sub)
         Dim rename = New Action(Of Form)(Sub(f)
@@ -37,6 +43,9 @@ Public Class VmJobTests
         Assert.Contains("""VmSize"": ""Standard_D4s_v5""", created)
         Assert.Contains("""Sku"": ""win11-24h2-avd""", created)
         Assert.Contains("vm-build-03-nic", created)
+        Assert.Contains("/subnets/snet-default", Resource("vm-build-03-nic"))
+        Assert.Contains("""AdminUsername"": ""o'brien""", created)
+        Assert.Contains("-ADAdmin \""contoso\\joinadmin\"" -ADAdminPW \""Join$Key-2026\""", created)
         Assert.Contains("disks/vm-build-03-OSDisk-", created)
         Assert.Matches("""ManagedBy"": ""[^""]*/vm-master-01""", StateText())
         SelectNode("vm-build-03")
@@ -44,6 +53,10 @@ Public Class VmJobTests
     End Sub
 
     Public Sub PowerJobsCheckThePowerStateAndChangeIt()
+        SelectNode("vm-master-02")
+        ResetState(Function(seed) seed.Replace("vm-master-02", "vm-gone"))
+        Assert.Single(Click("StartVM"))
+        ResetState()
         SelectNode("vm-master-01")
         Assert.Equal({"vm-master-01 cannot be started. Powerstate:VM running"}, Click("StartVM"))
         Click("StopVM")
@@ -73,6 +86,8 @@ Public Class VmJobTests
     End Sub
 
     Public Sub RestoreSnapshotSwapsTheOsDisk()
+        ' A snapshot of the same name in another group comes first in the state.
+        ResetState(Function(seed) seed.Replace("""snapshots"": [", """snapshots"": [{""Name"": ""snap-vm-master-01-2026-12-01"", ""ResourceGroupName"": ""rg-network-eastus"", ""Id"": ""/subscriptions/5f1c2d3e-1111-4222-8333-944455556666/resourceGroups/rg-network-eastus/providers/Microsoft.Compute/snapshots/snap-vm-master-01-2026-12-01""},"))
         SelectNode("vm-master-01")
         Assert.Equal({"vm-master-01 cannot restore snapshot. Powerstate:VM running. Please stop the VM first."}, Click("RestoreSnapshot"))
         SelectNode("vm-master-02")
@@ -88,6 +103,9 @@ Public Class VmJobTests
 
     Public Sub CreateImageGeneralizesAndCanDeleteTheSourceVm()
         SelectNode("vm-master-02")
+        ResetState(Function(seed) seed.Replace("vm-master-02", "vm-gone"))
+        Assert.Single(Click("CreateImage"))
+        ResetState()
         Click("CreateImage", New Action(Of Form)(Sub(f)
                                                      Member(Of ComboBox)(f, "ImageStorage").SelectedItem = "Premium_LRS"
                                                      Member(Of TextBox)(f, "ImageName").Text = "img-build"
