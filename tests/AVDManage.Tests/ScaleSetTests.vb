@@ -259,6 +259,8 @@ Public Class ScaleSetTests
         SelectNode("vmss-avd-pool")
         Dim shrink = New Action(Of Form)(Sub(f)
                                              Member(Of NumericUpDown)(f, "NewVSInstances").Value = 1
+                                             Member(Of CheckBox)(f, "NewVMJoinADDomain").Checked = True
+                                             Member(Of TextBox)(f, "NewVMJoinADUserPwd").Text = "Join$Key-2026"
                                              Member(Of Button)(f, "NewVSUpdate").PerformClick()
                                          End Sub)
         Assert.Empty(Click("ModifyScaleSet", shrink))
@@ -266,6 +268,7 @@ Public Class ScaleSetTests
         Assert.Equal("Completed", JobEnds("RemoveAVDSessionHosts:vmss-avd-pool"))
         Assert.Equal("Completed", JobEnds("RemoveADComputers:vmss-avd-pool"))
         Assert.Contains("""Capacity"": 1", Resource("vmss-avd-pool"))
+        Assert.Contains("-ADAdminPW \""Join$Key-2026\""", Resource("vmss-avd-pool"))
         Assert.Equal("", Resource("vmss-avd-pool_1"))
         Assert.NotEqual("", Resource("vmss-avd-pool_0"))
         Assert.Equal("", Resource("hp-avd-pooled/avdpool000001.contoso.com"))
