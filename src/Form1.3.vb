@@ -464,7 +464,7 @@ Partial Public Class Form1
         ' Clearing the selection first means the assignment that follows is always a change from
         ' no selection.
         AZTreeView.SelectedNode = Nothing
-        AZTreeView.SelectedNode = If(currentnode Is Nothing, Nothing, AZTreeView.Nodes.Find(currentnode.Name, True).FirstOrDefault())
+        AZTreeView.SelectedNode = If(currentnode Is Nothing OrElse currentnode.Name = "", Nothing, AZTreeView.Nodes.Find(currentnode.Name, True).FirstOrDefault())
         AZTreeView.Enabled = True
         ' Records when the tree was last fully rebuilt.
         lastloadtree = Date.Now
