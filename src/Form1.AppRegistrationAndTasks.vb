@@ -80,10 +80,10 @@ Partial Public Class Form1
                         MsgBox("Your account does not have sufficient permissions to the " & strWVDRG & " Resource Group to assign a role to AVD-Join.", , "New Service Principal")
                         UMICreate.Visible = False
                         DeleteWVDJoin.Visible = False
-                        ' After each change, lastloadtree is set a day back before LoadTRee is
+                        ' After each change, lastloadtree is set a day back before LoadTree is
                         ' called. WVDRefresh_Click sets it after the load instead.
                         lastloadtree = DateTime.Now.AddDays(-1)
-                        LoadTRee()
+                        LoadTree()
                         Exit Sub
                     End If
                     UMICreate.Visible = True
@@ -97,7 +97,7 @@ Partial Public Class Form1
                     ServPCreate.Visible = True
                     DeleteWVDJoin.Visible = False
                     lastloadtree = DateTime.Now.AddDays(-1)
-                    LoadTRee()
+                    LoadTree()
                     Cursor = Cursors.Default
                     MsgBox(ex.Message, vbExclamation)
                 End Try
@@ -106,7 +106,7 @@ Partial Public Class Form1
                 results = Nothing
                 PSresults = Nothing
                 lastloadtree = DateTime.Now.AddDays(-1)
-                LoadTRee()
+                LoadTree()
                 Cursor = Cursors.Default
         End Select
     End Sub
@@ -122,7 +122,7 @@ Partial Public Class Form1
         Select Case MsgBox("Are you sure that you want to delete Application Registration: AVD-Join?" & vbCrLf & vbCrLf & "You will not be able to join Scale Set VM Instances to AVD Host Pools until a new Application Registration has been created.", MsgBoxStyle.OkCancel, "Delete AVD-Join")
             Case MsgBoxResult.Ok
                 Dim permission As Integer
-                Dim aaarg As Object
+                Dim deleteScript As Object
                 Cursor = Cursors.WaitCursor
                 Try
                     CheckTokens()
@@ -146,12 +146,12 @@ Partial Public Class Form1
                     ' In this job script, the role assignments of servpidv are removed first.
                     ' -ErrorAction Continue lets Remove-AzADApplication still run if one removal
                     ' fails.
-                    aaarg = "{" + "Get-AzRoleAssignment -ObjectId " + servpidv + " | Remove-AzRoleAssignment -ErrorAction Continue" + ";" + "Remove-AzADApplication -ApplicationId " + strAVDJoinAppID + "}"
+                    deleteScript = "{" + "Get-AzRoleAssignment -ObjectId " + servpidv + " | Remove-AzRoleAssignment -ErrorAction Continue" + ";" + "Remove-AzADApplication -ApplicationId " + strAVDJoinAppID + "}"
                     ' stopworker() runs before PS2 is used.
                     stopworker()
                     ' The deletion runs as a background job on PS2, so Invoke returns once the job
                     ' has started, not when the application is gone.
-                    PS2.AddScript("start-job -name DeleteServicePrincipal:AVD-Join -scriptblock " + aaarg)
+                    PS2.AddScript("start-job -name DeleteServicePrincipal:AVD-Join -scriptblock " + deleteScript)
                     PSresults = PS2.Invoke()
                     PS2.Commands.Clear()
                     ' The node and stored IDs are cleared as soon as the job starts, before its
@@ -253,7 +253,7 @@ Partial Public Class Form1
 
     Private Sub WVDRefresh_Click(sender As Object, e As EventArgs) Handles WVDRefresh.Click
         currentnode = aznode
-        LoadTRee()
+        LoadTree()
         lastloadtree = DateTime.Now.AddDays(-1)
     End Sub
 
@@ -283,14 +283,12 @@ Partial Public Class Form1
             Dim rbacstr As String
             rbacstr = vbCrLf & "Resource Group: " & strSSRG & vbCrLf & vbCrLf
             For Each itemrow In results
-                Dim object1 As System.Management.Automation.PSObject
-                object1 = itemrow
                 ' VB treats an empty string as equal to Nothing, so an empty or missing
                 ' DisplayName falls back to ObjectID.
-                If (object1.Members("DisplayName").Value = Nothing) Then
-                    rbacstr = rbacstr & vbTab & object1.Members("ObjectID").Value.ToString & " - " & object1.Members("RoleDefinitionName").Value.ToString & vbCrLf
+                If (itemrow.Members("DisplayName").Value = Nothing) Then
+                    rbacstr = rbacstr & vbTab & itemrow.Members("ObjectID").Value.ToString & " - " & itemrow.Members("RoleDefinitionName").Value.ToString & vbCrLf
                 Else
-                    rbacstr = rbacstr & vbTab & object1.Members("DisplayName").Value.ToString & " - " & object1.Members("RoleDefinitionName").Value.ToString & vbCrLf
+                    rbacstr = rbacstr & vbTab & itemrow.Members("DisplayName").Value.ToString & " - " & itemrow.Members("RoleDefinitionName").Value.ToString & vbCrLf
                 End If
             Next
             PS.AddScript("Get-AzRoleAssignment" & " -ResourceGroupName " & strWVDRG)
@@ -298,12 +296,10 @@ Partial Public Class Form1
             PS.Commands.Clear()
             rbacstr = rbacstr & vbCrLf & "Resource Group: " & strWVDRG & vbCrLf & vbCrLf
             For Each itemrow In results
-                Dim object1 As System.Management.Automation.PSObject
-                object1 = itemrow
-                If (object1.Members("DisplayName").Value = Nothing) Then
-                    rbacstr = rbacstr & vbTab & object1.Members("ObjectID").Value.ToString & " - " & object1.Members("RoleDefinitionName").Value.ToString & vbCrLf
+                If (itemrow.Members("DisplayName").Value = Nothing) Then
+                    rbacstr = rbacstr & vbTab & itemrow.Members("ObjectID").Value.ToString & " - " & itemrow.Members("RoleDefinitionName").Value.ToString & vbCrLf
                 Else
-                    rbacstr = rbacstr & vbTab & object1.Members("DisplayName").Value.ToString & " - " & object1.Members("RoleDefinitionName").Value.ToString & vbCrLf
+                    rbacstr = rbacstr & vbTab & itemrow.Members("DisplayName").Value.ToString & " - " & itemrow.Members("RoleDefinitionName").Value.ToString & vbCrLf
                 End If
             Next
             PS.AddScript("Get-AzRoleAssignment" & " -ResourceGroupName " & strMasterRG)
@@ -311,12 +307,10 @@ Partial Public Class Form1
             PS.Commands.Clear()
             rbacstr = rbacstr & vbCrLf & "Resource Group: " & strMasterRG & vbCrLf & vbCrLf
             For Each itemrow In results
-                Dim object1 As System.Management.Automation.PSObject
-                object1 = itemrow
-                If (object1.Members("DisplayName").Value = Nothing) Then
-                    rbacstr = rbacstr & vbTab & object1.Members("ObjectID").Value.ToString & " - " & object1.Members("RoleDefinitionName").Value.ToString & vbCrLf
+                If (itemrow.Members("DisplayName").Value = Nothing) Then
+                    rbacstr = rbacstr & vbTab & itemrow.Members("ObjectID").Value.ToString & " - " & itemrow.Members("RoleDefinitionName").Value.ToString & vbCrLf
                 Else
-                    rbacstr = rbacstr & vbTab & object1.Members("DisplayName").Value.ToString & " - " & object1.Members("RoleDefinitionName").Value.ToString & vbCrLf
+                    rbacstr = rbacstr & vbTab & itemrow.Members("DisplayName").Value.ToString & " - " & itemrow.Members("RoleDefinitionName").Value.ToString & vbCrLf
                 End If
             Next
             RBACDetails.Clear()
@@ -392,28 +386,22 @@ Partial Public Class Form1
             results = PS.Invoke()
             PS.Commands.Clear()
             For Each itemrow In results
-                Dim object1 As System.Management.Automation.PSObject
-                object1 = itemrow
-                FormNewTask.NewTaskTimeZone.Items.Add(object1.Members("Id").Value.ToString)
+                FormNewTask.NewTaskTimeZone.Items.Add(itemrow.Members("Id").Value.ToString)
             Next
             PS.AddScript("Get-TimeZone")
             results = PS.Invoke()
             PS.Commands.Clear()
             For Each itemrow In results
-                Dim object1 As System.Management.Automation.PSObject
-                object1 = itemrow
                 ' Get-TimeZone without arguments returns this machine's time zone, which becomes
                 ' the default choice.
-                FormNewTask.NewTaskTimeZone.Text = object1.Members("Id").Value.ToString
+                FormNewTask.NewTaskTimeZone.Text = itemrow.Members("Id").Value.ToString
             Next
             PS.AddScript("Get-AzAutomationRunbook" & " -ResourceGroupName " & strSSRG & " -AutomationAccountName " & AutoAccName)
             results = PS.Invoke()
             PS.Commands.Clear()
             If results.Count > 0 Then
                 For Each itemrow In results
-                    Dim object1 As System.Management.Automation.PSObject
-                    object1 = itemrow
-                    FormNewTask.NewTaskRunBook.Items.Add(object1.Members("name").Value.ToString)
+                    FormNewTask.NewTaskRunBook.Items.Add(itemrow.Members("name").Value.ToString)
                 Next
             Else
                 MsgBox("There are no runbooks to create a task. Please create a runbook.", , "Create Task")
@@ -503,7 +491,7 @@ Partial Public Class Form1
         AZTreeView.SelectedNode = node(0)
     End Sub
 
-    Private Sub AutoAccRunBooks_CellContentClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles AutoAccRunBooks.CellMouseDown
+    Private Sub AutoAccRunBooks_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles AutoAccRunBooks.CellMouseDown
         ' RowIndex -1 is the header row. Only a right-click on a data row attaches the menu, and
         ' that row is selected so the menu acts on it.
         If e.Button = MouseButtons.Right And Not e.RowIndex = -1 Then

@@ -53,7 +53,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub CBSubscriptionID_SelectedIndexChanged_1(sender As Object, e As EventArgs) Handles CBSubscriptionID.SelectedIndexChanged
+    Private Sub CBSubscriptionID_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CBSubscriptionID.SelectedIndexChanged
 
         Dim result As PSObject
         Me.Cursor = Cursors.WaitCursor
@@ -313,8 +313,8 @@ Partial Public Class Form1
         BaseStatus.Text = "Loading Azure VM Sizes"
         Getvmsizes()
 
-        Button1.Visible = True
-        LoadTRee()
+        ButtonRefresh.Visible = True
+        LoadTree()
 
         results = Nothing
         ' After loading, the tree selection starts at the root node.
@@ -525,9 +525,9 @@ Partial Public Class Form1
         BaseStatus.Text = "Loading Azure VM Sizes"
         Getvmsizes()
 
-        Button1.Visible = True
+        ButtonRefresh.Visible = True
         BaseStatus.Text = "Loading Objects"
-        LoadTRee()
+        LoadTree()
 
         results = Nothing
         currentnode = aznode
@@ -601,7 +601,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+    Private Sub ButtonRefresh_Click(sender As Object, e As EventArgs) Handles ButtonRefresh.Click
         Dim nodeStr As String = Nothing
 
         Try
@@ -633,7 +633,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub ResetVM_Click(sender As Object, e As EventArgs) Handles RestartVM.Click
+    Private Sub RestartVM_Click(sender As Object, e As EventArgs) Handles RestartVM.Click
 
         currentnode = AZTreeView.SelectedNode
 

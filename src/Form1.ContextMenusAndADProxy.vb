@@ -55,7 +55,7 @@ Partial Public Class Form1
                 End If
                 ' Entra ID joined hosts are registered under the short name; otherwise under the
                 ' FQDN, e.g. "host01" and "corp.example" give "host01.corp.example".
-                If Label39.Text = "Entra ID" Then
+                If labelVSSJoinType.Text = "Entra ID" Then
                     rfqdn = rfqdn
                 Else
                     rfqdn = rfqdn & "." & localDomainName

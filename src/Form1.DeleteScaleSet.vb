@@ -12,7 +12,6 @@ Partial Public Class Form1
     Private Sub DeleteScaleSet_Click(sender As Object, e As EventArgs) Handles DeleteScaleSet.Click
         Dim scalename As String = AZTreeView.SelectedNode.Name.ToString
         Dim platform As String = AZTreeView.SelectedNode.Tag.ToString
-        Dim PSresultP As Collection(Of PSObject)
         Dim PSresultList As Collection(Of PSObject)
 
         Dim result As Integer = MsgBox("Are you sure that you want to delete Scale Set: " + scalename + "?", MsgBoxStyle.OkCancel, "Delete Scale Set")
@@ -55,8 +54,7 @@ Partial Public Class Form1
                 PS.AddScript("$vms=get-azvm -ResourceGroupName " & strSSRG & " -status | Where-Object {$_.VirtualMachineScaleSet.Id -eq '" & VMSSID.Text & "'} | where-object {$_.ProvisioningState -ne 'Deleting'}")
                 PS.AddScript("foreach ($s in $vms) {New-Object PSObject -Property @{Name = $s.Name; InstanceID = $s.Name; ComputerName = $s.OSProfile.ComputerName; ProvisioningState = $s.ProvisioningState; VMSize = $s.HardwareProfile.VmSize; LatestModelApplied = $s.LatestModelApplied; PowerState=$s.PowerState; ImageID=$s.StorageProfile.ImageReference.ID; ProfileTime=$s.Tags['VirtualMachineProfileTimeCreated']; ExactVersion=$s.StorageProfile.ImageReference.ExactVersion}}")
             End If
-            PSresultP = PS.Invoke()
-            PSresultList = PSresultP
+            PSresultList = PS.Invoke()
             PS.Commands.Clear()
         Catch ex As Exception
             PS.Commands.Clear()
@@ -72,19 +70,19 @@ Partial Public Class Form1
         Try
             Dim myAVDHostPool As String = VSSWVDHostPool.Text
             Dim DomainName As String = VSSJoinADDomainName.Text
-            For Each PS1 As PSObject In PSresultList
+            For Each instance As PSObject In PSresultList
                 Dim VMScriptName As String
                 ' If there is no ComputerName, the instance Name is used with underscores
                 ' stripped, so "vmss_3" becomes "vmss3".
-                If PS1.Members("ComputerName").Value <> Nothing Then
-                    VMScriptName = PS1.Members("ComputerName").Value.ToString
+                If instance.Members("ComputerName").Value <> Nothing Then
+                    VMScriptName = instance.Members("ComputerName").Value.ToString
                 Else
-                    VMScriptName = PS1.Members("Name").Value.ToString.Replace("_", "")
+                    VMScriptName = instance.Members("Name").Value.ToString.Replace("_", "")
                 End If
                 Dim adchkvms As String
                 ' Entra ID session hosts are matched by bare computer name. Others are matched by
                 ' FQDN, for example "host1" and "ad.local" give "host1.ad.local".
-                If Label39.Text = "Entra ID" Then
+                If labelVSSJoinType.Text = "Entra ID" Then
                     adchkvms = VMScriptName
                 Else
                     adchkvms = VMScriptName + "." + DomainName
@@ -99,7 +97,7 @@ Partial Public Class Form1
                     ADsrvtext = ADsrvtext + "if ($ADComputer=Get-ADComputer -Identity " + VMScriptName + " -ErrorAction Continue) {$ComputerFQDN=$ADComputer.DistinguishedName;Remove-ADObject -Identity $ComputerFQDN -Recursive -Confirm:$False -ErrorAction Continue};"
                 End If
 
-                If Label39.Text = "Entra ID" And DeleteEntra = "True" Then
+                If labelVSSJoinType.Text = "Entra ID" And DeleteEntra = "True" Then
                     myEntraAuthToken = myEntraAuthToken + "if($devID=(Get-MgDevice -ErrorAction Continue | Where-Object {$_.DisplayName -eq '" + VMScriptName + "'}).id) {remove-mgdevice -DeviceId $devID -ErrorAction Continue};"
                 End If
 
@@ -113,7 +111,7 @@ Partial Public Class Form1
             Next
 
             stopworker()
-            If PSresultP.Count > 0 Then
+            If PSresultList.Count > 0 Then
                 ' The label text is converted to a number for the comparison. Text that is not
                 ' numeric throws, and the Catch reports it.
                 If VSSWVDHostPool.Text <> "N/A" And VSSCapacityVal.Text > 0 Then
@@ -127,7 +125,7 @@ Partial Public Class Form1
                     PS2.AddScript("start-job -name DeleteADComputer:" + DomainName + " -scriptblock " + ADsrvtext)
                 End If
 
-                If Label39.Text = "Entra ID" And DeleteEntra = "True" And VSSCapacityVal.Text > 0 Then
+                If labelVSSJoinType.Text = "Entra ID" And DeleteEntra = "True" And VSSCapacityVal.Text > 0 Then
                     myEntraAuthToken = "{" + myEntraAuthToken + "}"
                     ' Spaces are removed from the tenant name for the job name, and the name is
                     ' quoted.

@@ -541,9 +541,9 @@ Partial Public Class Form1
                     End If
                     VSSXLNIC.Text = result.Members.Item("XLNIC").Value
                     ' These workgroup defaults apply when none of the join blocks below matches.
-                    Label39.Text = "WorkGroup"
-                    Label50.Text = "Domain Name"
-                    Label48.Text = "AD User"
+                    labelVSSJoinType.Text = "WorkGroup"
+                    labelVSSJoinDomain.Text = "Domain Name"
+                    labelVSSJoinUser.Text = "AD User"
                     VSSJoinADOrgUnit.Visible = True
                     VSSGenWVDToken.Enabled = False
 
@@ -555,21 +555,21 @@ Partial Public Class Form1
                         VSSJoinADDomainName.Text = strADDomainName
                         VSSJoinADDomainUser.Text = result.Members.Item("ADAdmin").Value.ToString.Trim.Replace("""", "")
                         VSSJoinADOrgUnit.Text = result.Members.Item("OU").Value.ToString.Trim.Replace("""", "")
-                        Label39.Text = "Active Directory"
-                        Label50.Text = "Domain Name"
-                        Label43.Visible = True
+                        labelVSSJoinType.Text = "Active Directory"
+                        labelVSSJoinDomain.Text = "Domain Name"
+                        labelVSSJoinOU.Visible = True
 
                     End If
 
                     If result.Members.Item("EntraDNSSuffix").Value <> Nothing Then
                         strEntraDNSSuffix = result.Members.Item("EntraDNSSuffix").Value.ToString.Trim.Replace("""", "")
 
-                        Label39.Text = "Entra ID"
-                        Label50.Text = "Tenant"
+                        labelVSSJoinType.Text = "Entra ID"
+                        labelVSSJoinDomain.Text = "Tenant"
                         VSSJoinADDomainName.Text = strtenantname
                         VSSJoinADDomainUser.Text = strEntraDNSSuffix
-                        Label48.Text = "DNS Suffix"
-                        Label43.Visible = False
+                        labelVSSJoinUser.Text = "DNS Suffix"
+                        labelVSSJoinOU.Visible = False
                         VSSJoinADOrgUnit.Visible = False
                     End If
 
@@ -597,9 +597,9 @@ Partial Public Class Form1
                         VSSJoinADDomainName.Text = strADDomain
                         VSSJoinADOrgUnit.Text = result.Members.Item("JoinADOU").Value
                         VSSJoinADDomainUser.Text = result.Members.Item("JoinADAdmin").Value
-                        Label39.Text = "Active Directory"
-                        Label50.Text = "Domain Name"
-                        Label43.Visible = True
+                        labelVSSJoinType.Text = "Active Directory"
+                        labelVSSJoinDomain.Text = "Domain Name"
+                        labelVSSJoinOU.Visible = True
                     End If
                     If result.Members.Item("JoinAVDHostPool").Value <> Nothing Then
                         Dim strWVD As String = result.Members.Item("JoinAVDHostPool").Value
@@ -850,7 +850,7 @@ Partial Public Class Form1
                                 ' Entra-joined hosts are looked up by the bare computer name. The
                                 ' others use computer name plus domain, so host1 and corp.local
                                 ' give host1.corp.local.
-                                If Label39.Text = "Entra ID" Then
+                                If labelVSSJoinType.Text = "Entra ID" Then
                                     strsessionName = strCompName
 
                                     PS.AddScript("Get-AzWvdSessionHost -ResourceGroupName " & strWVDRG & " -HostPoolName " & VSSWVDHostPool.Text & "  -Name " & strsessionName)

@@ -35,7 +35,7 @@ Partial Class Form1
     Friend WithEvents Label98 As Label
     Friend WithEvents LabelAZCGIVRegions As TextBox
     Friend WithEvents LinkVMSS As LinkLabel
-    Friend WithEvents Backgroundworker1 As System.ComponentModel.BackgroundWorker
+    Friend WithEvents AutoRefreshWorker As System.ComponentModel.BackgroundWorker
     Friend WithEvents VMSSID As Label
     Friend WithEvents LinkVM As LinkLabel
     Friend WithEvents LinkGallIV As LinkLabel
@@ -50,7 +50,7 @@ Partial Class Form1
     Friend WithEvents SnapID As Label
     Friend WithEvents LinkSnap As LinkLabel
     Friend WithEvents LinkManImage As LinkLabel
-    Friend WithEvents LinkLabel1 As LinkLabel
+    Friend WithEvents LinkAutoAcc As LinkLabel
     Friend WithEvents VMSSIMAGEID As Label
     Friend WithEvents ImageOSStateVal As Label
     Friend WithEvents Label103 As Label

@@ -87,13 +87,13 @@ Partial Class Form1
         JobDetails.Name = "JobDetails"
         JobDetails.Size = New System.Drawing.Size(109, 22)
         JobDetails.Text = "Details"
-        Button1.Location = New System.Drawing.Point(1190, 540)
-        Button1.Name = "Button1"
-        Button1.Size = New System.Drawing.Size(60, 20)
-        Button1.TabIndex = 12
-        Button1.Text = "Refresh"
-        Button1.UseVisualStyleBackColor = True
-        Button1.Visible = False
+        ButtonRefresh.Location = New System.Drawing.Point(1190, 540)
+        ButtonRefresh.Name = "ButtonRefresh"
+        ButtonRefresh.Size = New System.Drawing.Size(60, 20)
+        ButtonRefresh.TabIndex = 12
+        ButtonRefresh.Text = "Refresh"
+        ButtonRefresh.UseVisualStyleBackColor = True
+        ButtonRefresh.Visible = False
         Label25.AutoSize = True
         Label25.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Label25.ForeColor = System.Drawing.SystemColors.Highlight
@@ -174,18 +174,18 @@ Partial Class Form1
         VSSPanel.Controls.Add(VMSSIMAGEID)
         VSSPanel.Controls.Add(VMSSID)
         VSSPanel.Controls.Add(LinkVMSS)
-        VSSPanel.Controls.Add(Button2)
+        VSSPanel.Controls.Add(ButtonGetVMs)
         VSSPanel.Controls.Add(VSSWVDHostPool)
         VSSPanel.Controls.Add(labelVSSWVDHostPool)
         VSSPanel.Controls.Add(Label52)
         VSSPanel.Controls.Add(VSSImageIDVAL)
-        VSSPanel.Controls.Add(Label50)
-        VSSPanel.Controls.Add(Label48)
-        VSSPanel.Controls.Add(Label43)
+        VSSPanel.Controls.Add(labelVSSJoinDomain)
+        VSSPanel.Controls.Add(labelVSSJoinUser)
+        VSSPanel.Controls.Add(labelVSSJoinOU)
         VSSPanel.Controls.Add(VSSJoinADDomainUser)
         VSSPanel.Controls.Add(VSSJoinADOrgUnit)
         VSSPanel.Controls.Add(VSSJoinADDomainName)
-        VSSPanel.Controls.Add(Label39)
+        VSSPanel.Controls.Add(labelVSSJoinType)
         VSSPanel.Controls.Add(VSSVMImageID)
         VSSPanel.Controls.Add(Label41)
         VSSPanel.Controls.Add(Label37)
@@ -350,12 +350,12 @@ Partial Class Form1
         LinkVMSS.TabIndex = 67
         LinkVMSS.TabStop = True
         LinkVMSS.Text = "View Details"
-        Button2.Location = New System.Drawing.Point(125, 322)
-        Button2.Name = "Button2"
-        Button2.Size = New System.Drawing.Size(60, 20)
-        Button2.TabIndex = 27
-        Button2.Text = "Get VMs"
-        Button2.UseVisualStyleBackColor = True
+        ButtonGetVMs.Location = New System.Drawing.Point(125, 322)
+        ButtonGetVMs.Name = "ButtonGetVMs"
+        ButtonGetVMs.Size = New System.Drawing.Size(60, 20)
+        ButtonGetVMs.TabIndex = 27
+        ButtonGetVMs.Text = "Get VMs"
+        ButtonGetVMs.UseVisualStyleBackColor = True
         VSSWVDHostPool.AutoSize = True
         VSSWVDHostPool.Location = New System.Drawing.Point(495, 235)
         VSSWVDHostPool.MaximumSize = New System.Drawing.Size(260, 13)
@@ -386,27 +386,27 @@ Partial Class Form1
         VSSImageIDVAL.TabIndex = 63
         VSSImageIDVAL.Text = "ImageID"
         VSSImageIDVAL.Visible = False
-        Label50.AutoSize = True
-        Label50.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Label50.Location = New System.Drawing.Point(360, 280)
-        Label50.Name = "Label50"
-        Label50.Size = New System.Drawing.Size(85, 13)
-        Label50.TabIndex = 62
-        Label50.Text = "Domain Name"
-        Label48.AutoSize = True
-        Label48.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Label48.Location = New System.Drawing.Point(360, 300)
-        Label48.Name = "Label48"
-        Label48.Size = New System.Drawing.Size(54, 13)
-        Label48.TabIndex = 61
-        Label48.Text = "AD User"
-        Label43.AutoSize = True
-        Label43.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Label43.Location = New System.Drawing.Point(360, 320)
-        Label43.Name = "Label43"
-        Label43.Size = New System.Drawing.Size(54, 13)
-        Label43.TabIndex = 60
-        Label43.Text = "Org Unit"
+        labelVSSJoinDomain.AutoSize = True
+        labelVSSJoinDomain.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        labelVSSJoinDomain.Location = New System.Drawing.Point(360, 280)
+        labelVSSJoinDomain.Name = "labelVSSJoinDomain"
+        labelVSSJoinDomain.Size = New System.Drawing.Size(85, 13)
+        labelVSSJoinDomain.TabIndex = 62
+        labelVSSJoinDomain.Text = "Domain Name"
+        labelVSSJoinUser.AutoSize = True
+        labelVSSJoinUser.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        labelVSSJoinUser.Location = New System.Drawing.Point(360, 300)
+        labelVSSJoinUser.Name = "labelVSSJoinUser"
+        labelVSSJoinUser.Size = New System.Drawing.Size(54, 13)
+        labelVSSJoinUser.TabIndex = 61
+        labelVSSJoinUser.Text = "AD User"
+        labelVSSJoinOU.AutoSize = True
+        labelVSSJoinOU.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        labelVSSJoinOU.Location = New System.Drawing.Point(360, 320)
+        labelVSSJoinOU.Name = "labelVSSJoinOU"
+        labelVSSJoinOU.Size = New System.Drawing.Size(54, 13)
+        labelVSSJoinOU.TabIndex = 60
+        labelVSSJoinOU.Text = "Org Unit"
         VSSJoinADDomainUser.AutoSize = True
         VSSJoinADDomainUser.Location = New System.Drawing.Point(495, 300)
         VSSJoinADDomainUser.MaximumSize = New System.Drawing.Size(260, 13)
@@ -431,14 +431,14 @@ Partial Class Form1
         VSSJoinADDomainName.Size = New System.Drawing.Size(260, 13)
         VSSJoinADDomainName.TabIndex = 57
         VSSJoinADDomainName.Text = "N/A"
-        Label39.AutoSize = True
-        Label39.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Label39.ForeColor = System.Drawing.SystemColors.Highlight
-        Label39.Location = New System.Drawing.Point(355, 255)
-        Label39.Name = "Label39"
-        Label39.Size = New System.Drawing.Size(135, 20)
-        Label39.TabIndex = 56
-        Label39.Text = "Active Directory"
+        labelVSSJoinType.AutoSize = True
+        labelVSSJoinType.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        labelVSSJoinType.ForeColor = System.Drawing.SystemColors.Highlight
+        labelVSSJoinType.Location = New System.Drawing.Point(355, 255)
+        labelVSSJoinType.Name = "labelVSSJoinType"
+        labelVSSJoinType.Size = New System.Drawing.Size(135, 20)
+        labelVSSJoinType.TabIndex = 56
+        labelVSSJoinType.Text = "Active Directory"
         VSSVMImageID.AutoSize = True
         VSSVMImageID.Location = New System.Drawing.Point(125, 275)
         VSSVMImageID.MaximumSize = New System.Drawing.Size(200, 13)
@@ -881,7 +881,7 @@ Partial Class Form1
         SSVMReimage.Size = New System.Drawing.Size(133, 22)
         SSVMReimage.Text = "Re-Image"
         AutoMatePanel.BorderStyle = BorderStyle.Fixed3D
-        AutoMatePanel.Controls.Add(LinkLabel1)
+        AutoMatePanel.Controls.Add(LinkAutoAcc)
         AutoMatePanel.Controls.Add(AutoAccRunBooks)
         AutoMatePanel.Controls.Add(Label74)
         AutoMatePanel.Controls.Add(AutoAccRoles)
@@ -904,13 +904,13 @@ Partial Class Form1
         AutoMatePanel.Size = New System.Drawing.Size(880, 490)
         AutoMatePanel.TabIndex = 27
         AutoMatePanel.Visible = False
-        LinkLabel1.AutoSize = True
-        LinkLabel1.Location = New System.Drawing.Point(185, 10)
-        LinkLabel1.Name = "LinkLabel1"
-        LinkLabel1.Size = New System.Drawing.Size(65, 13)
-        LinkLabel1.TabIndex = 69
-        LinkLabel1.TabStop = True
-        LinkLabel1.Text = "View Details"
+        LinkAutoAcc.AutoSize = True
+        LinkAutoAcc.Location = New System.Drawing.Point(185, 10)
+        LinkAutoAcc.Name = "LinkAutoAcc"
+        LinkAutoAcc.Size = New System.Drawing.Size(65, 13)
+        LinkAutoAcc.TabIndex = 69
+        LinkAutoAcc.TabStop = True
+        LinkAutoAcc.Text = "View Details"
         AutoAccRunBooks.AllowUserToAddRows = False
         AutoAccRunBooks.AllowUserToDeleteRows = False
         AutoAccRunBooks.AllowUserToOrderColumns = True

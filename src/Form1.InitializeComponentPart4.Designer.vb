@@ -1227,7 +1227,7 @@ Partial Public Class Form1
         Me.Controls.Add(Me.LICStatus)
         Me.Controls.Add(Me.AppVersion)
         Me.Controls.Add(Me.Label25)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.ButtonRefresh)
         Me.Controls.Add(Me.DGJob)
         Me.Controls.Add(Me.UserID)
         Me.Controls.Add(Me.AZTreeView)

@@ -11,7 +11,7 @@ Partial Public Class Form1
     ''' fetched in its own Try, so a failed query shows its message and loading goes on with the
     ''' next group. It always returns 0; errors reach the user only through message boxes.
     ''' </summary>
-    Function LoadTRee()
+    Function LoadTree()
 
         CheckTokens()
         ' The tree is disabled while it is rebuilt so no node can be clicked halfway through. It
@@ -50,8 +50,8 @@ Partial Public Class Form1
         End Try
 
 
-        For Each nodez As TreeNode In AZTreeView.Nodes
-            nodez.Remove()
+        For Each node As TreeNode In AZTreeView.Nodes
+            node.Remove()
         Next
 
         aznode = New TreeNode("Azure")
@@ -111,10 +111,10 @@ Partial Public Class Form1
                 UMICreate.Visible = True
             End If
             results = Nothing
-        Catch caughtexectione As Exception
+        Catch ex As Exception
             results = Nothing
             PS.Commands.Clear()
-            MsgBox(caughtexectione.Message, vbExclamation)
+            MsgBox(ex.Message, vbExclamation)
         End Try
 
         Try
@@ -145,10 +145,10 @@ Partial Public Class Form1
                 DeleteWVDJoin.Visible = False
             End If
             results = Nothing
-        Catch caughtexectione As Exception
+        Catch ex As Exception
             results = Nothing
             PS.Commands.Clear()
-            MsgBox(caughtexectione.Message, vbExclamation)
+            MsgBox(ex.Message, vbExclamation)
         End Try
 
         ' The scale set resource group name serves as the text, name and tag of this node. It has
@@ -190,10 +190,10 @@ Partial Public Class Form1
                 SSNewTask.Visible = True
             Next
             results = Nothing
-        Catch caughtexceptionp As Exception
+        Catch ex As Exception
             results = Nothing
             PS.Commands.Clear()
-            MsgBox(caughtexceptionp.Message, vbExclamation)
+            MsgBox(ex.Message, vbExclamation)
         End Try
 
         BaseStatus.Text = "Loading Scale Sets"
@@ -234,10 +234,10 @@ Partial Public Class Form1
                 End If
             Next
             results = Nothing
-        Catch caughtexceptions As Exception
+        Catch ex As Exception
             results = Nothing
             PS.Commands.Clear()
-            MsgBox(caughtexceptions.Message, vbExclamation)
+            MsgBox(ex.Message, vbExclamation)
         End Try
 
         ' The master resource group node holds galleries, virtual machines, snapshots and images.
@@ -264,9 +264,9 @@ Partial Public Class Form1
                     PS.AddCommand("Get-AZGallery").AddParameter("ResourceGroupName", strMasterRG).AddCommand("Sort-Object").AddParameter("Property", "Name")
                     results = PS.Invoke()
                     PS.Commands.Clear()
-                Catch caughtexceptionid As Exception
+                Catch ex As Exception
                     PS.Commands.Clear()
-                    MsgBox(caughtexceptionid.Message, vbExclamation)
+                    MsgBox(ex.Message, vbExclamation)
                 End Try
 
                 ' If the gallery query threw, results is still Nothing from the scale set step.
@@ -293,10 +293,10 @@ Partial Public Class Form1
                                 PS.AddCommand("Get-AZGalleryImageDefinition").AddParameter("ResourceGroupName", strMasterRG).AddParameter("GalleryName", aznode.Text).AddCommand("Sort-Object").AddParameter("Property", "name").AddParameter("Descending")
                                 results = PS.Invoke()
                                 PS.Commands.Clear()
-                            Catch caughtexceptionid As Exception
+                            Catch ex As Exception
                                 PS.Commands.Clear()
                                 results = New Collection(Of PSObject)
-                                MsgBox(caughtexceptionid.Message, vbExclamation)
+                                MsgBox(ex.Message, vbExclamation)
                             End Try
 
                             For Each resultid In results
@@ -317,10 +317,10 @@ Partial Public Class Form1
                                         PS.AddCommand("Get-AZGalleryImageVersion").AddParameter("ResourceGroupName", strMasterRG).AddParameter("GalleryName", aznode.Text).AddParameter("GalleryImageDefinitionName", idnode.Text).AddCommand("Sort-Object").AddParameter("Property", "Name").AddParameter("Descending")
                                         results = PS.Invoke()
                                         PS.Commands.Clear()
-                                    Catch caughtexceptionhub As Exception
+                                    Catch ex As Exception
                                         PS.Commands.Clear()
                                         results = New Collection(Of PSObject)
-                                        MsgBox(caughtexceptionhub.Message, vbExclamation)
+                                        MsgBox(ex.Message, vbExclamation)
                                     End Try
 
                                     For Each resultiv In results
@@ -344,7 +344,7 @@ Partial Public Class Form1
                 End If
             End If
             results = Nothing
-        Catch caughtexceptionz As Exception
+        Catch ex As Exception
             results = Nothing
             PS.Commands.Clear()
         End Try
@@ -380,10 +380,10 @@ Partial Public Class Form1
                 Next
             End If
             results = Nothing
-        Catch caughtexceptionvm As Exception
+        Catch ex As Exception
             results = Nothing
             PS.Commands.Clear()
-            MsgBox(caughtexceptionvm.Message, vbExclamation)
+            MsgBox(ex.Message, vbExclamation)
         End Try
 
         '*************************************** Build Snap Shots Node
@@ -414,10 +414,10 @@ Partial Public Class Form1
                 Next
             End If
             results = Nothing
-        Catch caughtexceptionss As Exception
+        Catch ex As Exception
             results = Nothing
             PS.Commands.Clear()
-            MsgBox(caughtexceptionss.Message, vbExclamation)
+            MsgBox(ex.Message, vbExclamation)
         End Try
 
         '*************************************** Build Images Node
@@ -448,10 +448,10 @@ Partial Public Class Form1
                 Next
             End If
             results = Nothing
-        Catch caughtexceptioni As Exception
+        Catch ex As Exception
             results = Nothing
             PS.Commands.Clear()
-            MsgBox(caughtexceptioni.Message, vbExclamation)
+            MsgBox(ex.Message, vbExclamation)
         End Try
 
         Try

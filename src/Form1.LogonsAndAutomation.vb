@@ -176,7 +176,7 @@ Partial Public Class Form1
 
         Thread.Sleep(1500)
 
-        Button2.PerformClick()
+        ButtonGetVMs.PerformClick()
 
     End Sub
 
@@ -212,7 +212,7 @@ Partial Public Class Form1
 
         Thread.Sleep(1500)
 
-        Button2.PerformClick()
+        ButtonGetVMs.PerformClick()
 
     End Sub
 
@@ -220,7 +220,7 @@ Partial Public Class Form1
     ''' The menu is attached only for a right click on a data row. Header clicks have RowIndex -1.
     ''' The row is selected so that SelectedRows(0) in the menu handlers is the clicked row.
     ''' </summary>
-    Private Sub AutoAccJobs_CellContentClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles AutoAccJobs.CellMouseDown
+    Private Sub AutoAccJobs_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles AutoAccJobs.CellMouseDown
         If e.Button = Windows.Forms.MouseButtons.Right And Not e.RowIndex = -1 Then
             AutoAccJobs.ContextMenuStrip = AutoMateContextMenu
             AutoAccJobs.Rows(e.RowIndex).Selected = True

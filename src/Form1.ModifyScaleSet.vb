@@ -131,20 +131,20 @@ Partial Public Class Form1
         FormCreateVSS.NewVMLocalAdmin.Enabled = False
         FormCreateVSS.NewVMLocalPwd.Enabled = False
         If CBool(VSSXLNIC.Text) = True Then FormCreateVSS.NewVSSXLNIC.Checked = True Else FormCreateVSS.NewVSSXLNIC.Checked = False
-        If Label39.Text = "Active Directory" Then
+        If labelVSSJoinType.Text = "Active Directory" Then
             FormCreateVSS.NewVMJoinADDomainName.Text = VSSJoinADDomainName.Text
             FormCreateVSS.NewVMJoinOrgUnit.Text = VSSJoinADOrgUnit.Text
             FormCreateVSS.NewVMJoinADUser.Text = VSSJoinADDomainUser.Text
             FormCreateVSS.VSSJoinAVDHostPool.Enabled = True
             FormCreateVSS.NewVMJoinEntraID.Enabled = False
         End If
-        If Label39.Text = "Entra ID" Then
+        If labelVSSJoinType.Text = "Entra ID" Then
             FormCreateVSS.NewVMJoinADDomainName.Text = VSSJoinADDomainUser.Text
             FormCreateVSS.NewVMJoinADDomainName.Enabled = False
             FormCreateVSS.NewVMJoinEntraID.Enabled = False
             FormCreateVSS.NewVMJoinEntraID.Checked = True
         End If
-        If Label39.Text = "WorkGroup" Then
+        If labelVSSJoinType.Text = "WorkGroup" Then
             If strUMIResourceID.Length > 0 Then
                 FormCreateVSS.NewVMJoinEntraID.Enabled = True
             Else
@@ -228,7 +228,7 @@ Partial Public Class Form1
                 strVMSS = strVMSS & "Add-AzVmssExtension -VirtualMachineScaleSet $VMSS -Name AVDTurbo -Publisher Microsoft.Compute -Type CustomScriptExtension -TypeHandlerVersion 1.10 -Setting $Settings -ProtectedSetting $PSettings -AutoUpgradeMinorVersion $true;"
                 strVMSS = strVMSS & "Update-Azvmss -ResourceGroupName" & Space(1) & strSSRG & Space(1) & "-VMScaleSetName" & Space(1) & "" & CurrentScaleSet & Space(1) & "-VirtualMachineScaleSet $vmss -IdentityType UserAssigned -IdentityId " + strUMIResourceID + ";"
             End If
-            If FormCreateVSS.NewVMJoinEntraID.Checked = True And Label39.Text = "WorkGroup" And FormCreateVSS.VSSAVDHostPools.Text = "" Then
+            If FormCreateVSS.NewVMJoinEntraID.Checked = True And labelVSSJoinType.Text = "WorkGroup" And FormCreateVSS.VSSAVDHostPools.Text = "" Then
                 ' Entra NO AVD Join
                 fileUrl = "https://raw.githubusercontent.com/QuavavexLimited/AVDManage/refs/heads/main/AVD-Turbo5.ps1"
                 strVMSS = strVMSS & "$ErrorActionPreference='SilentlyContinue';Remove-AzVmssExtension -VirtualMachineScaleSet $vmss -Name AVDTurbo -ErrorAction SilentlyContinue;Remove-AzVmssExtension -VirtualMachineScaleSet $vmss -Name JoinAVD-" & FormCreateVSS.VSSAVDHostPools.Text & " -ErrorAction SilentlyContinue;Remove-AzVmssExtension -VirtualMachineScaleSet $vmss -Name JoinAD -ErrorAction SilentlyContinue;"
@@ -303,14 +303,14 @@ Partial Public Class Form1
 
                             Dim strVMToRemove As Object = RemoveVM.Members("Name").Value
                             Dim strFullVMToRemove As String
-                            If Label39.Text = "Entra ID" Then
+                            If labelVSSJoinType.Text = "Entra ID" Then
                                 strFullVMToRemove = strVMToRemove
                             Else
                                 strFullVMToRemove = strVMToRemove + "." + strEntraDomain
                             End If
                             If VSSWVDHostPool.Text <> "N/A" Then strDeleteAVDHosts = strDeleteAVDHosts & "if(Get-AzWvdSessionHost -HostPoolName " + strHostPool + " -ResourceGroupName " & strWVDRG & " -Name " & strFullVMToRemove & " -ErrorAction SilentlyContinue) {Remove-AzWvdSessionHost -HostPoolName " + strHostPool + " -ResourceGroupName " & strWVDRG & " -Name " & strFullVMToRemove & " -ErrorAction Continue};"
                             If VSSJoinADOrgUnit.Text <> "N/A" And DeleteAD = "True" Then strDeleteADHosts = strDeleteADHosts + "if($ADComputer=Get-ADComputer -Identity " + RemoveVM.Members("Name").Value + " -ErrorAction Continue) {$ComputerFQDN=$ADComputer.DistinguishedName;Remove-ADObject -Identity $ComputerFQDN -Recursive -Confirm:$False -ErrorAction Continue};"
-                            If Label39.Text = "Entra ID" And DeleteEntra = "True" Then strDeleteEntraHosts = strDeleteEntraHosts & "if($devID=(Get-MgDevice -ErrorAction Continue | Where-Object {$_.DisplayName -eq '" & strFullVMToRemove & "'}).id) {remove-mgdevice -DeviceId $devID -ErrorAction Continue};"
+                            If labelVSSJoinType.Text = "Entra ID" And DeleteEntra = "True" Then strDeleteEntraHosts = strDeleteEntraHosts & "if($devID=(Get-MgDevice -ErrorAction Continue | Where-Object {$_.DisplayName -eq '" & strFullVMToRemove & "'}).id) {remove-mgdevice -DeviceId $devID -ErrorAction Continue};"
                             If VSSJoinADOrgUnit.Text <> "N/A" And DeleteADProxy <> Nothing Then
                                 If LCase(DeleteADDNS) = "true" Then
                                     strDeleteADProxy = strDeleteADProxy + "if($ADComputer=Get-ADComputer -Identity " + strVMToRemove + " -ErrorAction Continue) {$ComputerFQDN=$ADComputer.DistinguishedName;Remove-ADObject -Identity $ComputerFQDN -Recursive -Confirm:$False -ErrorAction Continue}; Remove-DnsServerResourceRecord -ZoneName " + strEntraDomain + " -Name " + strVMToRemove + " -RRType A -Force -ErrorAction SilentlyContinue;"
@@ -330,10 +330,10 @@ Partial Public Class Form1
                         PS2.AddScript("start-job -name ReduceScaleSet:" & CurrentScaleSet & " -scriptblock " & strDeleteVMs)
                         If VSSWVDHostPool.Text <> "N/A" Then PS2.AddScript("start-job -name RemoveAVDSessionHosts:" & CurrentScaleSet & " -scriptblock " & strDeleteAVDHosts)
                         If VSSJoinADOrgUnit.Text <> "N/A" And DeleteAD = "True" Then PS2.AddScript("start-job -name RemoveADComputers:" & CurrentScaleSet & " -scriptblock " & strDeleteADHosts)
-                        If Label39.Text = "Entra ID" And DeleteEntra = "True" Then PS2.AddScript("start-job -name DeleteEntraDevice:" & Chr(39) & strTenantName.Replace(" ", "") & Chr(39) & " -scriptblock " & strDeleteEntraHosts)
+                        If labelVSSJoinType.Text = "Entra ID" And DeleteEntra = "True" Then PS2.AddScript("start-job -name DeleteEntraDevice:" & Chr(39) & strTenantName.Replace(" ", "") & Chr(39) & " -scriptblock " & strDeleteEntraHosts)
                         If VSSJoinADOrgUnit.Text <> "N/A" And DeleteADProxy <> Nothing Then
                             ticks = getticks()
-                            Dim strDeleteADProxyCmd = "{" + strDeleteADProxy + "Start-ADSyncSyncCycle -PolicyType Delta;write-host modify" + CStr(ticks) + ":" + CurrentScaleSet + ";}"
+                            Dim strDeleteADProxyCmd = "{" + strDeleteADProxy + "Start-ADSyncSyncCycle -PolicyType Delta;write-host modify" + ticks + ":" + CurrentScaleSet + ";}"
                             Dim CmdScript = "{Set-AzVMRunCommand -ErrorAction Continue -AsyncExecution -RunCommandName RunPowerShellScript -VMName " + DeleteADProxyName + " -ResourceGroupName " + DeleteADProxyRG + " -Location " + DeleteADProxyLoc + " -SourceScript " + strDeleteADProxyCmd + "}"
                             PS2.AddScript("start-job -name DeleteADComputerProxy:'" + strEntraDomain + "' -scriptblock " + CmdScript)
                         End If
@@ -352,7 +352,7 @@ Partial Public Class Form1
                     If VSSWVDHostPool.Text <> "N/A" And (CurrentInstancesInitvalue > 0 Or AddedInstances > 0) Then genWVDToken(strHostPool)
                     If VSSJoinADOrgUnit.Text <> "N/A" And DeleteADProxy <> Nothing And AddedInstances > CurrentInstancesInitvalue Then
                         ticks = getticks()
-                        strVMSS = "{" + strVMSS + "Set-AzVMRunCommand -ErrorAction Continue -AsyncExecution -RunCommandName RunPowerShellScript -VMName " + DeleteADProxyName + " -ResourceGroupName " + DeleteADProxyRG + " -Location " + DeleteADProxyLoc + " -SourceScript {Start-Sleep -Seconds 40; Start-ADSyncSyncCycle -PolicyType Delta;write-host modify" + CStr(ticks) + ":" + CurrentScaleSet + ";}}"
+                        strVMSS = "{" + strVMSS + "Set-AzVMRunCommand -ErrorAction Continue -AsyncExecution -RunCommandName RunPowerShellScript -VMName " + DeleteADProxyName + " -ResourceGroupName " + DeleteADProxyRG + " -Location " + DeleteADProxyLoc + " -SourceScript {Start-Sleep -Seconds 40; Start-ADSyncSyncCycle -PolicyType Delta;write-host modify" + ticks + ":" + CurrentScaleSet + ";}}"
                         PS2.AddScript("start-job -name ModifyScaleSet:" & CurrentScaleSet & " -scriptblock " + strVMSS)
                         PSresults = PS2.Invoke()
                         PS2.Commands.Clear()

@@ -77,26 +77,25 @@ Partial Public Class Form1
 
             Me.Cursor = Cursors.WaitCursor
 
-            'Get VNet ID
+            'Get Subnet ID
             Dim arrSubnet As String()
-            Dim strVNet As String
-            Dim VNet As Object
+            Dim strSubnet As String
+            Dim SubnetID As Object
             Dim bvnet As Boolean = False
 
             arrSubnet = FormCreateVSS.NewVSVirtSubnet.Text.Split(New Char() {"-"c})
-            strVNet = Regex.Replace(FormCreateVSS.NewVSVirtSubnet.Text, "-[^-]*$", "")
+            strSubnet = Regex.Replace(FormCreateVSS.NewVSVirtSubnet.Text, "-[^-]*$", "")
 
             ' The dialog can stay open for any length of time, so tokens are checked again before
             ' the next call.
             CheckTokens()
             Try
-                PS.AddScript("Get-AzVirtualNetwork -Name " + PSLiteral(FormCreateVSS.NewVSVirtNetwork.Text) + " | Select-Object -ExpandProperty subnets | Where-Object {$_.Name -eq " + PSLiteral(strVNet) + "}")
+                PS.AddScript("Get-AzVirtualNetwork -Name " + PSLiteral(FormCreateVSS.NewVSVirtNetwork.Text) + " | Select-Object -ExpandProperty subnets | Where-Object {$_.Name -eq " + PSLiteral(strSubnet) + "}")
                 results = PS.Invoke
                 PS.Commands.Clear()
-                ' Despite its name, VNet holds the subnet's resource ID. If no subnet matches,
-                ' item(0) throws, the catch shows the permissions message, and the method exits
-                ' before anything is built.
-                VNet = results.item(0).Members("ID").Value
+                ' If no subnet matches, item(0) throws, the catch shows the permissions message, and
+                ' the method exits before anything is built.
+                SubnetID = results.item(0).Members("ID").Value
             Catch ex As Exception
                 PS.Commands.Clear()
                 Me.Cursor = Cursors.Default
@@ -251,7 +250,7 @@ Partial Public Class Form1
 
                 ' SubnetId takes the subnet resource ID looked up before the dialog's values were
                 ' used.
-                Script = Script + "$IPConfig = New-AzVmssIPConfig -Name NIC -SubnetId " + PSLiteral(CStr(VNet)) + " -Primary True -PrivateIPAddressVersion IPv4;"
+                Script = Script + "$IPConfig = New-AzVmssIPConfig -Name NIC -SubnetId " + PSLiteral(SubnetID) + " -Primary True -PrivateIPAddressVersion IPv4;"
 
                 If FormCreateVSS.NewVSSXLNIC.Checked = True Then
                     Script = Script + "Add-AzVmssNetworkInterfaceConfiguration -VirtualMachineScaleSet $VMSS -Name IPConfig -ipconfiguration $IPConfig -primary $True -EnableAcceleratedNetworking;"

@@ -254,7 +254,7 @@ Partial Public Class Form1
         Try
             credential = Nothing
             clioptions = Nothing
-            Backgroundworker1.Dispose()
+            AutoRefreshWorker.Dispose()
             ' Environment.Exit ends the whole process at once, so any jobs still running in it
             ' stop, as the prompt above warns.
             Environment.Exit(0)
@@ -360,10 +360,10 @@ Partial Public Class Form1
                 MsgBox("Unable to create a Federated Credential with AVD-Join for AVDManage.", MsgBoxStyle.OkOnly, "New User Managed identity")
                 UMICreate.Visible = True
                 Me.Cursor = Cursors.Default
-                ' Setting lastloadtree one day back makes the last load look stale before LoadTRee
+                ' Setting lastloadtree one day back makes the last load look stale before LoadTree
                 ' runs.
                 lastloadtree = Date.Now.AddDays(-1)
-                LoadTRee()
+                LoadTree()
             Else
                 UMICreate.Visible = False
                 DeleteWVDJoin.Visible = False
@@ -379,7 +379,7 @@ Partial Public Class Form1
         currentnode = aznode
         Me.Cursor = Cursors.Default
         lastloadtree = Date.Now.AddDays(-1)
-        LoadTRee()
+        LoadTree()
     End Sub
 
     Private Sub DeleteAVDManage_Click(sender As Object, e As EventArgs) Handles DeleteAVDManage.Click
@@ -509,7 +509,7 @@ Partial Public Class Form1
             End If
             ' For "Entra ID" the bare computer name is used; otherwise the AD domain is appended,
             ' e.g. "host0" with domain "corp" becomes "host0.corp".
-            If Label39.Text = "Entra ID" Then
+            If labelVSSJoinType.Text = "Entra ID" Then
                 vmsname2 = vmsname2
             Else
                 vmsname2 = vmsname2 & "." & strADDomain

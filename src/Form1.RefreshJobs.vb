@@ -21,15 +21,15 @@ Partial Public Class Form1
 
         jobcount = 0
 
-        If Backgroundworker1.IsBusy = True Then
-            Backgroundworker1.CancelAsync()
+        If AutoRefreshWorker.IsBusy = True Then
+            AutoRefreshWorker.CancelAsync()
 
             ' Pumps the message queue while polling every 100 ms, so the worker's completion can
             ' be processed on this thread before the grid is rebuilt.
             Do
                 Application.DoEvents()
                 Threading.Thread.Sleep(100)
-            Loop Until Backgroundworker1.IsBusy = False
+            Loop Until AutoRefreshWorker.IsBusy = False
             Threading.Thread.Sleep(50)
         End If
 
@@ -69,11 +69,10 @@ Partial Public Class Form1
             PS5.AddScript("$jobs=Get-job -IncludeChildJob | Where-Object {$_.PSJobTypeName -eq 'BackgroundJob'} | select * | Sort-Object -Property PSBeginTime -Descending")
             PS5.AddScript("foreach ($j in $jobs) {New-Object PSObject -Property @{Id=$j.Id;Name=$j.Name; PSBeginTime=$j.PSBeginTime; PSEndTime=$j.PSEndTime; State=$j.state; Error=$j.childjobs.error.count}}")
 
-            Dim jobsWithChildren As Collections.ObjectModel.Collection(Of PSObject) = PS5.Invoke
+            jobs = PS5.Invoke
             ' Commands are cleared on both the success and failure paths, so the next AddScript on
             ' PS5 starts from an empty pipeline.
             PS5.Commands.Clear()
-            jobs = jobsWithChildren
 
         Catch ex As Exception
             PS5.Commands.Clear()
@@ -98,7 +97,6 @@ Partial Public Class Form1
                     r.Cells(2).Value = psJob.Members.Item("PSEndTime").Value
                 End If
 
-                Dim jabid As String = psJob.Members.Item("Id").Value.ToString
                 r.Cells(4).Value = psJob.Members.Item("Id").Value
 
                 strValue = psJob.Members.Item("State").Value.ToString
@@ -150,7 +148,7 @@ Partial Public Class Form1
 
                 If newrowcount > 0 Then
                     Thread.Sleep(200)
-                    LoadTRee()
+                    LoadTree()
 
                 End If
 
@@ -192,9 +190,9 @@ Partial Public Class Form1
                     RunningJobs = jobcount
                     ' The worker is started only when idle, so overlapping refresh loops are not
                     ' created.
-                    If Not Backgroundworker1.IsBusy = True Then
+                    If Not AutoRefreshWorker.IsBusy = True Then
                         PicTimer.Visible = True
-                        Backgroundworker1.RunWorkerAsync()
+                        AutoRefreshWorker.RunWorkerAsync()
                     End If
                 Else
                     PicTimer.Visible = False
@@ -229,7 +227,7 @@ Partial Public Class Form1
     Private Sub StartVM_Click(sender As Object, e As EventArgs) Handles StartVM.Click
 
         currentnode = AZTreeView.SelectedNode
-        Dim selectednoode As String = AZTreeView.SelectedNode.Name.ToString
+        Dim selectednode As String = AZTreeView.SelectedNode.Name.ToString
         Dim context As String = AZTreeView.SelectedNode.Tag.ToString
 
         CheckTokens()
@@ -240,7 +238,7 @@ Partial Public Class Form1
             Dim vmid As String = VMIDVal.Text
 
             Try
-                PS.AddCommand("Get-AzVM").AddParameter("Name", selectednoode).AddParameter("Status")
+                PS.AddCommand("Get-AzVM").AddParameter("Name", selectednode).AddParameter("Status")
                 results = PS.Invoke
                 PS.Commands.Clear()
                 Dim powerstate = CStr(results.Item(0).Members.Item("PowerState").Value)
@@ -253,13 +251,13 @@ Partial Public Class Form1
 
                     stopworker()
                     ' The job name carries the node name, which is the text shown in the job grid.
-                    PS2.AddCommand("Start-Job").AddParameter("Name", "StartVM:" & selectednoode).AddParameter("ScriptBlock", jobScript).AddParameter("ArgumentList", New Object() {vmid})
+                    PS2.AddCommand("Start-Job").AddParameter("Name", "StartVM:" & selectednode).AddParameter("ScriptBlock", jobScript).AddParameter("ArgumentList", New Object() {vmid})
 
                     PSresults = PS2.Invoke
                     PS2.Commands.Clear()
 
                 Else
-                    MsgBox(selectednoode & " cannot be started. Powerstate:" & powerstate)
+                    MsgBox(selectednode & " cannot be started. Powerstate:" & powerstate)
                     Exit Sub
                 End If
             Catch ex As Exception
@@ -278,7 +276,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub AZTReeview_NodeMouseClick(sender As Object, e As TreeNodeMouseClickEventArgs) Handles AZTreeView.NodeMouseClick
+    Private Sub AZTreeView_NodeMouseClick(sender As Object, e As TreeNodeMouseClickEventArgs) Handles AZTreeView.NodeMouseClick
         ' A right-click also selects the node, so the context menu's actions read the node that
         ' was clicked.
         If e.Button = Windows.Forms.MouseButtons.Right Then

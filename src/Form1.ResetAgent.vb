@@ -77,7 +77,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub Backgroundworker1_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles Backgroundworker1.RunWorkerCompleted
+    Private Sub AutoRefreshWorker_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles AutoRefreshWorker.RunWorkerCompleted
 
         ' Refreshes when jobcount is below RunningJobs or is zero.
         If jobcount < RunningJobs Or jobcount = 0 Then
@@ -97,9 +97,9 @@ Partial Public Class Form1
 
     Function stopworker()
         Try
-            If Backgroundworker1.IsBusy Then
-                Backgroundworker1.CancelAsync()
-                Do While Backgroundworker1.IsBusy
+            If AutoRefreshWorker.IsBusy Then
+                AutoRefreshWorker.CancelAsync()
+                Do While AutoRefreshWorker.IsBusy
                     ' Without DoEvents, the completion posted back to this thread could not run,
                     ' and IsBusy would not clear.
                     System.Windows.Forms.Application.DoEvents()

@@ -216,18 +216,18 @@ Partial Public Class Form1
     End Sub
 
     Private Sub NewAZIMageDefintion_Click(sender As Object, e As EventArgs) Handles NewAZIMageDefintion.Click
-        Dim strImageDean As String
+        Dim strSelectedGallery As String
 
         currentnode = AZTreeView.SelectedNode
 
-        strImageDean = AZTreeView.SelectedNode.Name.ToString
+        strSelectedGallery = AZTreeView.SelectedNode.Name.ToString
         Dim nodeTag As String = AZTreeView.SelectedNode.Tag.ToString
         Dim RefreshDate As Date = Date.Now
 
         'DISPLAY FORM
         FormAZImageDefinition.NewAZIDRG.Text = strMasterRG
         FormAZImageDefinition.NewAZIDLoc.Text = strLocation
-        FormAZImageDefinition.NewAZIDGallName.Text = strImageDean
+        FormAZImageDefinition.NewAZIDGallName.Text = strSelectedGallery
 
         Dim result = FormAZImageDefinition.ShowDialog()
 
@@ -540,7 +540,7 @@ Partial Public Class Form1
     ''' Builds the account page from the subscription and resource group, with the account name
     ''' fixed as AVD-Automate.
     ''' </summary>
-    Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
+    Private Sub LinkAutoAcc_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkAutoAcc.LinkClicked
         Dim strURL As String
         strURL = "https://portal.azure.com/#@"
         strURL &= AZDomain
@@ -555,7 +555,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub BackgroundWorker1_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles Backgroundworker1.DoWork
+    Private Sub AutoRefreshWorker_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles AutoRefreshWorker.DoWork
 
         Thread.Sleep(50)
 
@@ -567,7 +567,7 @@ Partial Public Class Form1
             ' RunningJobs. jobcount is a field, so its last value carries into the next run.
             ' Cancellation is checked once per pass.
             While jobcount >= RunningJobs
-                If Backgroundworker1.CancellationPending Then
+                If AutoRefreshWorker.CancellationPending Then
                     e.Cancel = True
                     Exit Sub
                 End If

@@ -62,7 +62,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub DGJob_CellContentClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DGJob.CellMouseDown
+    Private Sub DGJob_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DGJob.CellMouseDown
         ' Row index -1 is the header row. Selecting the clicked row makes SelectedRows(0) in the
         ' menu handlers refer to it.
         If e.Button = MouseButtons.Right And e.RowIndex <> -1 Then
@@ -72,7 +72,7 @@ Partial Public Class Form1
             Me.DGJob.ContextMenuStrip = Nothing
         End If
     End Sub
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+    Private Sub ButtonGetVMs_Click(sender As Object, e As EventArgs) Handles ButtonGetVMs.Click
         Me.Cursor = Cursors.WaitCursor
         currentnode = AZTreeView.SelectedNode
         Dim VMScaleSetName As String = AZTreeView.SelectedNode().Name.ToString
@@ -130,33 +130,33 @@ Partial Public Class Form1
             ' The new-row placeholder must exist so Rows(0) can be cloned as the row template
             ' below; it is switched off again after the loop, which removes the placeholder.
             VSSInstanceGridView.AllowUserToAddRows = True
-            For Each subscription In results
+            For Each instance In results
                 SSOps.Visible = True
                 ' Deleting instances are already filtered in the query; this check applies the
                 ' same rule a second time.
-                If subscription.Members.Item("ProvisioningState").Value <> "Deleting" Then
+                If instance.Members.Item("ProvisioningState").Value <> "Deleting" Then
                     r = VSSInstanceGridView.Rows(0).Clone
-                    r.Cells(0).Value = subscription.Members.Item("InstanceID").Value.ToString
+                    r.Cells(0).Value = instance.Members.Item("InstanceID").Value.ToString
                     Dim vmname As String
-                    If subscription.Members.Item("ComputerName").Value <> Nothing Then
-                        vmname = subscription.Members.Item("ComputerName").Value.ToString
+                    If instance.Members.Item("ComputerName").Value <> Nothing Then
+                        vmname = instance.Members.Item("ComputerName").Value.ToString
                         r.Cells(1).Value = vmname
                     Else
                         ' Used when the OS profile gives no computer name: underscores are
                         ' dropped, so "ss_ab12" becomes "ssab12".
-                        vmname = subscription.Members.Item("Name").Value.ToString.Replace("_", "")
+                        vmname = instance.Members.Item("Name").Value.ToString.Replace("_", "")
                         r.Cells(1).Value = vmname
                     End If
-                    If subscription.Members.Item("PowerState").Value <> Nothing Then
-                        r.Cells(2).Value = subscription.Members.Item("PowerState").Value.ToString
+                    If instance.Members.Item("PowerState").Value <> Nothing Then
+                        r.Cells(2).Value = instance.Members.Item("PowerState").Value.ToString
                         If r.Cells(2).Value.ToString = "VM running" Then r.Cells(2).Style.BackColor = Color.White Else r.Cells(2).Style.BackColor = Color.Orange
                     End If
-                    If subscription.Members.Item("ProvisioningState").Value.ToString <> Nothing Then r.Cells(3).Value = subscription.Members.Item("ProvisioningState").Value.ToString
+                    If instance.Members.Item("ProvisioningState").Value.ToString <> Nothing Then r.Cells(3).Value = instance.Members.Item("ProvisioningState").Value.ToString
                     If r.Cells(3).Value = "Succeeded" Then r.Cells(3).Style.BackColor = Color.White Else r.Cells(3).Style.BackColor = Color.Orange
-                    If subscription.Members.Item("Name").Value <> Nothing Then r.Cells(4).Value = subscription.Members.Item("Name").Value.ToString
-                    If subscription.Members.Item("VMSize").Value <> Nothing Then r.Cells(5).Value = subscription.Members.Item("VMSize").Value.ToString
+                    If instance.Members.Item("Name").Value <> Nothing Then r.Cells(4).Value = instance.Members.Item("Name").Value.ToString
+                    If instance.Members.Item("VMSize").Value <> Nothing Then r.Cells(5).Value = instance.Members.Item("VMSize").Value.ToString
                     If getOrchestrationMode = "Uniform" Then
-                        getLatestModelApplied = subscription.Members.Item("LatestModelApplied").Value.ToString
+                        getLatestModelApplied = instance.Members.Item("LatestModelApplied").Value.ToString
                         r.Cells(6).Value = getLatestModelApplied
                     Else
 
@@ -166,14 +166,14 @@ Partial Public Class Form1
                         ' below.
                         Select Case VSImageVal.Text
                             Case "Azure Gallery"
-                                If VSSVMImageID.Text = subscription.Members.Item("ExactVersion").Value.ToString Then
+                                If VSSVMImageID.Text = instance.Members.Item("ExactVersion").Value.ToString Then
                                     r.Cells(6).Value = "True"
                                 Else
                                     r.Cells(6).Value = "False"
                                 End If
                             Case Else
 
-                                If subscription.Members.Item("ImageID").Value = ProfileImageID Then
+                                If instance.Members.Item("ImageID").Value = ProfileImageID Then
                                     r.Cells(6).Value = "True"
                                 Else
                                     r.Cells(6).Value = "False"
@@ -195,7 +195,7 @@ Partial Public Class Form1
                         ' Entra-joined hosts are looked up by bare computer name, AD-joined hosts
                         ' by computer name plus the domain label. The delete path builds the same
                         ' name, and the two must stay in step.
-                        If Me.Label39.Text = "Entra ID" Then VMName2 = vmname Else VMName2 = vmname & "." & DomainName
+                        If Me.labelVSSJoinType.Text = "Entra ID" Then VMName2 = vmname Else VMName2 = vmname & "." & DomainName
                         WVDStatus.Visible = True
                         LogonsEnabled.Visible = True
                         SessionCount.Visible = True
@@ -205,13 +205,13 @@ Partial Public Class Form1
                         PS.AddScript("Get-AzWvdSessionHost -ResourceGroupName " & PSQuote(strWVDRG) & " -HostPoolName " & PSQuote(WVDHostPool) & " -name " & PSQuote(VMName2))
                         Dim PSSresults = PS.Invoke
                         PS.Commands.Clear()
-                        For Each sub2 In PSSresults
+                        For Each sessionhost In PSSresults
                             ' This is reset for every session host returned, so after the loop the
                             ' reset-agent item reflects only the last host processed, not any
                             ' earlier row.
                             WVDResetAgent.Visible = False
                             SSWVD.Visible = True
-                            Dim statWVDsh = sub2.Members.Item("Status").Value.ToString
+                            Dim statWVDsh = sessionhost.Members.Item("Status").Value.ToString
                             r.Cells(7).Style.BackColor = Color.White
                             r.Cells(7).Value = statWVDsh
                             Select Case statWVDsh
@@ -225,7 +225,7 @@ Partial Public Class Form1
                                 Case Else
                                     r.Cells(7).Style.BackColor = Color.Orange
                             End Select
-                            r.Cells(8).Value = sub2.Members.Item("AllowNewSession").Value.ToString
+                            r.Cells(8).Value = sessionhost.Members.Item("AllowNewSession").Value.ToString
                             Select Case r.Cells(8).Value
                                 Case "True"
                                     r.Cells(8).Style.BackColor = Color.Green
@@ -234,8 +234,8 @@ Partial Public Class Form1
                                 Case Else
                                     r.Cells(8).Style.BackColor = Color.White
                             End Select
-                            r.Cells(9).Value = sub2.Members.Item("Session").Value.ToString
-                            Dim SSname As Object = sub2.Members.Item("Name").Value.ToString
+                            r.Cells(9).Value = sessionhost.Members.Item("Session").Value.ToString
+                            Dim SSname As Object = sessionhost.Members.Item("Name").Value.ToString
                             ' Session host names come back as "pool/host", so index 1 is the host
                             ' part; a name without a slash makes this throw and ends the listing
                             ' loop.
@@ -312,7 +312,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub VSSInstanceGridView_CellContentClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles VSSInstanceGridView.CellMouseDown
+    Private Sub VSSInstanceGridView_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles VSSInstanceGridView.CellMouseDown
         If e.Button = MouseButtons.Right And e.RowIndex <> -1 Then
             Me.VSSInstanceGridView.ContextMenuStrip = Me.SSVMContextMenu
             VSSInstanceGridView.Rows(e.RowIndex).Selected = True
@@ -325,7 +325,7 @@ Partial Public Class Form1
         currentnode = AZTreeView.SelectedNode
         Dim vmcomputername As String = VSSInstanceGridView.SelectedRows(0).Cells(1).Value.ToString
         Dim vmadcomputername As String
-        If Me.Label39.Text = "Entra ID" Then vmadcomputername = vmcomputername Else vmadcomputername = vmcomputername & "." & VSSJoinADDomainName.Text
+        If Me.labelVSSJoinType.Text = "Entra ID" Then vmadcomputername = vmcomputername Else vmadcomputername = vmcomputername & "." & VSSJoinADDomainName.Text
         If MsgBoxResult.Cancel <> MsgBox("Are you sure that you want to delete " & vmcomputername & "?", MsgBoxStyle.OkCancel, "Delete VM Instance") Then
             Try
                 ''varaibles
@@ -378,7 +378,7 @@ Partial Public Class Form1
                     adcomputer = "{" & adcomputer & "}"
                     PS2.AddScript("start-job -name " & PSQuote("DeleteADComputerProxy:" & vmcomputername) & " -scriptblock " & adcomputer)
                 End If
-                If Label39.Text = "Entra ID" And DeleteEntra = "True" Then
+                If labelVSSJoinType.Text = "Entra ID" And DeleteEntra = "True" Then
                     ' Devices are matched by display name against the computer name (PowerShell
                     ' -eq ignores case); the Graph session uses a token from the current Az
                     ' context.

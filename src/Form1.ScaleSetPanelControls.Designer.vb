@@ -44,12 +44,12 @@ Partial Class Form1
     Friend WithEvents Label44 As Label
     Friend WithEvents Label46 As Label
     Friend WithEvents VSSJoinADDomainName As Label
-    Friend WithEvents Label39 As Label
+    Friend WithEvents labelVSSJoinType As Label
     Friend WithEvents VSSJoinADDomainUser As Label
     Friend WithEvents VSSJoinADOrgUnit As Label
-    Friend WithEvents Label50 As Label
-    Friend WithEvents Label48 As Label
-    Friend WithEvents Label43 As Label
+    Friend WithEvents labelVSSJoinDomain As Label
+    Friend WithEvents labelVSSJoinUser As Label
+    Friend WithEvents labelVSSJoinOU As Label
     Friend WithEvents ModifyScaleSet As ToolStripMenuItem
     Friend WithEvents VSSImageIDVAL As Label
     Friend WithEvents JobContextMenu As ContextMenuStrip
@@ -60,7 +60,7 @@ Partial Class Form1
     Friend WithEvents Label52 As Label
     Friend WithEvents VSSWVDHostPool As Label
     Friend WithEvents BaseStatus As Label
-    Friend WithEvents Button2 As Button
+    Friend WithEvents ButtonGetVMs As Button
     Friend WithEvents SSVMContextMenu As ContextMenuStrip
     Friend WithEvents SSVMUpdate As ToolStripMenuItem
     Friend WithEvents SSVMDelete As ToolStripMenuItem

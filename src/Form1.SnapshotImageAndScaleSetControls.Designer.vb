@@ -41,7 +41,7 @@ Partial Class Form1
     Friend WithEvents BasePanel As Panel
     Friend WithEvents VMIDVal As Label
     Friend WithEvents DGJob As DataGridView
-    Friend WithEvents Button1 As Button
+    Friend WithEvents ButtonRefresh As Button
     Friend WithEvents VMOSVersionVal As Label
     Friend WithEvents Label24 As Label
     Friend WithEvents VMOSNameVal As Label

@@ -139,7 +139,7 @@ Partial Public Class Form1
             RefreshJobs()
         End If
     End Sub
-    Private Sub Delete_Click(sender As Object, e As EventArgs) Handles DeleteImage.Click
+    Private Sub DeleteImage_Click(sender As Object, e As EventArgs) Handles DeleteImage.Click
         Dim selectednodeText, selectednodeType As String
         selectednodeText = AZTreeView.SelectedNode.Name.ToString
         selectednodeType = AZTreeView.SelectedNode.Tag.ToString

@@ -82,7 +82,7 @@ Partial Public Class Form1
             PS5.RunspacePool = AZrsJob
             PS6.RunspacePool = AZrsJob
             AZrsJob.Open()
-            Backgroundworker1.WorkerSupportsCancellation = True
+            AutoRefreshWorker.WorkerSupportsCancellation = True
 
         Catch ex As Exception
             Me.Cursor = Cursors.Default

@@ -61,7 +61,7 @@ Partial Class FormCreateVSS
         Me.NewVMLocalPwd = New System.Windows.Forms.TextBox()
         Me.Label15 = New System.Windows.Forms.Label()
         Me.NewVMJoinADDomainName = New System.Windows.Forms.TextBox()
-        Me.Label16 = New System.Windows.Forms.Label()
+        Me.LabelJoinDomainName = New System.Windows.Forms.Label()
         Me.NewVMJoinOrgUnit = New System.Windows.Forms.TextBox()
         Me.Label17 = New System.Windows.Forms.Label()
         Me.NewVMJoinADUser = New System.Windows.Forms.TextBox()
@@ -464,14 +464,14 @@ Partial Class FormCreateVSS
         Me.NewVMJoinADDomainName.Size = New System.Drawing.Size(304, 20)
         Me.NewVMJoinADDomainName.TabIndex = 5
         '
-        'Label16
+        'LabelJoinDomainName
         '
-        Me.Label16.AutoSize = True
-        Me.Label16.Location = New System.Drawing.Point(25, 605)
-        Me.Label16.Name = "Label16"
-        Me.Label16.Size = New System.Drawing.Size(74, 13)
-        Me.Label16.TabIndex = 38
-        Me.Label16.Text = "Domain Name"
+        Me.LabelJoinDomainName.AutoSize = True
+        Me.LabelJoinDomainName.Location = New System.Drawing.Point(25, 605)
+        Me.LabelJoinDomainName.Name = "LabelJoinDomainName"
+        Me.LabelJoinDomainName.Size = New System.Drawing.Size(74, 13)
+        Me.LabelJoinDomainName.TabIndex = 38
+        Me.LabelJoinDomainName.Text = "Domain Name"
         '
         'NewVMJoinOrgUnit
         '
@@ -838,7 +838,7 @@ Partial Class FormCreateVSS
         Me.Controls.Add(Me.NewVMJoinOrgUnit)
         Me.Controls.Add(Me.Label17)
         Me.Controls.Add(Me.NewVMJoinADDomainName)
-        Me.Controls.Add(Me.Label16)
+        Me.Controls.Add(Me.LabelJoinDomainName)
         Me.Controls.Add(Me.NewVMLocalPwd)
         Me.Controls.Add(Me.Label15)
         Me.Controls.Add(Me.NewVMLocalAdmin)
@@ -926,7 +926,7 @@ Partial Class FormCreateVSS
     Friend WithEvents NewVMLocalPwd As TextBox
     Friend WithEvents Label15 As Label
     Friend WithEvents NewVMJoinADDomainName As TextBox
-    Friend WithEvents Label16 As Label
+    Friend WithEvents LabelJoinDomainName As Label
     Friend WithEvents NewVMJoinOrgUnit As TextBox
     Friend WithEvents Label17 As Label
     Friend WithEvents NewVMJoinADUser As TextBox

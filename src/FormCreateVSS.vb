@@ -64,7 +64,7 @@ Public Class FormCreateVSS
     End Sub
 
     'Validate required information has been entered
-    Private Sub NewVMOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles NewVSOK.click
+    Private Sub NewVSOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles NewVSOK.click
         ' valid is always True, so each "= valid" below tests whether a box is checked.
         Dim valid As Boolean = True
         'Verify if we can come up with a valid VM Size Recommendation
@@ -305,12 +305,12 @@ Public Class FormCreateVSS
         Close()
     End Sub
 
-    Private Sub NewVMCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles NewVSCancel.Click
+    Private Sub NewVSCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles NewVSCancel.Click
         DialogResult = DialogResult.Cancel
         Close()
     End Sub
 
-    Private Sub NewVMSize_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles NewVSVMSize.SelectedIndexChanged
+    Private Sub NewVSVMSize_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles NewVSVMSize.SelectedIndexChanged
         'Change Cursor to 'waiting'
         Me.Cursor = Cursors.WaitCursor
         'Reset Displayed values
@@ -679,7 +679,7 @@ Public Class FormCreateVSS
         Me.Cursor = Cursors.Default
     End Sub
 
-    Private Sub NewVMEphDiskLoc_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles NewVSEphDiskLoc.SelectedIndexChanged
+    Private Sub NewVSEphDiskLoc_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles NewVSEphDiskLoc.SelectedIndexChanged
         Me.Cursor = Cursors.WaitCursor
         'Reset Displayed values
         NewVMCores.Text = ""
@@ -746,7 +746,7 @@ Public Class FormCreateVSS
         Me.Cursor = Cursors.Default
     End Sub
 
-    Private Sub NewVMVirtNetwork_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles NewVSVirtNetwork.SelectedIndexChanged
+    Private Sub NewVSVirtNetwork_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles NewVSVirtNetwork.SelectedIndexChanged
         NewVSVirtSubnet.Items.Clear()
         Try
             Form1.PS.AddScript("Get-AzVirtualNetwork -Name " + PSQuote(NewVSVirtNetwork.Text) + " | Select-Object -ExpandProperty subnets")
@@ -1080,7 +1080,7 @@ Public Class FormCreateVSS
         Select Case NewVMJoinEntraID.Checked
             Case valid
                 ' The domain name box is relabelled because it now holds the DNS suffix.
-                Label16.Text = "DNS Suffix"
+                LabelJoinDomainName.Text = "DNS Suffix"
                 If Me.Text = "Create Scale Set" Then 
                     NewVMJoinADDomain.Enabled = false 
                     ' Unchecking the domain box raises its handler, which disables the host pool
@@ -1117,7 +1117,7 @@ Public Class FormCreateVSS
                     Exit Sub
                 End If
             Case else
-                Label16.Text = "Domain Name"
+                LabelJoinDomainName.Text = "Domain Name"
                 If Me.Text = "Create Scale Set" Then 
                     NewVMJoinADDomain.Enabled = true
                     NewVMJoinADDomainName.Enabled = false 

@@ -92,7 +92,7 @@ Public Class ConfigTests
         Assert.Contains("Azure/rg-avd-master/Virtual Machines/vm-gone", paths)
         Assert.DoesNotContain("Azure/rg-avd-master/Virtual Machines/vm-master-02", paths)
         SelectNode("vm-master-01")
-        Trigger(Sub() Ctl(Of Button)("Button1").PerformClick())
+        Trigger(Sub() Ctl(Of Button)("ButtonRefresh").PerformClick())
         Assert.Equal("vm-master-01", UI(Function() Ctl(Of TreeView)("AZTreeView").SelectedNode.Name))
         Assert.Equal("vm-master-01", Text("VMNameVal"))
     End Sub

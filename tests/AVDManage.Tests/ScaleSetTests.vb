@@ -61,7 +61,7 @@ Public Class ScaleSetTests
         Assert.Contains("avdnew000001", Resource("vmss-avd-new_1"))
         Assert.Contains("RegistrationTokenOperation", Resource("hp-avd-pooled"))
         SelectNode("vmss-avd-new")
-        Assert.Equal("Active Directory", Text("Label39"))
+        Assert.Equal("Active Directory", Text("labelVSSJoinType"))
         Assert.Equal("hp-avd-pooled", Text("VSSWVDHostPool"))
         Assert.Equal("img-avd-2026-11", Text("VSSVMImageID"))
     End Sub
@@ -99,7 +99,7 @@ Public Class ScaleSetTests
         Assert.Contains("""EntraDNSSuffix"": ""contoso.com""", created)
         Assert.Contains("userAssignedIdentities/AVDManage", created)
         SelectNode("vmss-avd-entra")
-        Assert.Equal("Entra ID", Text("Label39"))
+        Assert.Equal("Entra ID", Text("labelVSSJoinType"))
         Assert.Equal("Azure Gallery", Text("VSImageVal"))
         Assert.Single(Rows("VSSInstanceGridView"))
     End Sub
@@ -186,7 +186,7 @@ Public Class ScaleSetTests
     Public Sub GetVmsListsEveryInstanceWithItsSessionHost()
         SelectNode("vmss-avd-pool")
         UI(Sub() Ctl(Of DataGridView)("VSSInstanceGridView").Rows.Clear())
-        Trigger(Sub() Ctl(Of Button)("Button2").PerformClick())
+        Trigger(Sub() Ctl(Of Button)("ButtonGetVMs").PerformClick())
         Assert.Equal({"avdpool000000.contoso.com", "avdpool000001.contoso.com"}, Rows("VSSInstanceGridView").Select(Function(r) r(10)))
     End Sub
 
@@ -251,7 +251,7 @@ Public Class ScaleSetTests
         Assert.Contains("userAssignedIdentities/AVDManage", flex)
         SelectNode("vmss-avd-flex")
         Assert.Equal(2, Rows("VSSInstanceGridView").Count)
-        Assert.Equal("Entra ID", Text("Label39"))
+        Assert.Equal("Entra ID", Text("labelVSSJoinType"))
     End Sub
 
     Public Sub ModifyShrinksAUniformSetAndRemovesTheLastHostsSessionHostAndComputer()
