@@ -228,7 +228,7 @@ Partial Public Class Form1
             'case 2: Configuration
             Case "Azure"
                 LabSubName.Visible = True
-                Labelsubnane.Visible = True
+                LabelSubscriptionName.Visible = True
                 ConfigPanel.Visible = True
                 ConfigPanel.BringToFront()
             'case 3: Snapshot

@@ -102,7 +102,7 @@ Partial Class Form1
         Me.ConfigPanel.Controls.Add(Me.Label51)
         Me.ConfigPanel.Controls.Add(Me.Label11)
         Me.ConfigPanel.Controls.Add(Me.LabSubName)
-        Me.ConfigPanel.Controls.Add(Me.Labelsubnane)
+        Me.ConfigPanel.Controls.Add(Me.LabelSubscriptionName)
         Me.ConfigPanel.Controls.Add(Me.ButOpenConfig)
         Me.ConfigPanel.Controls.Add(Me.ButSaveConfig)
         Me.ConfigPanel.Controls.Add(Me.LabConfigName)
@@ -477,16 +477,16 @@ Partial Class Form1
         Me.LabSubName.TabIndex = 33
         Me.LabSubName.Visible = False
         '
-        'Labelsubnane
+        'LabelSubscriptionName
         '
-        Me.Labelsubnane.AutoSize = True
-        Me.Labelsubnane.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Labelsubnane.Location = New System.Drawing.Point(10, 215)
-        Me.Labelsubnane.Name = "Labelsubnane"
-        Me.Labelsubnane.Size = New System.Drawing.Size(113, 13)
-        Me.Labelsubnane.TabIndex = 32
-        Me.Labelsubnane.Text = "Subscription Name"
-        Me.Labelsubnane.Visible = False
+        Me.LabelSubscriptionName.AutoSize = True
+        Me.LabelSubscriptionName.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.LabelSubscriptionName.Location = New System.Drawing.Point(10, 215)
+        Me.LabelSubscriptionName.Name = "LabelSubscriptionName"
+        Me.LabelSubscriptionName.Size = New System.Drawing.Size(113, 13)
+        Me.LabelSubscriptionName.TabIndex = 32
+        Me.LabelSubscriptionName.Text = "Subscription Name"
+        Me.LabelSubscriptionName.Visible = False
         '
         'ButOpenConfig
         '

@@ -213,7 +213,7 @@ Partial Class Form1
         VSSPanel.Controls.Add(VSSSubnetIDVAL)
         VSSPanel.Controls.Add(Label49)
         VSSPanel.Controls.Add(VSSCapacityVal)
-        VSSPanel.Controls.Add(labelany)
+        VSSPanel.Controls.Add(labelVSSCapacity)
         VSSPanel.Controls.Add(VSSCreatedVal)
         VSSPanel.Controls.Add(Label53)
         VSSPanel.Controls.Add(VSSProvStateVal)
@@ -702,13 +702,13 @@ Partial Class Form1
         VSSCapacityVal.Size = New System.Drawing.Size(200, 13)
         VSSCapacityVal.TabIndex = 22
         VSSCapacityVal.Text = "N/A"
-        labelany.AutoSize = True
-        labelany.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        labelany.Location = New System.Drawing.Point(10, 150)
-        labelany.Name = "labelany"
-        labelany.Size = New System.Drawing.Size(56, 13)
-        labelany.TabIndex = 21
-        labelany.Text = "Capacity"
+        labelVSSCapacity.AutoSize = True
+        labelVSSCapacity.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        labelVSSCapacity.Location = New System.Drawing.Point(10, 150)
+        labelVSSCapacity.Name = "labelVSSCapacity"
+        labelVSSCapacity.Size = New System.Drawing.Size(56, 13)
+        labelVSSCapacity.TabIndex = 21
+        labelVSSCapacity.Text = "Capacity"
         VSSCreatedVal.AutoSize = True
         VSSCreatedVal.Location = New System.Drawing.Point(125, 130)
         VSSCreatedVal.MaximumSize = New System.Drawing.Size(200, 13)

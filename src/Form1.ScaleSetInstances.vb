@@ -33,9 +33,8 @@ Partial Public Class Form1
                 ' property is already a printable string; only the first job matching the Id is
                 ' read.
                 PS4.AddScript("$j=get-job -IncludeChildJob -Id " & PSQuote(jid) & ";New-Object PSObject -Property @{errz = $j[0].childjobs.error | Format-List | out-string;warnz=$j[0].childjobs.warning | Format-List | out-string;outz=$j[0].childjobs.output | Format-List | out-string;JobStateInfo=$j[0].childjobs.JobStateInfo;infoz=$j[0].childjobs.Information | Format-List | out-string}")
-                Dim PSSresults = PS4.Invoke
+                Dim jobs = PS4.Invoke
                 PS4.Commands.Clear()
-                Dim jobs = PSSresults
                 jobinfo = jobs(0).Members.Item("JobStateInfo").Value.ToString
                 If IsNothing(jobs(0).Members.Item("errz").Value) = False Then
                     joberrors = joberrors & vbCrLf & jobs(0).Members.Item("errz").Value.ToString

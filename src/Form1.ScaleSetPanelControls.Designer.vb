@@ -10,7 +10,7 @@ Partial Class Form1
     Friend WithEvents VSSSubnetIDVAL As Label
     Friend WithEvents Label49 As Label
     Friend WithEvents VSSCapacityVal As Label
-    Friend WithEvents labelany As Label
+    Friend WithEvents labelVSSCapacity As Label
     Friend WithEvents VSSCreatedVal As Label
     Friend WithEvents Label53 As Label
     Friend WithEvents VSSProvStateVal As Label

@@ -52,7 +52,7 @@ Partial Class Form1
     Friend WithEvents ButOpenConfig As Button
     Friend WithEvents TTSaveConfig As ToolTip
     Friend WithEvents LabSubName As Label
-    Friend WithEvents Labelsubnane As Label
+    Friend WithEvents LabelSubscriptionName As Label
     Friend WithEvents VMTimeCreatedVal As Label
     Friend WithEvents Label3 As Label
     Friend WithEvents SnapshotPanel As Panel
