@@ -338,7 +338,7 @@ Partial Public Class Form1
             Cursor = Cursors.WaitCursor
             Dim NewTaskDescription As String = Nothing
             Dim NewTaskScript As String = """" & FormNewRBook.NewTaskScript.Text & """"
-            If FormNewRBook.NewTaskDescription.Text.ToString.Length > 0 Then NewTaskDescription = FormNewRBook.NewTaskDescription.Text
+            If FormNewRBook.NewTaskDescription.Text.Length > 0 Then NewTaskDescription = FormNewRBook.NewTaskDescription.Text
             ' An empty description leaves NewTaskDescription as Nothing, which concatenates as "",
             ' giving -Description "".
             Dim Script As String = "Import-AzAutomationRunbook -Path " & NewTaskScript & " -Name '" & FormNewRBook.NewTaskName.Text & "' -ResourceGroupName " & strSSRG & " -Type PowerShell -AutomationAccountName " & AutoAccName.Text & " -Description """ & NewTaskDescription & """ -Published -ErrorAction Stop" & ";"

@@ -544,7 +544,7 @@ Partial Public Class Form1
         ' A node must be selected: these reads sit outside the Try.
         currentnode = AZTreeView.SelectedNode
 
-        Dim VMname As String = AZTreeView.SelectedNode.Name.ToString
+        Dim VMname As String = AZTreeView.SelectedNode.Name
         Dim selectedTAG As String = AZTreeView.SelectedNode.Tag.ToString
 
         CheckTokens()
@@ -610,9 +610,9 @@ Partial Public Class Form1
                 RefreshJobs()
             Else
                 If AZTreeView.SelectedNode Is Nothing Then
-                    nodeStr = aznode.Name.ToString
+                    nodeStr = aznode.Name
                 Else
-                    nodeStr = AZTreeView.SelectedNode.Name.ToString
+                    nodeStr = AZTreeView.SelectedNode.Name
                 End If
                 ' Assuming you want to get the selected node before refreshing
                 AZTreeView.SelectedNode = Nothing ' Toggle the selection state temporarily
@@ -637,7 +637,7 @@ Partial Public Class Form1
 
         currentnode = AZTreeView.SelectedNode
 
-        Dim VMname As String = AZTreeView.SelectedNode.Name.ToString
+        Dim VMname As String = AZTreeView.SelectedNode.Name
         Dim selectedTAG As String = AZTreeView.SelectedNode.Tag.ToString
 
         CheckTokens()
@@ -688,7 +688,7 @@ Partial Public Class Form1
     Private Sub TakeSnapshot_Click(sender As Object, e As EventArgs) Handles TakeSnapshot.Click
 
         currentnode = AZTreeView.SelectedNode
-        Dim VMname As String = AZTreeView.SelectedNode.Name.ToString
+        Dim VMname As String = AZTreeView.SelectedNode.Name
         Dim selectedTAG As String = AZTreeView.SelectedNode.Tag.ToString
         Dim curdate As Date = Date.Now
         Dim Disktype As String
@@ -741,7 +741,7 @@ Partial Public Class Form1
         ' We have a disk Type and SnapshotName selected.
 
         Disktype = FormCreateSnap.SnapStorage.SelectedItem.ToString
-        SnapName = FormCreateSnap.SnapName.Text.ToString
+        SnapName = FormCreateSnap.SnapName.Text
         FormCreateSnap.Dispose()
 
         'create snapshot

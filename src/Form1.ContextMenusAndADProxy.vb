@@ -14,13 +14,13 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     Private Sub SSWVDDisableLogons_Click(sender As Object, e As EventArgs) Handles SSWVDDisableLogons.Click
-        Dim strSS As String = AZTreeView.SelectedNode.Name.ToString()
+        Dim strSS As String = AZTreeView.SelectedNode.Name
         Dim strVMSS As String = AZTreeView.SelectedNode.Tag.ToString()
         Dim answer = MsgBox("Are you sure that you want to disable AVD logons for Scale Set: " & strSS & "?", MsgBoxStyle.OkCancel, "Disable AVD Logons")
         If (answer <> MsgBoxResult.Cancel) Then
-            Dim VSSMode As String = VSSOrchMode.Text.ToString()
-            Dim localDomainName As String = VSSJoinADDomainName.Text.ToString()
-            Dim localPool As String = VSSWVDHostPool.Text.ToString()
+            Dim VSSMode As String = VSSOrchMode.Text
+            Dim localDomainName As String = VSSJoinADDomainName.Text
+            Dim localPool As String = VSSWVDHostPool.Text
             Try
                 If (VSSMode = "Uniform") Then
                     ' Uniform scale sets list instances directly. Instances being deleted are

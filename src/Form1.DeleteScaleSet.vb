@@ -10,7 +10,7 @@ Partial Public Class Form1
 
 #Region "VMSS"
     Private Sub DeleteScaleSet_Click(sender As Object, e As EventArgs) Handles DeleteScaleSet.Click
-        Dim scalename As String = AZTreeView.SelectedNode.Name.ToString
+        Dim scalename As String = AZTreeView.SelectedNode.Name
         Dim platform As String = AZTreeView.SelectedNode.Tag.ToString
         Dim PSresultList As Collection(Of PSObject)
 
@@ -163,7 +163,7 @@ Partial Public Class Form1
             AZTreeView.Enabled = True
         Catch ex As Exception
             PS2.Commands.Clear()
-            MsgBox(ex.Message, 48)
+            MsgBox(ex.Message, vbExclamation)
         End Try
 
         PSresults = Nothing

@@ -54,10 +54,10 @@ Partial Public Class Form1
             strselectedtag = aznode.Tag.ToString()
 
         End If
-        If AZTreeView.SelectedNode.Name.ToString.Length > 0 Then
-            strselectedname = AZTreeView.SelectedNode.Name.ToString()
+        If AZTreeView.SelectedNode.Name.Length > 0 Then
+            strselectedname = AZTreeView.SelectedNode.Name
         Else
-            strselectedname = aznode.Name.ToString()
+            strselectedname = aznode.Name
         End If
         ' The wait cursor stays on until the cleanup at the end of the handler.
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor

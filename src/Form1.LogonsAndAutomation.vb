@@ -13,7 +13,7 @@ Partial Public Class Form1
 
         currentnode = AZTreeView.SelectedNode
 
-        Dim strSSVMSS As String = currentnode.Name.ToString
+        Dim strSSVMSS As String = currentnode.Name
 
         Dim strWVDHostPool As String = VSSWVDHostPool.Text
         Dim strProvState = VSSProvStateVal.Text
@@ -85,7 +85,7 @@ Partial Public Class Form1
 
         currentnode = AZTreeView.SelectedNode
 
-        Dim strSSVMSS As String = currentnode.Name.ToString
+        Dim strSSVMSS As String = currentnode.Name
 
         Dim strWVDHostPool As String = VSSWVDHostPool.Text
         Dim strProvState = VSSProvStateVal.Text

@@ -5,7 +5,7 @@ Partial Public Class Form1
 
     Private Sub ModifyScaleSet_Click(sender As Object, e As EventArgs) Handles ModifyScaleSet.Click
         currentnode = AZTreeView.SelectedNode
-        Dim CurrentScaleSet As String = AZTreeView.SelectedNode.Name.ToString()
+        Dim CurrentScaleSet As String = AZTreeView.SelectedNode.Name
         Dim CurrentTenant As String = AZTreeView.SelectedNode.Tag.ToString()
         Dim TenantID As String = VSSProvStateVal.Text
         Dim OrigTime As DateTime = Date.Now

@@ -15,7 +15,7 @@ Partial Public Class Form1
     Private Sub NewVSS_Click(sender As Object, e As EventArgs) Handles NewVSS.Click
         Me.Cursor = Cursors.WaitCursor
         currentnode = AZTreeView.SelectedNode
-        Dim poolname As String = currentnode.Name.ToString
+        Dim poolname As String = currentnode.Name
         Dim hostpool As String = currentnode.Tag.ToString
         Dim Err As Boolean = False
         Dim VMIP As String

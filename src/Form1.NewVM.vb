@@ -7,7 +7,7 @@ Partial Public Class Form1
     Private Sub NewVM_Click(sender As Object, e As EventArgs) Handles NewVM.Click
         Dim NICID, newnicname As String
         currentnode = AZTreeView.SelectedNode
-        Dim strVM As String = AZTreeView.SelectedNode.Name.ToString
+        Dim strVM As String = AZTreeView.SelectedNode.Name
         Dim strVMRG As String = AZTreeView.SelectedNode.Tag.ToString
         Dim iResult As DialogResult
         Dim datenow As DateTime = DateTime.Now

@@ -7,10 +7,10 @@ Partial Public Class Form1
     Inherits Form
 
     Private Sub DeleteImageDefinition_Click(sender As Object, e As EventArgs) Handles DeleteImageDefinition.Click
-        Dim gid As String = AZTreeView.SelectedNode.Name.ToString
+        Dim gid As String = AZTreeView.SelectedNode.Name
         Dim idtype As String = AZTreeView.SelectedNode.Tag.ToString
         ' The parent node's name is the gallery name, so the selected node must have a parent.
-        Dim gcid As String = AZTreeView.SelectedNode.Parent.Name.ToString
+        Dim gcid As String = AZTreeView.SelectedNode.Parent.Name
 
         Dim Bresults As DialogResult = MsgBox("Are you sure that you want to delete Image Definition: " & gid & "?", MsgBoxStyle.OkCancel, "Delete Image Definition")
         If Bresults = MsgBoxResult.Cancel Then
@@ -64,7 +64,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub DeleteGallery_Click(sender As Object, e As EventArgs) Handles DeleteGallery.Click
-        Dim gid As String = AZTreeView.SelectedNode.Name.ToString
+        Dim gid As String = AZTreeView.SelectedNode.Name
         Dim idtype As String = AZTreeView.SelectedNode.Tag.ToString
         Dim Bresults As DialogResult = MsgBox("Are you sure that you want to delete Compute Gallery: " & gid & "?", MsgBoxStyle.OkCancel, "Delete Compute Gallery")
         If Bresults = MsgBoxResult.Cancel Then
@@ -133,7 +133,7 @@ Partial Public Class Form1
 
     Private Sub LinkAVDJoin_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkAVDJoin.LinkClicked
         Dim url As String = "https://portal.azure.com/#view/Microsoft_AAD_RegisteredApps/ApplicationMenuBlade/~/Overview/appId/"
-        url += ServPAppID.Text.ToString
+        url += ServPAppID.Text
         Try
             ' The URL opens in the default browser; a failure to start it is ignored.
             System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo(url))
@@ -147,17 +147,17 @@ Partial Public Class Form1
             ' An empty field writes an empty string rather than deleting the value, so each value
             ' exists after a save.
             If PrefDomain.Text.Length > 0 Then
-                My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultDomain", PrefDomain.Text.ToString)
+                My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultDomain", PrefDomain.Text)
             Else
                 My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultDomain", "")
             End If
             If PrefOrgUnit.Text.Length > 0 Then
-                My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultOU", PrefOrgUnit.Text.ToString)
+                My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultOU", PrefOrgUnit.Text)
             Else
                 My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultOU", "")
             End If
             If PrefADAdmin.Text.Length > 0 Then
-                My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultADAdmin", PrefADAdmin.Text.ToString)
+                My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultADAdmin", PrefADAdmin.Text)
             Else
                 My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Quavavex\AVDManage\Config", "DefaultADAdmin", "")
             End If
@@ -466,15 +466,15 @@ Partial Public Class Form1
     End Function
 
     Private Sub SSWVDEnableLogons_Click(sender As Object, e As EventArgs) Handles SSWVDEnableLogons.Click
-        Dim vmsname As String = AZTreeView.SelectedNode.Name.ToString
+        Dim vmsname As String = AZTreeView.SelectedNode.Name
         Dim vmstype As String = AZTreeView.SelectedNode.Tag.ToString
         Dim Bresults As DialogResult = MsgBox("Are you sure that you want to enable AVD logons for Scale Set: " & vmsname & "?", MsgBoxStyle.OkCancel, "Enable AVD Logons")
         If Bresults = MsgBoxResult.Cancel Then
             Exit Sub
         End If
-        Dim OrchMode As String = VSSOrchMode.Text.ToString
-        Dim strADDomain As String = VSSJoinADDomainName.Text.ToString
-        Dim vmshostpool As String = VSSWVDHostPool.Text.ToString
+        Dim OrchMode As String = VSSOrchMode.Text
+        Dim strADDomain As String = VSSJoinADDomainName.Text
+        Dim vmshostpool As String = VSSWVDHostPool.Text
 
         Try
             'Uniform Scale Sets are addressed with id+1, Flex Scale Sets use Computer name (auto-generated random value)

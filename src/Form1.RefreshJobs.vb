@@ -43,7 +43,7 @@ Partial Public Class Form1
             If AZTreeView.SelectedNode Is Nothing Then
                 currnode = "AZNode"
             Else
-                currnode = AZTreeView.SelectedNode.Name.ToString
+                currnode = AZTreeView.SelectedNode.Name
             End If
 
 
@@ -227,7 +227,7 @@ Partial Public Class Form1
     Private Sub StartVM_Click(sender As Object, e As EventArgs) Handles StartVM.Click
 
         currentnode = AZTreeView.SelectedNode
-        Dim selectednode As String = AZTreeView.SelectedNode.Name.ToString
+        Dim selectednode As String = AZTreeView.SelectedNode.Name
         Dim context As String = AZTreeView.SelectedNode.Tag.ToString
 
         CheckTokens()

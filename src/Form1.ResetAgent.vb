@@ -9,7 +9,7 @@ Partial Public Class Form1
     Private Sub WVDResetAgent_Click(sender As Object, e As EventArgs) Handles WVDResetAgent.Click
 
         currentnode = AZTreeView.SelectedNode
-        Dim ScaleSetName As String = AZTreeView.SelectedNode.Name.ToString
+        Dim ScaleSetName As String = AZTreeView.SelectedNode.Name
         Dim ScaleSetStatus As String = VSSInstanceGridView.SelectedRows(0).Cells(3).Value.ToString
 
         Dim VMInstanceName As String = VSSInstanceGridView.SelectedRows(0).Cells(1).Value.ToString

@@ -110,7 +110,7 @@ Partial Public Class Form1
 
             ' An empty description leaves strRBDescription as Nothing, which QuotePSArg passes as
             ' ''.
-            If FormNewRBook.NewTaskDescription.Text.ToString.Length > 0 Then
+            If FormNewRBook.NewTaskDescription.Text.Length > 0 Then
                 strRBDescription = FormNewRBook.NewTaskDescription.Text
             End If
 
@@ -155,7 +155,7 @@ Partial Public Class Form1
 
         currentnode = AZTreeView.SelectedNode
 
-        Dim nodeName As String = AZTreeView.SelectedNode.Name.ToString
+        Dim nodeName As String = AZTreeView.SelectedNode.Name
         Dim nodeTag As String = AZTreeView.SelectedNode.Tag.ToString
         Dim RefreshDate As Date = Date.Now
 
@@ -173,8 +173,8 @@ Partial Public Class Form1
             Exit Sub
         ElseIf (result = System.Windows.Forms.DialogResult.OK) Then
             Me.Cursor = Cursors.WaitCursor
-            strCGName = FormAZGallery.NewAZGallName.Text.ToString
-            strCGDescription = FormAZGallery.NewAZGallDesc.Text.ToString
+            strCGName = FormAZGallery.NewAZGallName.Text
+            strCGDescription = FormAZGallery.NewAZGallDesc.Text
 
             Dim strComm As String
 
@@ -220,7 +220,7 @@ Partial Public Class Form1
 
         currentnode = AZTreeView.SelectedNode
 
-        strSelectedGallery = AZTreeView.SelectedNode.Name.ToString
+        strSelectedGallery = AZTreeView.SelectedNode.Name
         Dim nodeTag As String = AZTreeView.SelectedNode.Tag.ToString
         Dim RefreshDate As Date = Date.Now
 
@@ -241,8 +241,8 @@ Partial Public Class Form1
             Exit Sub
         ElseIf (result = System.Windows.Forms.DialogResult.OK) Then
             Me.Cursor = Cursors.WaitCursor
-            strCGIDName = FormAZImageDefinition.NewAZIDName.Text.ToString
-            strGallName = FormAZImageDefinition.NewAZIDGallName.Text.ToString
+            strCGIDName = FormAZImageDefinition.NewAZIDName.Text
+            strGallName = FormAZImageDefinition.NewAZIDGallName.Text
             strCGIDVGType = FormAZImageDefinition.NewAZIDSecType.Text
             If strCGIDVGType = "TrustedLaunch" Then
                 ' Raw PowerShell array of hashtables passed unquoted to -Feature, so it must stay
@@ -286,7 +286,7 @@ Partial Public Class Form1
     Private Sub CreateAZCGImage_Click(sender As Object, e As EventArgs) Handles CreateAZCGImage.Click
 
         currentnode = AZTreeView.SelectedNode
-        Dim vmname As String = AZTreeView.SelectedNode.Name.ToString
+        Dim vmname As String = AZTreeView.SelectedNode.Name
         Dim nodeTag As String = AZTreeView.SelectedNode.Tag.ToString
 
         CheckTokens()
@@ -594,7 +594,7 @@ Partial Public Class Form1
         Dim strDelName As String
         Dim nodeTag As String
 
-        strDelName = AZTreeView.SelectedNode.Name.ToString
+        strDelName = AZTreeView.SelectedNode.Name
         nodeTag = AZTreeView.SelectedNode.Tag.ToString
 
         If MsgBoxResult.Cancel = MsgBox("Are you sure that you want to delete Image Version: " & strDelName & "?", MsgBoxStyle.OkCancel, "Delete Image Version") Then

@@ -74,7 +74,7 @@ Partial Public Class Form1
     Private Sub ButtonGetVMs_Click(sender As Object, e As EventArgs) Handles ButtonGetVMs.Click
         Me.Cursor = Cursors.WaitCursor
         currentnode = AZTreeView.SelectedNode
-        Dim VMScaleSetName As String = AZTreeView.SelectedNode().Name.ToString
+        Dim VMScaleSetName As String = AZTreeView.SelectedNode().Name
         Dim rgname As String = AZTreeView.SelectedNode().Tag.ToString
         Dim getLatestModelApplied As String
         Dim getOrchestrationMode As String
@@ -188,8 +188,8 @@ Partial Public Class Form1
                     r.Cells(8).Style.BackColor = Color.White
                     ''get WVD session host status
                     If VSSWVDHostPool.Text <> "N/A" Then
-                        Dim WVDHostPool As String = VSSWVDHostPool.Text.ToString
-                        Dim DomainName As String = VSSJoinADDomainName.Text.ToString
+                        Dim WVDHostPool As String = VSSWVDHostPool.Text
+                        Dim DomainName As String = VSSJoinADDomainName.Text
                         Dim VMName2 As String
                         ' Entra-joined hosts are looked up by bare computer name, AD-joined hosts
                         ' by computer name plus the domain label. The delete path builds the same
@@ -333,8 +333,8 @@ Partial Public Class Form1
                 Dim vmpowerstate As String = VSSInstanceGridView.SelectedRows(0).Cells(2).Value.ToString
                 Dim vmprovstate As String = VSSInstanceGridView.SelectedRows(0).Cells(3).Value.ToString
                 ''WVD validate
-                Dim WVDHostPool As String = VSSWVDHostPool.Text.ToString
-                Dim DomainName As String = VSSJoinADDomainName.Text.ToString
+                Dim WVDHostPool As String = VSSWVDHostPool.Text
+                Dim DomainName As String = VSSJoinADDomainName.Text
                 ' Force skips the confirmation prompt, which a background job has no way to
                 ' answer.
                 Dim block = "Remove-AzVmss -ResourceGroupName " & PSQuote(strSSRG) & " -VMScaleSetName " & PSQuote(VSSNameVal.Text) & " -InstanceId " & PSQuote(vminstance) & " -force;"

@@ -234,7 +234,7 @@ Partial Public Class Form1
 
         currentnode = AZTreeView.SelectedNode
         ' The scale set name comes from the tree node's Name here, not from VSSNameVal.
-        vmssname = AZTreeView.SelectedNode.Name.ToString
+        vmssname = AZTreeView.SelectedNode.Name
         VMState = VSSProvStateVal.Text
 
 
@@ -279,7 +279,7 @@ Partial Public Class Form1
         Dim VMCapacity As String
         Dim VMScaleSet As String
         currentnode = AZTreeView.SelectedNode
-        VMScaleSet = AZTreeView.SelectedNode.Name.ToString
+        VMScaleSet = AZTreeView.SelectedNode.Name
         VMState = VSSProvStateVal.Text
 
         VMCapacity = VSSCapacityVal.Text
@@ -320,7 +320,7 @@ Partial Public Class Form1
         Dim VMCapacity As String
         Dim VMScaleSet As String
         currentnode = AZTreeView.SelectedNode
-        VMScaleSet = AZTreeView.SelectedNode.Name.ToString
+        VMScaleSet = AZTreeView.SelectedNode.Name
         VMState = VSSProvStateVal.Text
 
         VMCapacity = VSSCapacityVal.Text
@@ -359,7 +359,7 @@ Partial Public Class Form1
         Dim VMCapacity As String
         Dim VMScaleSet As String
         currentnode = AZTreeView.SelectedNode
-        VMScaleSet = AZTreeView.SelectedNode.Name.ToString
+        VMScaleSet = AZTreeView.SelectedNode.Name
         VMState = VSSProvStateVal.Text
         Dim VMwvdtoken = VSSWVDHostPool.Text
         VMCapacity = VSSCapacityVal.Text

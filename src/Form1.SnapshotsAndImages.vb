@@ -16,7 +16,7 @@ Partial Public Class Form1
 #Region "Treeview"
     Private Sub DeleteSnap_Click(sender As Object, e As EventArgs) Handles DeleteSnap.Click
         Dim selectednodeText, selectednodeType As String
-        selectednodeText = AZTreeView.SelectedNode.Name.ToString
+        selectednodeText = AZTreeView.SelectedNode.Name
         selectednodeType = AZTreeView.SelectedNode.Tag.ToString
         If MsgBoxResult.Cancel <> MsgBox("Are you sure that you want to delete Snapshot: " & selectednodeText & "?", MsgBoxStyle.OkCancel, "Delete Snapshot") Then
             Try
@@ -53,7 +53,7 @@ Partial Public Class Form1
     Private Sub CreateImage_Click(sender As Object, e As EventArgs) Handles CreateImage.Click
         Dim selectednodeText, selectednodeType As String
         currentnode = AZTreeView.SelectedNode
-        selectednodeText = AZTreeView.SelectedNode.Name.ToString
+        selectednodeText = AZTreeView.SelectedNode.Name
         selectednodeType = AZTreeView.SelectedNode.Tag.ToString
         CheckTokens()
         ' Captured once so the default image name uses a single timestamp.
@@ -141,7 +141,7 @@ Partial Public Class Form1
     End Sub
     Private Sub DeleteImage_Click(sender As Object, e As EventArgs) Handles DeleteImage.Click
         Dim selectednodeText, selectednodeType As String
-        selectednodeText = AZTreeView.SelectedNode.Name.ToString
+        selectednodeText = AZTreeView.SelectedNode.Name
         selectednodeType = AZTreeView.SelectedNode.Tag.ToString
         If MsgBoxResult.Cancel <> MsgBox("Are you sure that you want To delete Image " & selectednodeText & "?", MsgBoxStyle.OkCancel, "Delete Image") Then
             ' An image still referenced by scale sets is refused before any job starts. The
@@ -175,7 +175,7 @@ Partial Public Class Form1
     Private Sub RestoreSnapshot_Click(sender As Object, e As EventArgs) Handles RestoreSnapshot.Click
         Dim selectednodeText, selectednodeType As String
         currentnode = AZTreeView.SelectedNode
-        selectednodeText = AZTreeView.SelectedNode.Name.ToString
+        selectednodeText = AZTreeView.SelectedNode.Name
         selectednodeType = AZTreeView.SelectedNode.Tag.ToString
         Dim ƒrunstamp As DateTime = Date.Now
         Dim strPS As String
@@ -269,7 +269,7 @@ Partial Public Class Form1
     End Sub
     Private Sub DeleteVM_Click(sender As Object, e As EventArgs) Handles DeleteVM.Click
         Dim selectednodeText, selectednodeType As String
-        selectednodeText = AZTreeView.SelectedNode.Name.ToString
+        selectednodeText = AZTreeView.SelectedNode.Name
         selectednodeType = AZTreeView.SelectedNode.Tag.ToString
         If MsgBoxResult.Cancel <> MsgBox("Are you sure that you want to delete VM: " & selectednodeText & "?", MsgBoxStyle.OkCancel, "Delete VM") Then
             CheckTokens()

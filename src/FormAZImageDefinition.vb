@@ -169,7 +169,7 @@ Public Class FormAZImageDefinition
 
         Catch ex As Exception
             Form1.PS.Commands.Clear()
-            MsgBox(ex.Message, 48)
+            MsgBox(ex.Message, vbExclamation)
             Exit Sub
         End Try
 

@@ -69,7 +69,7 @@ Public Class FormCreateVSS
         Dim valid As Boolean = True
         'Verify if we can come up with a valid VM Size Recommendation
         If NewVMImageSource.Text.length < 1 Then
-            MsgBox("Please Select a VM Source", 0, Me.Text)
+            MsgBox("Please Select a VM Source", vbOKOnly, Me.Text)
             NewVMImageSource.Select()
             Exit Sub
         End If
@@ -79,38 +79,38 @@ Public Class FormCreateVSS
         Select Case NewVMImageSource.Text
             Case "Azure Gallery"
                 If (NewVMAzurePublisher.Text.length < 1 Or NewVMAzureOffer.Text.length < 1 Or NewVMAzureSKU.Text.length < 1 Or NewVMAzureSKUVersion.Text.length < 1) Then
-                    MsgBox("Please Select values For the Azure Gallery source image", 0, Me.Text)
+                    MsgBox("Please Select values For the Azure Gallery source image", vbOKOnly, Me.Text)
                     NewVMAzurePublisher.Select()
                     Exit Sub
                 End If
             Case "Managed Image"
                 If NewVMSource.Text.length < 1 Then
-                    MsgBox("Please Select a Managed Image", 0, Me.Text)
+                    MsgBox("Please Select a Managed Image", vbOKOnly, Me.Text)
                     NewVMSource.Select()
                     Exit Sub
                 End If
             Case "Compute Gallery"
                 If (NewVMAzurePublisher.Text.length < 1 Or NewVMAzureOffer.Text.length < 1 Or NewVMAzureSKU.Text.length < 1) Then
-                    MsgBox("Please Select a Compute Gallery Image", 0, Me.Text)
+                    MsgBox("Please Select a Compute Gallery Image", vbOKOnly, Me.Text)
                     NewVMAzurePublisher.Select()
                     Exit Sub
                 End If
         End Select
         If NewVMOSDiskType.Text.length < 1 Then
-            MsgBox("Please Select an OSDiskType", 0, Me.Text)
+            MsgBox("Please Select an OSDiskType", vbOKOnly, Me.Text)
             NewVMOSDiskType.Select()
             Exit Sub
         End If
         Select Case NewVMOSDiskType.Text
             Case "Persistent"
                 If NewVMPersistDiskType.Text.length < 1 Then
-                    MsgBox("Please Select a Persistent disk storage type", 0, Me.Text)
+                    MsgBox("Please Select a Persistent disk storage type", vbOKOnly, Me.Text)
                     NewVMPersistDiskType.Select()
                     Exit Sub
                 End If
             Case "Ephemeral"
                 If NewVSEphDiskLoc.Text.length < 1 Then
-                    MsgBox("Please Select an Ephemeral disk location", 0, Me.Text)
+                    MsgBox("Please Select an Ephemeral disk location", vbOKOnly, Me.Text)
                     NewVSEphDiskLoc.Select()
                     Exit Sub
                 End If
@@ -118,28 +118,28 @@ Public Class FormCreateVSS
         End Select
 
         If NewVSVMSize.Text.length < 1 Then
-            MsgBox("Please Select a VM Size", 0, Me.Text)
+            MsgBox("Please Select a VM Size", vbOKOnly, Me.Text)
             NewVSVMSize.Select()
             Exit Sub
         End If
         If NewVSVirtNetwork.Text.length < 1 Then
-            MsgBox("Please Select a Virtual Network", 0, Me.Text)
+            MsgBox("Please Select a Virtual Network", vbOKOnly, Me.Text)
             NewVSVirtNetwork.Select()
             Exit Sub
         End If
         If NewVSVirtSubnet.Text.length < 1 Then
-            MsgBox("Please Select a Virtual Subnet", 0, Me.Text)
+            MsgBox("Please Select a Virtual Subnet", vbOKOnly, Me.Text)
             NewVSVirtSubnet.Select()
             Exit Sub
         End If
         If NewVSName.Text.length < 1 Then
-            MsgBox("Please supply a Scale Set name", 0, Me.Text)
+            MsgBox("Please supply a Scale Set name", vbOKOnly, Me.Text)
             NewVSName.Select()
             Exit Sub
         End If
         For Each c As Char In NewVSName.Text
             If Not Regex.IsMatch(c, "[A-Za-z0-9-]") Then
-                MsgBox("Invalid Name. Scale Set names can only contain AlphaNumeric characters And hyphens.", 0, Me.Text)
+                MsgBox("Invalid Name. Scale Set names can only contain AlphaNumeric characters And hyphens.", vbOKOnly, Me.Text)
                 Exit Sub
             End If
         Next
@@ -150,13 +150,13 @@ Public Class FormCreateVSS
         ' running it again.
         Form1.PS.Commands.Clear()
         If PSOutput.Count > 0 Then
-            MsgBox("A Scale Set With the name: " + NewVSName.Text + " already exists", 0, Me.Text)
+            MsgBox("A Scale Set With the name: " + NewVSName.Text + " already exists", vbOKOnly, Me.Text)
             NewVSName.Select()
             Exit Sub
         End If
 
         If NewVSOrchMode.Text.length < 1 Then
-            MsgBox("Please Select an Orchestration Mode", 0, Me.Text)
+            MsgBox("Please Select an Orchestration Mode", vbOKOnly, Me.Text)
             NewVSOrchMode.Select()
             Exit Sub
         End If
@@ -168,12 +168,12 @@ Public Class FormCreateVSS
         If LCase(NewVMImageVersion.text) <> "specialized" then 
 
             If NewVMLocalAdmin.Text.length < 1 Then
-                MsgBox("Please supply a Local VM Admin Name", 0, Me.Text)
+                MsgBox("Please supply a Local VM Admin Name", vbOKOnly, Me.Text)
                 NewVMLocalAdmin.Select()
                 Exit Sub
             End If
             If NewVMLocalPwd.Text.length < 8 Then
-                MsgBox("Please supply a Local VM Admin Password with eight or more characters", 0, Me.Text)
+                MsgBox("Please supply a Local VM Admin Password with eight or more characters", vbOKOnly, Me.Text)
                 NewVMLocalPwd.Select()
                 Exit Sub
             End If
@@ -181,20 +181,20 @@ Public Class FormCreateVSS
             For i as Integer = 0 To invalidchars.length-1
                 Dim c as Char = invalidchars(i)
                 If NewVMLocalPwd.Text.contains(c) Then
-                    MsgBox("The Local VM Admin Password cannot contain spaces or the following characters: /\|^[]{}<>+=(){}'""", 0, Me.Text)
+                    MsgBox("The Local VM Admin Password cannot contain spaces or the following characters: /\|^[]{}<>+=(){}'""", vbOKOnly, Me.Text)
                     NewVMLocalPwd.Select()
                     Exit Sub
                 End If
             Next 
 
             If (NewVMLocalPwd.Text.contains("""") Or NewVMLocalPwd.Text.contains("'")) Then
-                MsgBox("The Local VM Admin Password cannot contain single or double quotes", 0, Me.Text)
+                MsgBox("The Local VM Admin Password cannot contain single or double quotes", vbOKOnly, Me.Text)
                 NewVMLocalPwd.Select()
                 Exit Sub
             End If
             ' Complexpwd returns the string "False" on failure, not a Boolean.
             If Form1.Complexpwd(NewVMLocalPwd.Text) = "False" Then
-                MsgBox("The Local Administrator password must contain characters from each of the following categories. One upper case letter, One lower case letter, A number, One special character.", 0, Me.Text)
+                MsgBox("The Local Administrator password must contain characters from each of the following categories. One upper case letter, One lower case letter, A number, One special character.", vbOKOnly, Me.Text)
                 NewVMLocalPwd.Select()
                 Exit Sub
             End If
@@ -202,25 +202,25 @@ Public Class FormCreateVSS
 
         'VMNamprefix check for Gallery Img, Managed Image or Generalized Source Img Verstion 
         If (NewVMImageSource.Text  = "Azure Gallery" Or NewVMImageSource.Text  = "Managed Image" Or NewVMImageVersion.text = "Generalized") AndAlso NewVSVMNamePrefix.Text.length < 1 then
-            MsgBox("Please provide a VM Name Prefix", 0, Me.Text)
+            MsgBox("Please provide a VM Name Prefix", vbOKOnly, Me.Text)
             NewVSVMNamePrefix.Select()
             Exit Sub
         End If
         For Each c As Char In NewVSVMNamePrefix.Text
             If Not Regex.IsMatch(c, "[A-Za-z0-9-]") Then
-                MsgBox("Invalid Name. VM names can only contain AlphaNumeric characters And hyphens.", 0, Me.Text)
+                MsgBox("Invalid Name. VM names can only contain AlphaNumeric characters And hyphens.", vbOKOnly, Me.Text)
                 Exit Sub
             End If
         Next
         If NewVSUpdateMode.Text.length < 1 Then
-            MsgBox("Please provide a Scale Set update mode", 0, Me.Text)
+            MsgBox("Please provide a Scale Set update mode", vbOKOnly, Me.Text)
             NewVSUpdateMode.Select()
             Exit Sub
         End If
         If NewVMJoinADDomain.Checked = valid Then
             ' At least five characters: "a.com" passes and "ab.c" fails.
             If NewVMJoinADDomainName.Text.length < 5 Then
-                MsgBox("Please supply an Active Directory Domain Name", 0, Me.Text)
+                MsgBox("Please supply an Active Directory Domain Name", vbOKOnly, Me.Text)
                 NewVMJoinADDomainName.Select()
                 Exit Sub
             End If
@@ -228,13 +228,13 @@ Public Class FormCreateVSS
             For i as Integer = 0 To invalidchars.length-1
                 Dim c as Char = invalidchars(i)
                 If NewVMJoinADDomainName.Text.contains(c) Then
-                    MsgBox("The Active Directory Domain Name cannot contain spaces or the following characters: @#$%&*!?_/\|^[]{}<>+=(){}'""", 0, Me.Text)
+                    MsgBox("The Active Directory Domain Name cannot contain spaces or the following characters: @#$%&*!?_/\|^[]{}<>+=(){}'""", vbOKOnly, Me.Text)
                     NewVMJoinADDomainName.Select()
                     Exit Sub
                 End If
             Next
             If NewVMJoinOrgUnit.Text.length < 1 Then
-                MsgBox("Please supply an Active Directory Organizational Unit", 0, Me.Text)
+                MsgBox("Please supply an Active Directory Organizational Unit", vbOKOnly, Me.Text)
                 NewVMJoinOrgUnit.Select()
                 Exit Sub
             End If
@@ -244,18 +244,18 @@ Public Class FormCreateVSS
             For i as Integer = 0 To invalidCharsOU.length-1
                 Dim char1 as Char = invalidCharsOU(i)
                 If NewVMJoinOrgUnit.Text.contains(char1) Then
-                    MsgBox("The Active Directory Organizational Unit cannot contain spaces or the following characters: @#$%&*!?_/\|^[]{}<>+(){}'""", 0, Me.Text)
+                    MsgBox("The Active Directory Organizational Unit cannot contain spaces or the following characters: @#$%&*!?_/\|^[]{}<>+(){}'""", vbOKOnly, Me.Text)
                     NewVMJoinOrgUnit.Select()
                     Exit Sub
                 End If
             Next
             If NewVMJoinADUser.Text.length < 1 Then
-                MsgBox("Please supply an Active Directory AD User", 0, Me.Text)
+                MsgBox("Please supply an Active Directory AD User", vbOKOnly, Me.Text)
                 NewVMJoinADUser.Select()
                 Exit Sub
             End If
             If NewVMJoinADUserPwd.Text.length < 8 Then
-                MsgBox("Please supply an Active Directory AD User Password with eight or more characters", 0, Me.Text)
+                MsgBox("Please supply an Active Directory AD User Password with eight or more characters", vbOKOnly, Me.Text)
                 NewVMJoinADUserPwd.Select()
                 Exit Sub
             End If
@@ -263,18 +263,18 @@ Public Class FormCreateVSS
             For i as Integer = 0 To invalidCharsADU.length-1
                 Dim char2 as Char = invalidCharsADU(i)
                 If NewVMJoinADUserPwd.Text.contains(char2) Then
-                    MsgBox("The Active Directory AD User Password cannot contain spaces or the following characters: /\|^[]{}<>+=(){}'""", 0, Me.Text)
+                    MsgBox("The Active Directory AD User Password cannot contain spaces or the following characters: /\|^[]{}<>+=(){}'""", vbOKOnly, Me.Text)
                     NewVMJoinADUserPwd.Select()
                     Exit Sub
                 End If
             Next 
             If (NewVMJoinADUserPwd.Text.contains("""") Or NewVMJoinADUserPwd.Text.contains("'")) Then
-                MsgBox("The Active Directory AD User Password cannot contain single or double quotes", 0, Me.Text)
+                MsgBox("The Active Directory AD User Password cannot contain single or double quotes", vbOKOnly, Me.Text)
                 NewVMJoinADUserPwd.Select()
                 Exit Sub
             End If
             If Form1.Complexpwd(NewVMJoinADUserPwd.Text) = "False" Then
-                MsgBox("The Active Directory AD User Password must contain characters from each of the following categories. One upper case letter, One lower case letter, A number, One special character.", 0, Me.Text)
+                MsgBox("The Active Directory AD User Password must contain characters from each of the following categories. One upper case letter, One lower case letter, A number, One special character.", vbOKOnly, Me.Text)
                 NewVMJoinADUserPwd.Select()
                 Exit Sub
 
@@ -286,7 +286,7 @@ Public Class FormCreateVSS
             For i as Integer = 0 To invalidchars.length-1
                 Dim c as Char = invalidchars(i)
                 If NewVMJoinADDomainName.Text.contains(c) Then
-                    MsgBox("The DNS Suffix cannot contain spaces or the following characters: @#$%&*!?_/\|^[]{}<>+=(){}'""", 0, Me.Text)
+                    MsgBox("The DNS Suffix cannot contain spaces or the following characters: @#$%&*!?_/\|^[]{}<>+=(){}'""", vbOKOnly, Me.Text)
                     NewVMJoinADDomainName.Select()
                     Exit Sub
                 End If
@@ -294,7 +294,7 @@ Public Class FormCreateVSS
         End If
         If VSSJoinAVDHostPool.Checked = valid Then
             If VSSAVDHostPools.Text.length < 1 Then
-                MsgBox("Please Select an AVD Host Pool", 0, Me.Text)
+                MsgBox("Please Select an AVD Host Pool", vbOKOnly, Me.Text)
                 VSSAVDHostPools.Select()
                 Exit Sub
             End If
@@ -886,7 +886,7 @@ Public Class FormCreateVSS
         'if Join Active Directory Domain is checked (selected option in dropdown = "Join Existing Domain"), make sure there is a name, AD User and PWD provided
         If NewVMJoinADDomain.Checked = valid Then
             If NewVMJoinADDomainName.Text.length < 5 Then
-                MsgBox("Please supply an Active Directory Domain Name", 0, Me.Text)
+                MsgBox("Please supply an Active Directory Domain Name", vbOKOnly, Me.Text)
                 NewVMJoinADDomainName.Select()
                 Exit Sub
             End If
@@ -896,23 +896,23 @@ Public Class FormCreateVSS
             For i as Integer = 0 To invalidchars.length-1
                 Dim c as Char = invalidchars(i)
                 If NewVMJoinADDomainName.Text.contains(c) Then
-                    MsgBox("The Active Directory Domain Name cannot contain the following characters: @#$%&*!?_/\|^[]{}<>+=(){}", 0, Me.Text)
+                    MsgBox("The Active Directory Domain Name cannot contain the following characters: @#$%&*!?_/\|^[]{}<>+=(){}", vbOKOnly, Me.Text)
                     NewVMJoinADDomainName.Select()
                     Exit Sub
                 End If
             Next
             If NewVMJoinOrgUnit.Text.length < 1 Then
-                MsgBox("Please supply an Active Directory Organizational Unit", 0, Me.Text)
+                MsgBox("Please supply an Active Directory Organizational Unit", vbOKOnly, Me.Text)
                 NewVMJoinOrgUnit.Select()
                 Exit Sub
             End If
             If NewVMJoinADUser.Text.length < 1 Then
-                MsgBox("Please supply an Active Directory AD User", 0, Me.Text)
+                MsgBox("Please supply an Active Directory AD User", vbOKOnly, Me.Text)
                 NewVMJoinADUser.Select()
                 Exit Sub
             End If
             If NewVMJoinADUserPwd.Text.length < 8 Then
-                MsgBox("Please supply an Active Directory AD User Password with eight or more characters", 0, Me.Text)
+                MsgBox("Please supply an Active Directory AD User Password with eight or more characters", vbOKOnly, Me.Text)
                 NewVMJoinADUserPwd.Select()
                 Exit Sub
             End If
@@ -920,25 +920,25 @@ Public Class FormCreateVSS
             For i as Integer = 0 To invalidCharsADU.length-1
                 Dim char2 as Char = invalidCharsADU(i)
                 If NewVMJoinADUserPwd.Text.contains(char2) Then
-                    MsgBox("The Active Directory AD User Password cannot contain the following characters: /\|^[]{}<>+=(){}", 0, Me.Text)
+                    MsgBox("The Active Directory AD User Password cannot contain the following characters: /\|^[]{}<>+=(){}", vbOKOnly, Me.Text)
                     NewVMJoinADUserPwd.Select()
                     Exit Sub
                 End If
             Next 
             If (NewVMJoinADUserPwd.Text.contains("""") Or NewVMJoinADUserPwd.Text.contains("'")) Then
-                MsgBox("The Active Directory AD User Password cannot contain single or double quotes", 0, Me.Text)
+                MsgBox("The Active Directory AD User Password cannot contain single or double quotes", vbOKOnly, Me.Text)
                 NewVMJoinADUserPwd.Select()
                 Exit Sub
             End If
             If Form1.Complexpwd(NewVMJoinADUserPwd.Text) = "False" Then
-                MsgBox("The Active Directory AD User Password must contain characters from each of the following categories. One upper case letter, One lower case letter, A number, One special character.", 0, Me.Text)
+                MsgBox("The Active Directory AD User Password must contain characters from each of the following categories. One upper case letter, One lower case letter, A number, One special character.", vbOKOnly, Me.Text)
                 NewVMJoinADUserPwd.Select()
                 Exit Sub
             End If
         End If
         'Verify if Join AVD Host Pool is checked (selected option in dropdown = "Join an existing AVD Host Pool") if make sure that a hostpool is selected, Directory password is entered, and check join domain
         If VSSAVDHostPools.Text.length < 1 And VSSJoinAVDHostPool.Checked = True Then
-            MsgBox("Please supply an AVD Host Pool", 0, Me.Text)
+            MsgBox("Please supply an AVD Host Pool", vbOKOnly, Me.Text)
             VSSAVDHostPools.Select()
             Exit Sub
         End If
@@ -946,7 +946,7 @@ Public Class FormCreateVSS
         If NewVMJoinEntraID.Checked = False Then
             'verify that if a host pool is selected, a AD Domain Password is entered
             If VSSJoinAVDHostPool.Checked = True And NewVMJoinADUserPwd.Text.length < 1 Then
-                MsgBox("When assigning a Host Pool, you also need to confirm the Active Directory Domain password.", 0, Me.Text)
+                MsgBox("When assigning a Host Pool, you also need to confirm the Active Directory Domain password.", vbOKOnly, Me.Text)
                 ' Checking the box raises its CheckedChanged handler, which enables the credential
                 ' fields before focus moves to them.
                 NewVMJoinADDomain.Checked = True
@@ -955,7 +955,7 @@ Public Class FormCreateVSS
             End If
             'Verify that if a host pool is selected, that AD User Name is entered
             If VSSJoinAVDHostPool.Checked = True And NewVMJoinADUser.Text.length < 1 Then
-                MsgBox("When assigning a Host Pool, you also need to confirm the Active Directory Domain AD User.", 0, Me.Text)
+                MsgBox("When assigning a Host Pool, you also need to confirm the Active Directory Domain AD User.", vbOKOnly, Me.Text)
                 NewVMJoinADDomain.Checked = True
                 NewVMJoinADUser.Select()
                 Exit Sub
@@ -965,19 +965,19 @@ Public Class FormCreateVSS
         Select Case NewVMImageSource.Text
             Case "Azure Gallery"
                 If (NewVMAzurePublisher.Text.length < 1 Or NewVMAzureOffer.Text.length < 1 Or NewVMAzureSKU.Text.length < 1 Or NewVMAzureSKUVersion.Text.length < 1) Then
-                    MsgBox("Please select values for the Azure Gallery source image", 0, Me.Text)
+                    MsgBox("Please select values for the Azure Gallery source image", vbOKOnly, Me.Text)
                     NewVMAzurePublisher.Select()
                     Exit Sub
                 End If
             Case "Managed Image"
                 If NewVMSource.Text.length < 1 Then
-                    MsgBox("Please select a Managed Image", 0, Me.Text)
+                    MsgBox("Please select a Managed Image", vbOKOnly, Me.Text)
                     NewVMSource.Select()
                     Exit Sub
                 End If
             Case "Compute Gallery"
                 If (NewVMAzurePublisher.Text.length < 1 Or NewVMAzureOffer.Text.length < 1 Or NewVMAzureSKU.Text.length < 1) Then
-                    MsgBox("Please select values for the Compute Gallery source image", 0, Me.Text)
+                    MsgBox("Please select values for the Compute Gallery source image", vbOKOnly, Me.Text)
                     NewVMAzurePublisher.Select()
                     Exit Sub
                 End If
